@@ -1,0 +1,3 @@
+''' <summary>インポートされるだけのクラス (メンバーは使われない)</summary>
+Public Class clsLib
+End Class

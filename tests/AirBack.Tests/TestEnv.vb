@@ -1,0 +1,35 @@
+Imports System.IO
+
+''' <summary>
+''' The Windows environment the program reads (windir, SystemDrive, ProgramData ...), laid out under one
+''' data folder as the README's start command does, so that the parts run under Mono.
+''' </summary>
+Public Module TestEnv
+    Private _root As String
+
+    Public ReadOnly Property Root As String
+        Get
+            Init()
+            Return _root
+        End Get
+    End Property
+
+    Public Sub Init()
+        If _root IsNot Nothing Then Exit Sub
+        _root = Path.Combine(Path.GetTempPath(), "airback-tests-" & Process.GetCurrentProcess().Id)
+        For Each v In {"windir", "SystemRoot", "ProgramData", "ProgramFiles", "ProgramFiles(x86)", "APPDATA", "LOCALAPPDATA", "USERPROFILE", "ABNATIVE_DIR"}
+            Dim d = Path.Combine(_root, v.Replace("(", "").Replace(")", ""))
+            Directory.CreateDirectory(d)
+            If Environment.GetEnvironmentVariable(v) Is Nothing OrElse v = "ABNATIVE_DIR" Then Environment.SetEnvironmentVariable(v, d)
+        Next
+        If Environment.GetEnvironmentVariable("SystemDrive") Is Nothing Then Environment.SetEnvironmentVariable("SystemDrive", "C:")
+        Environment.SetEnvironmentVariable("MONO_IOMAP", "all")
+    End Sub
+
+    ''' <summary>A new empty folder under the data folder.</summary>
+    Public Function NewDir(name As String) As String
+        Dim d = Path.Combine(Root, name & "-" & Guid.NewGuid().ToString("N").Substring(0, 8))
+        Directory.CreateDirectory(d)
+        Return d
+    End Function
+End Module
