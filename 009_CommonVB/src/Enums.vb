@@ -70,7 +70,6 @@ Partial Public Module CommonFunc
         NetworkDrive = 2
         eShare = 2
         CDRom = 3
-        CdRm = 3
         Cloud = 4
         NAS = 5
         NotSet = 6
