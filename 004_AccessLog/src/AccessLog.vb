@@ -177,18 +177,20 @@ Public Class AccessLog
     ''' <param name="BackupSet">[in]操作中のBackupSet</param>
     ''' <param name="OtherSrc">[in]その他のメモなど ないときはSpace ""</param>
     ''' <param name="OtherDst">[in]その他のメモなど ないときはSpace ""</param>
+    ''' <param name="LogKey">[in]リストア(SettingRestore)が渡すログキー("LD"/"NP"/"SP"+キー) 記録には使わない</param>
     Public Sub WriteLog(ByVal LogKind As enmLogKind, _
                                 ByVal DateEvent As DateTime, _
                                 ByVal MessageLevel As enmMessageLevel, _
                                 ByVal SourceProg As String, _
                                 ByVal GeneratedPart As String, _
-                                ByVal ErrorCode As Integer, _
-                                ByVal CorrespondCode As Integer, _
-                                ByVal RunTimeErrCode As Integer, _
-                                ByVal BackupSet As String, _
+                                Optional ByVal ErrorCode As Integer = 0, _
+                                Optional ByVal CorrespondCode As Integer = 0, _
+                                Optional ByVal RunTimeErrCode As Integer = 0, _
+                                Optional ByVal BackupSet As String = "", _
                                 Optional ByVal OtherSrc As String = "", _
                                 Optional ByVal OtherDst As String = "", _
-                                Optional ByVal BackupKind As String = "")
+                                Optional ByVal BackupKind As String = "", _
+                                Optional ByVal LogKey As String = "")
         Dim sw As IO.StreamWriter = Nothing
         Dim EventDay As String
         Dim Buff As String
@@ -249,8 +251,9 @@ Public Class AccessLog
                 End Try
             End While
 
-            ' WriteLine ends the record with CR LF, which both readers count as the line end.
-            sw.WriteLine(Buff)
+            ' The record ends with CR LF whatever the platform's NewLine is; both readers count it
+            ' as the line end.
+            sw.Write(Buff & vbCrLf)
         Catch ex As Exception
             Throw New System.ApplicationException(ex.Message & vbCrLf & System.Reflection.MethodBase.GetCurrentMethod.Name)
         Finally

@@ -63,7 +63,7 @@ Partial Public Class ReadWriteConfigXML
     Private Shared _eMode As enmMode = enmMode.ForPC
     Private _Log As AccessLog.AccessLog = Nothing
 
-    Public Sub New(ByVal SetPath As String, ByVal LogPath As String, ByVal eMode As enmMode, ByVal _logObj As AccessLog.AccessLog)
+    Public Sub New(ByVal SetPath As String, ByVal LogPath As String, ByVal eMode As enmMode, Optional ByVal _logObj As AccessLog.AccessLog = Nothing)
         ' Lowercased so they match the lowercase entries in RejectFolderName.
         _SetPath = SetPath.ToLower
         _LogPath = LogPath.ToLower
@@ -268,29 +268,29 @@ Partial Public Class ReadWriteConfigXML
                                                 ' False through the Catch.
                                                 tTask = tSeparate(tSeparate.Length - 1).tSetting(GetKindIndex(srcKind)).CloneCopy
                                             Case "OE"
-                                                tTask.Initialize(enmBackupKind.SD_OE)
+                                                tTask.Initialize(enmBackupKind.OE)
                                             Case "OL"
-                                                tTask.Initialize(enmBackupKind.SD_OL)
+                                                tTask.Initialize(enmBackupKind.OL)
                                             Case "TB"
-                                                tTask.Initialize(enmBackupKind.SD_TB)
+                                                tTask.Initialize(enmBackupKind.TB)
                                             Case "WM"
-                                                tTask.Initialize(enmBackupKind.SD_WM)
+                                                tTask.Initialize(enmBackupKind.WM)
                                             Case "WL"
-                                                tTask.Initialize(enmBackupKind.SD_WL)
+                                                tTask.Initialize(enmBackupKind.WL)
                                             Case "BK"
-                                                tTask.Initialize(enmBackupKind.SD_BK)
+                                                tTask.Initialize(enmBackupKind.BK)
                                             Case "IE"
-                                                tTask.Initialize(enmBackupKind.SD_IE)
+                                                tTask.Initialize(enmBackupKind.IE)
                                             Case "FF"
-                                                tTask.Initialize(enmBackupKind.SD_FF)
+                                                tTask.Initialize(enmBackupKind.FF)
                                             Case "GC"
-                                                tTask.Initialize(enmBackupKind.SD_GC)
+                                                tTask.Initialize(enmBackupKind.GC)
                                             Case "EG"
-                                                tTask.Initialize(enmBackupKind.SD_EG)
+                                                tTask.Initialize(enmBackupKind.EG)
                                             Case "SF"
-                                                tTask.Initialize(enmBackupKind.SD_SF)
+                                                tTask.Initialize(enmBackupKind.SF)
                                             Case Else
-                                                tTask.Initialize(enmBackupKind.SD_LD)
+                                                tTask.Initialize(enmBackupKind.LD)
                                         End Select
                                         Select Case srcKind
                                             Case "DT"
@@ -476,9 +476,9 @@ Partial Public Class ReadWriteConfigXML
                 isSuccess = Write(SettingPath, tSettingMain, tSettingsSeparate, errMsg, False, -1)
                 If _Log Is Nothing = False Then
                     If isSuccess Then
-                        _Log.WriteLog(AccessLog.AccessLog.enmLogKind.System, Now, AccessLog.AccessLog.enmMessageLevel.Info, System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, 0, 0, 0, "", "バックアップ元設定に重複が見つかったので主設定をマージしました。", "", "")
+                        _Log.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.INFORMATION, System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, 0, 0, 0, "", "バックアップ元設定に重複が見つかったので主設定をマージしました。", "", "")
                     Else
-                        _Log.WriteLog(AccessLog.AccessLog.enmLogKind.System, Now, AccessLog.AccessLog.enmMessageLevel.Info, System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, 0, 0, 0, "", "バックアップ元設定に重複が見つかりましたが、主設定のマージに失敗しました。[" & errMsg & "]", "", "")
+                        _Log.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.INFORMATION, System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, 0, 0, 0, "", "バックアップ元設定に重複が見つかりましたが、主設定のマージに失敗しました。[" & errMsg & "]", "", "")
                     End If
                 End If
                 ' This loop uses tSettingsSeparate. That holds the freshly read array only when
@@ -487,9 +487,9 @@ Partial Public Class ReadWriteConfigXML
                     isSuccess = Write(SettingPath, tSettingMain, tSettingsSeparate, errMsg, True, y)
                     If _Log Is Nothing = False Then
                         If isSuccess Then
-                            _Log.WriteLog(AccessLog.AccessLog.enmLogKind.System, Now, AccessLog.AccessLog.enmMessageLevel.Info, System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, 0, 0, 0, "", "バックアップ元設定に重複が見つかったので、バックアップ先の設定更新しました。", "", "")
+                            _Log.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.INFORMATION, System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, 0, 0, 0, "", "バックアップ元設定に重複が見つかったので、バックアップ先の設定更新しました。", "", "")
                         Else
-                            _Log.WriteLog(AccessLog.AccessLog.enmLogKind.System, Now, AccessLog.AccessLog.enmMessageLevel.Info, System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, 0, 0, 0, "", "バックアップ元設定に重複が見つかりましたが、バックアップ先の設定更新に失敗しました。[" & errMsg & "]", "", "")
+                            _Log.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.INFORMATION, System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, 0, 0, 0, "", "バックアップ元設定に重複が見つかりましたが、バックアップ先の設定更新に失敗しました。[" & errMsg & "]", "", "")
                         End If
                     End If
                 Next
@@ -499,6 +499,142 @@ Partial Public Class ReadWriteConfigXML
             ' Any exception in parsing shows a modal message box before returning False, so this
             ' call blocks when there is no user to dismiss it.
             MessageBox.Show(ex.Message & vbCrLf & System.Reflection.MethodInfo.GetCurrentMethod.Name, "ReadWriteConfigXML", MessageBoxButtons.OK, MessageBoxIcon.Hand)
+            errMsg = ex.Message & vbCrLf & System.Reflection.MethodInfo.GetCurrentMethod.Name
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' 設定ファイル(AirBack.xml)の書き込み。Read が読む形式で書く。
+    ''' isSeparate = False: SettingPath\AirBack.xml に共通設定と全バックアップ先を書く。
+    ''' isSeparate = True : バックアップ先 index の &lt;BackupToFolder&gt;\RI\&lt;ユーザー名&gt;\AirBack.xml に
+    ''' 共通設定とそのバックアップ先だけを書く(読み込むとそのバックアップ先が tSeparateFile(0) になる)。
+    ''' 空の logPrefix は先に MaxLogNo の次から採番される(ReEditLogPrefix)。
+    ''' </summary>
+    Public Function Write(ByVal SettingPath As String, ByVal tSettingMain As clsSettingMain, ByVal tSettingsSeparate() As clsSeparateSettings, ByRef errMsg As String, Optional ByVal isSeparate As Boolean = False, Optional ByVal index As Integer = -1) As Boolean
+        Try
+            Dim savePath As String = SettingPath
+            If isSeparate Then
+                savePath = Path.Combine(Path.Combine(tSettingMain.tSeparateFile(index).BackupToFolder, "RI"), Environment.UserName)
+            End If
+            If Directory.Exists(savePath) = False Then
+                Directory.CreateDirectory(savePath)
+            End If
+
+            'logPrefix の採番
+            Dim recMax As Integer = tSettingMain.MaxLogNo
+            If ReEditLogPrefix(tSettingsSeparate, recMax) = False Then
+                errMsg = "ログファイル番号の採番に失敗：" & Path.Combine(savePath, "AirBack.xml")
+                Return False
+            End If
+            tSettingMain.MaxLogNo = recMax
+
+            ' Read keeps encryption, compression and pass phrase per task only for these editions;
+            ' the others keep them per destination.
+            Dim isTypeFS As Boolean = (tSettingMain.Edition = enmMode.ForFS Or tSettingMain.Edition = enmMode.LBFileBackup3Server Or tSettingMain.Edition = enmMode.PlusServer)
+
+            Dim xmlDoc As New XmlDocument
+            xmlDoc.AppendChild(xmlDoc.CreateXmlDeclaration("1.0", "utf-8", Nothing))
+            Dim root As XmlElement = xmlDoc.CreateElement("AirBack")
+            xmlDoc.AppendChild(root)
+
+            '共通設定
+            Dim settingElem As XmlElement = xmlDoc.CreateElement("setting")
+            root.AppendChild(settingElem)
+            With tSettingMain
+                AppendElement(settingElem, "edition", .Edition.ToString)
+                AppendElement(settingElem, "maxLogNo", .MaxLogNo.ToString)
+                AppendElement(settingElem, "loglevel", .LogLevel.ToString)
+                AppendElement(settingElem, "logsavedays", .SaveLogInterval.ToString)
+                AppendElement(settingElem, "compareOption", .CompareOption.ToString)
+                AppendElement(settingElem, "exceptHidefile", ChangeBoolToStr(.IsRejectHideFile))
+                AppendElement(settingElem, "exceptExt", CombineStrWithComma(.RejectExtName))
+                AppendElement(settingElem, "exceptFolder", CombineStrWithComma(.RejectFolderName))
+                ' 反転して保存する("0" = 1世代)
+                AppendElement(settingElem, "genFreeProceed", ChangeBoolToStr(Not .IsOneGeneration))
+                AppendElement(settingElem, "backupSpeed", .BackupSpeed.ToString)
+                AppendElement(settingElem, "backupSpeedAC", .BackupSpeedAC.ToString)
+                AppendElement(settingElem, "backupACSchedule", ChangeBoolToStr(.backupACSchedule))
+                AppendElement(settingElem, "backupACFirstAct", .backupACFirstAct.ToString)
+                AppendElement(settingElem, "backupACFromPreviousEnd", .backupACFromPreviousEnd.ToString)
+                AppendElement(settingElem, "backupACScheduleWeekday", .backupACScheduleWeekday.ToString)
+                AppendElement(settingElem, "backupACScheduleTime", .backupACScheduleTime)
+                AppendElement(settingElem, "periodicDelete", ChangeBoolToStr(.periodicDelete))
+                AppendElement(settingElem, "periodicDeleteWeekday", .periodicDeleteWeekday.ToString)
+                AppendElement(settingElem, "periodicDeleteTime", .periodicDeleteTime)
+                AppendElement(settingElem, "trackingDriveLetter", .trackingDriveLetter.ToString)
+                AppendElement(settingElem, "debug", ChangeBoolToStr(.IsDebug))
+                AppendElement(settingElem, "totalupdate", .TotalUpdate.ToString)
+            End With
+
+            'バックアップ先
+            For n As Integer = 0 To tSettingMain.tSeparateFile.Count - 1
+                If isSeparate AndAlso n <> index Then
+                    Continue For
+                End If
+                Dim tSepFile As clsSeparateFile = tSettingMain.tSeparateFile(n)
+                Dim backupElem As XmlElement = xmlDoc.CreateElement("backup")
+                root.AppendChild(backupElem)
+                AppendElement(backupElem, "dst", tSepFile.BackupToFolder)
+                AppendElement(backupElem, "enable", ChangeBoolToStr(tSepFile.enable))
+                AppendElement(backupElem, "cloud", ChangeBoolToStr(tSepFile.isCloud))
+                ' The enum values are the stored codes 0 to 5 that Read maps back.
+                AppendElement(backupElem, "mediatype", CInt(tSettingsSeparate(n).MediaType).ToString)
+                AppendElement(backupElem, "fileversion", tSettingsSeparate(n).FileVersion)
+                AppendElement(backupElem, "separateUpdate", tSettingsSeparate(n).SeparateUpdate.ToString)
+                For Each tTask As clsSetting In tSettingsSeparate(n).tSetting
+                    Dim taskElem As XmlElement = xmlDoc.CreateElement("task")
+                    backupElem.AppendChild(taskElem)
+                    ' <src> comes first: Read resets the task from it.
+                    AppendElement(taskElem, "src", ChangeSettingToSrc(tTask))
+                    AppendElement(taskElem, "networkdrive", ChangeBoolToStr(tTask.isNetworkDrive))
+                    AppendElement(taskElem, "enable", ChangeBoolToStr(tTask.IsDoAct))
+                    AppendElement(taskElem, "logfilePrefix", tTask.logPrefix)
+                    Select Case tTask.BackupKind
+                        Case enmBackupKind.OE, enmBackupKind.OL, enmBackupKind.TB, enmBackupKind.WM, enmBackupKind.WL, enmBackupKind.BK
+                            ' Read sets the flag from the element's presence, for the mail kinds only.
+                            If tTask.IsRejectTrash Then
+                                AppendElement(taskElem, "rejectMailTrash", "1")
+                            End If
+                    End Select
+                    ' cycle 0 to 3 is the enum value (ChangeEnumBackupMode).
+                    AppendElement(taskElem, "cycle", CInt(tTask.BackupMode).ToString)
+                    AppendElement(taskElem, "schedule", ConvertSettingToSchedule(tTask))
+                    AppendElement(taskElem, "intervalHour", tTask.BackupInterval.ToString)
+                    AppendElement(taskElem, "gen", tTask.SaveGeneration.ToString)
+                    If isTypeFS Then
+                        AppendElement(taskElem, "crypt", ChangeBoolToStr(tTask.IsEncryption))
+                        AppendElement(taskElem, "compress", ChangeBoolToStr(tTask.IsCompress))
+                        AppendElement(taskElem, "cryptPhrase", tTask.PassPhrase)
+                    Else
+                        AppendElement(taskElem, "crypt", ChangeBoolToStr(tSepFile.IsEncryption))
+                        AppendElement(taskElem, "compress", ChangeBoolToStr(tSepFile.IsCompress))
+                        AppendElement(taskElem, "cryptPhrase", tSepFile.PassPhrase)
+                    End If
+                    AppendElement(taskElem, "vss", ChangeBoolToStr(tTask.IsVSS))
+                    AppendElement(taskElem, "syncdelete", tTask.DeleteMode.ToString)
+                    AppendElement(taskElem, "ignoreSyncgendelete", tTask.IgnoreSyncGenDelete.ToString)
+                    AppendElement(taskElem, "exceptFiles", CombineStrWithComma(tTask.RejectFile))
+                    AppendElement(taskElem, "exceptFolders", CombineStrWithComma(tTask.RejectFolder))
+                    If isTypeFS Then
+                        AppendElement(taskElem, "script_domain", tTask.scriptDomain)
+                        AppendElement(taskElem, "script_user", tTask.scriptUser)
+                        AppendElement(taskElem, "script_password", tTask.scriptPassword)
+                        AppendElement(taskElem, "script_preScriptpath", tTask.scriptPrePath)
+                        AppendElement(taskElem, "script_preScriptParam", tTask.scriptPreParam)
+                        AppendElement(taskElem, "script_postScriptpath", tTask.scriptPostPath)
+                        AppendElement(taskElem, "script_postScriptParam", tTask.scriptPostParam)
+                    End If
+                Next
+            Next
+
+            xmlDoc.Save(Path.Combine(savePath, "AirBack.xml"))
+            ' Folder ACLs exist only on Windows; a failure is logged by AddAccessControlToFolder.
+            If Environment.OSVersion.Platform = PlatformID.Win32NT Then
+                AddAccessControlToFolder(savePath)
+            End If
+            Return True
+        Catch ex As Exception
             errMsg = ex.Message & vbCrLf & System.Reflection.MethodInfo.GetCurrentMethod.Name
             Return False
         End Try
@@ -829,7 +965,7 @@ Partial Public Class ReadWriteConfigXML
         Public MediaType As enmMediaType
         Public tSetting As List(Of clsSetting)
 
-        Public Sub Initialize(ByVal eMode As enmMode)
+        Public Sub Initialize(Optional ByVal eMode As enmMode = enmMode.ForPC)
             ' Writes the Shared mode of the outer class, so this call changes the mode seen by
             ' every reader instance and by later CloneCopy calls.
             _eMode = eMode
@@ -847,23 +983,23 @@ Partial Public Class ReadWriteConfigXML
             ' in the order GetKindIndex returns.
             If _eMode <> enmMode.ForFS And _eMode <> enmMode.LBFileBackup3Server And _eMode <> ReadWriteXML.ReadWriteConfigXML.enmMode.PlusServer Then
                 Dim tSettingData As New clsSetting
-                tSettingData.Initialize(enmBackupKind.SD_DT)
+                tSettingData.Initialize(enmBackupKind.DT)
                 tSettingData.BackupObject = Environment.GetFolderPath(System.Environment.SpecialFolder.DesktopDirectory)
                 tSettingData.logPrefix = ""
                 tSetting.Add(tSettingData.CloneCopy)
-                tSettingData.Initialize(enmBackupKind.SD_MD)
+                tSettingData.Initialize(enmBackupKind.MD)
                 tSettingData.BackupObject = Environment.GetFolderPath(System.Environment.SpecialFolder.Personal)
                 tSettingData.logPrefix = ""
                 tSetting.Add(tSettingData.CloneCopy)
-                tSettingData.Initialize(enmBackupKind.SD_MM)
+                tSettingData.Initialize(enmBackupKind.MM)
                 tSettingData.BackupObject = Environment.GetFolderPath(System.Environment.SpecialFolder.MyMusic)
                 tSettingData.logPrefix = ""
                 tSetting.Add(tSettingData.CloneCopy)
-                tSettingData.Initialize(enmBackupKind.SD_MP)
+                tSettingData.Initialize(enmBackupKind.MP)
                 tSettingData.BackupObject = Environment.GetFolderPath(System.Environment.SpecialFolder.MyPictures)
                 tSettingData.logPrefix = ""
                 tSetting.Add(tSettingData.CloneCopy)
-                tSettingData.Initialize(enmBackupKind.SD_MV)
+                tSettingData.Initialize(enmBackupKind.MV)
                 tSettingData.BackupObject = Path.Combine(Path.GetDirectoryName(Environment.GetFolderPath(System.Environment.SpecialFolder.DesktopDirectory)), "videos")
                 tSettingData.logPrefix = ""
                 tSetting.Add(tSettingData.CloneCopy)
@@ -899,7 +1035,7 @@ Partial Public Class ReadWriteConfigXML
         End Sub
 
         ''' <summary>
-        ''' Compares the key with the enum name, for example "SD_DT", and removes only the first
+        ''' Compares the key with the enum name, for example "DT", and removes only the first
         ''' match.
         ''' </summary>
         Public Sub DelSetting(ByVal key As String)
@@ -938,6 +1074,12 @@ Partial Public Class ReadWriteConfigXML
     End Class
 
     Public Class clsSetting
+        '削除モード(DeleteMode の値)
+        Public Enum enmDeleteMode As UInt16
+            削除しない = 0
+            すぐに処理を実行 = 1
+            一定期間前を越えるバックアップデータが作成される度に削除処理を行う = 2
+        End Enum
         Public isParent As Boolean
         Public logPrefixParent As String
         Public BackupKind As enmBackupKind
@@ -980,20 +1122,20 @@ Partial Public Class ReadWriteConfigXML
             RejectFolder = New List(Of String)
             RejectFile = New List(Of String)
             ' Chrome profiles get extra default exclusions for cache and session files.
-            If BackupKind = enmBackupKind.SD_GC Then
+            If BackupKind = enmBackupKind.GC Then
                 RejectFolder.AddRange(New String() {"Cache", "Application"})
                 RejectFile.AddRange(New String() {"Current Session", "Current Tabs", "LOCK"})
             End If
             Select Case BackupKind
-                ' Browser and mail kinds default to Compare mode, with BackupObject set to the
-                ' enum name (for example "SD_GC"). Read overwrites that with the <src> text.
-                Case enmBackupKind.SD_OE, enmBackupKind.SD_OL, enmBackupKind.SD_TB, enmBackupKind.SD_WM,
-                        enmBackupKind.SD_WL, enmBackupKind.SD_BK, enmBackupKind.SD_EG, enmBackupKind.SD_IE,
-                        enmBackupKind.SD_GC, enmBackupKind.SD_FF
-                    BackupMode = enmBackupMode.Compare
+                ' Browser and mail kinds default to Interval mode, with BackupObject set to the
+                ' enum name (for example "GC"). Read overwrites that with the <src> text.
+                Case enmBackupKind.OE, enmBackupKind.OL, enmBackupKind.TB, enmBackupKind.WM,
+                        enmBackupKind.WL, enmBackupKind.BK, enmBackupKind.EG, enmBackupKind.IE,
+                        enmBackupKind.GC, enmBackupKind.FF
+                    BackupMode = enmBackupMode.Interval
                     BackupObject = eBackupKind.ToString
                 Case Else
-                    BackupMode = enmBackupMode.Modify
+                    BackupMode = enmBackupMode.RealTime
             End Select
             BackupInterval = 3
             SaveGeneration = 3
@@ -1210,7 +1352,7 @@ Partial Public Class ReadWriteConfigXML
 
         Catch ex As Exception
             If _Log Is Nothing = False Then
-                _Log.WriteLog(AccessLog.AccessLog.enmLogKind.System, Now, AccessLog.AccessLog.enmMessageLevel.Err, System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message & "[" & path & "]", "", "")
+                _Log.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.Err, System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message & "[" & path & "]", "", "")
             End If
             Return False
         End Try
@@ -1382,20 +1524,20 @@ Partial Public Class ReadWriteConfigXML
     End Function
 
     ''' <summary>
-    ''' Unknown cycle values fall back to Modify.
+    ''' Unknown cycle values fall back to RealTime.
     ''' </summary>
     Private Function ChangeEnumBackupMode(ByVal value As Integer) As enmBackupMode
         Select Case value
             Case 0
-                Return enmBackupMode.Modify
+                Return enmBackupMode.RealTime
             Case 1
-                Return enmBackupMode.AutoSave
+                Return enmBackupMode.Schedule
             Case 2
-                Return enmBackupMode.Compare
+                Return enmBackupMode.Interval
             Case 3
-                Return enmBackupMode.UnRegister
+                Return enmBackupMode.Shutdown
             Case Else
-                Return enmBackupMode.Modify
+                Return enmBackupMode.RealTime
         End Select
     End Function
 
@@ -1436,6 +1578,52 @@ Partial Public Class ReadWriteConfigXML
         Catch ex As Exception
             Return False
         End Try
+    End Function
+
+    ''' <summary>
+    ''' Inverse of the &lt;src&gt; cases in Read. The fixed kinds are stored as their code (the enum
+    ''' name, e.g. "DT" or "OE"). A folder on this machine's own share "\\PC\Data\x" is stored as
+    ''' "&lt;Data&gt;\x", a folder on a network drive as its UNC path, any other folder as it is.
+    ''' </summary>
+    Private Function ChangeSettingToSrc(ByVal tTask As clsSetting) As String
+        Select Case tTask.BackupKind
+            Case enmBackupKind.DT, enmBackupKind.MD, enmBackupKind.MM, enmBackupKind.MP, enmBackupKind.MV,
+                    enmBackupKind.OE, enmBackupKind.OL, enmBackupKind.TB, enmBackupKind.WM, enmBackupKind.WL, enmBackupKind.BK,
+                    enmBackupKind.IE, enmBackupKind.FF, enmBackupKind.GC, enmBackupKind.EG, enmBackupKind.SF
+                Return tTask.BackupKind.ToString
+        End Select
+        Dim shareHead As String = "\\" & Environment.MachineName & "\"
+        If tTask.myShare AndAlso tTask.BackupObject.ToLower.StartsWith(shareHead.ToLower) Then
+            Dim sharePath As String = tTask.BackupObject.Substring(shareHead.Length)
+            Dim pos As Integer = sharePath.IndexOf("\")
+            If pos < 0 Then
+                Return "<" & sharePath & ">"
+            End If
+            Return "<" & sharePath.Substring(0, pos) & ">" & sharePath.Substring(pos)
+        End If
+        If tTask.isNetworkDrive Then
+            Return GetUNCFromFullPath(tTask.BackupObject)
+        End If
+        Return tTask.BackupObject
+    End Function
+
+    Private Sub AppendElement(ByVal parent As XmlElement, ByVal name As String, ByVal value As String)
+        Dim elem As XmlElement = parent.OwnerDocument.CreateElement(name)
+        ' An empty value gives an empty element, which Read skips or reads as empty.
+        If value <> "" Then
+            elem.AppendChild(parent.OwnerDocument.CreateTextNode(value))
+        End If
+        parent.AppendChild(elem)
+    End Sub
+
+    ''' <summary>
+    ''' Inverse of ChangeStrToBool.
+    ''' </summary>
+    Private Function ChangeBoolToStr(ByVal value As Boolean) As String
+        If value Then
+            Return "1"
+        End If
+        Return "0"
     End Function
 
     ''' <summary>
