@@ -56,7 +56,7 @@ Public Class TabMangerForGC
     ''' The index is into the tracked list, hidden pages included, so it can differ from the page's
     ''' position in the control.
     ''' </summary>
-    Public ReadOnly Property TabPages(ByVal index As Integer) As GrapeCity.Win.Containers.GcTabPage
+    Default Public ReadOnly Property TabPages(ByVal index As Integer) As GrapeCity.Win.Containers.GcTabPage
         Get
             Return _tabPageInfos(index).TabPage
         End Get

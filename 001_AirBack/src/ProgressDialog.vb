@@ -257,6 +257,14 @@ Public Class ProgressDialog
         form.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' 進行状況ダイアログボックスを閉じる（closing を立ててから閉じるのでキャンセル扱いにしない）
+    ''' </summary>
+    Public Sub Close()
+        closing = True
+        form.Invoke(New MethodInvoker(AddressOf form.Close))
+    End Sub
+
     Public Sub Dispose() Implements System.IDisposable.Dispose
         ' Disposed through Invoke so the form is torn down on the thread that created it.
         form.Invoke(New MethodInvoker(AddressOf form.Dispose))

@@ -309,7 +309,7 @@ Public Class RestoreOrDelete
                 ' The loop ends here once every entry is processed. An empty list logs zero totals
                 ' under an empty kind and still writes the status file.
                 If cntRestore >= lstRestore.Count Then
-                    _AccessLog.WriteLog(enmLogKind.LogOnly, Now, enmMessageLevel.Info, "RestoreOrDelete", _
+                    _AccessLog.WriteLog(enmLogKind.RESTORE, Now, enmMessageLevel.INFORMATION, "RestoreOrDelete", _
                         System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, FolderBackupTo, EditSuccessString(cntOkF, cntNgF, cntOkD, cntNgD), " ", PreviousDay)
                     Exit While
                 End If
@@ -358,16 +358,16 @@ Public Class RestoreOrDelete
                     ' under the previous kind. They are running sums for the whole run, not counts
                     ' for that kind alone. The first entry logs nothing because PreviousDay is
                     ' still empty.
-                    _AccessLog.WriteLog(enmLogKind.LogOnly, Now, enmMessageLevel.Info, "RestoreOrDelete", _
+                    _AccessLog.WriteLog(enmLogKind.RESTORE, Now, enmMessageLevel.INFORMATION, "RestoreOrDelete", _
                         System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, FolderBackupTo, EditSuccessString(cntOkF, cntNgF, cntOkD, cntNgD), "", PreviousDay)
                 End If
                 ' Checked before each entry. It logs the cancel, which is also shown as a message,
                 ' logs the running totals under the previous kind, writes the status file with
                 ' what has been counted so far, and returns True.
                 If _pd.Canceled Then
-                    _AccessLog.WriteLog(enmLogKind.LogAndMessage, Now, enmMessageLevel.Info, "RestoreOrDelete", _
+                    _AccessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.INFORMATION, "RestoreOrDelete", _
                         System.Reflection.MethodBase.GetCurrentMethod().Name, 3, 0, 0, FolderBackupTo, "リストアキャンセル", EditSuccessString(cntOkF, cntNgF, cntOkD, cntNgD), strReadResult(0))
-                    _AccessLog.WriteLog(enmLogKind.LogOnly, Now, enmMessageLevel.Info, "RestoreOrDelete", _
+                    _AccessLog.WriteLog(enmLogKind.RESTORE, Now, enmMessageLevel.INFORMATION, "RestoreOrDelete", _
                         System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, FolderBackupTo, EditSuccessString(cntOkF, cntNgF, cntOkD, cntNgD), " ", PreviousDay)
                     WriteStatusFile(tRestoreCount, FolderBackupTo)
                     Return True
@@ -403,17 +403,17 @@ Public Class RestoreOrDelete
                     ' the same as one created here.
                     Case enmRestoreType.Folder
                         If Directory.Exists(AddFolderSlash(strReadResult(3))) Then        '---------リストア先にフォルダが存在したらカウントアップ
-                            _AccessLog.WriteLog(enmLogKind.LogOnly, Now, enmMessageLevel.Info, "RestoreOrDelete", _
+                            _AccessLog.WriteLog(enmLogKind.RESTORE, Now, enmMessageLevel.INFORMATION, "RestoreOrDelete", _
                                 System.Reflection.MethodBase.GetCurrentMethod().Name, 1, 0, 0, FolderBackupTo, strReadResult(2), strReadResult(3), strReadResult(0))
                             cntOkD += 1
                         Else
                             Try                                         'リストア先にフォルダが存在しないので作成しカウントアップ
                                 Directory.CreateDirectory(AddFolderSlash(strReadResult(3)))
-                                _AccessLog.WriteLog(enmLogKind.LogOnly, Now, enmMessageLevel.Info, "RestoreOrDelete", _
+                                _AccessLog.WriteLog(enmLogKind.RESTORE, Now, enmMessageLevel.INFORMATION, "RestoreOrDelete", _
                                     System.Reflection.MethodBase.GetCurrentMethod().Name, 1, 0, 0, FolderBackupTo, strReadResult(2), strReadResult(3), strReadResult(0))
                                 cntOkD += 1
                             Catch ex As Exception
-                                _AccessLog.WriteLog(enmLogKind.LogOnly, Now, enmMessageLevel.Error, "RestoreOrDelete", _
+                                _AccessLog.WriteLog(enmLogKind.RESTORE, Now, enmMessageLevel.ERR, "RestoreOrDelete", _
                                     System.Reflection.MethodBase.GetCurrentMethod().Name, 1, 0, 0, FolderBackupTo, strReadResult(2), strReadResult(3), strReadResult(0))                                'フォルダの新規作成に失敗
                                 cntNgD += 1
                             End Try
@@ -423,7 +423,7 @@ Public Class RestoreOrDelete
                         ' characters counts as a failed file without trying the copy.
                         If strReadResult(3).Length > 260 Then                                                                        '-----------パスが長すぎる
                             IsSuccess = False
-                            _AccessLog.WriteLog(enmLogKind.LogOnly, Now, enmMessageLevel.Error, "RestoreOrDelete", _
+                            _AccessLog.WriteLog(enmLogKind.RESTORE, Now, enmMessageLevel.ERR, "RestoreOrDelete", _
                                 System.Reflection.MethodBase.GetCurrentMethod().Name, 2, 0, 0, FolderBackupTo, "リストア先パス名の長さが長すぎるためにリストアできません。", strReadResult(3), strReadResult(0))
                             cntNgF += 1
                         Else
@@ -467,11 +467,11 @@ Public Class RestoreOrDelete
                                         Exit Select
                                     End If
                                     If IsSuccess Then
-                                        _AccessLog.WriteLog(enmLogKind.LogOnly, Now, enmMessageLevel.Info, "RestoreOrDelete", _
+                                        _AccessLog.WriteLog(enmLogKind.RESTORE, Now, enmMessageLevel.INFORMATION, "RestoreOrDelete", _
                                             System.Reflection.MethodBase.GetCurrentMethod().Name, 1, 0, 0, FolderBackupTo, strReadResult(2), strReadResult(3), strReadResult(0))
                                         cntOkF += 1
                                     Else
-                                        _AccessLog.WriteLog(enmLogKind.LogOnly, Now, enmMessageLevel.Error, "RestoreOrDelete", _
+                                        _AccessLog.WriteLog(enmLogKind.RESTORE, Now, enmMessageLevel.ERR, "RestoreOrDelete", _
                                             System.Reflection.MethodBase.GetCurrentMethod().Name, 1, 0, 0, FolderBackupTo, strReadResult(2), strReadResult(3), strReadResult(0))
                                         cntNgF += 1
                                     End If
@@ -507,11 +507,11 @@ Public Class RestoreOrDelete
                                         Exit Select
                                     End If
                                     If IsSuccess Then
-                                        _AccessLog.WriteLog(enmLogKind.LogOnly, Now, enmMessageLevel.Info, "RestoreOrDelete", _
+                                        _AccessLog.WriteLog(enmLogKind.RESTORE, Now, enmMessageLevel.INFORMATION, "RestoreOrDelete", _
                                             System.Reflection.MethodBase.GetCurrentMethod().Name, 1, 0, 0, FolderBackupTo, strReadResult(2), strReadResult(3), strReadResult(0))
                                         cntOkF += 1
                                     Else
-                                        _AccessLog.WriteLog(enmLogKind.LogOnly, Now, enmMessageLevel.Error, "RestoreOrDelete", _
+                                        _AccessLog.WriteLog(enmLogKind.RESTORE, Now, enmMessageLevel.ERR, "RestoreOrDelete", _
                                             System.Reflection.MethodBase.GetCurrentMethod().Name, 1, 0, 0, FolderBackupTo, strReadResult(2), strReadResult(3), strReadResult(0))
                                         cntNgF += 1
                                     End If
@@ -545,11 +545,11 @@ Public Class RestoreOrDelete
                             ' listed there it is still -1.
                             lnSuccess = RX77mailerRestore(RX77SourceType, strReadResult(2), lpFlags, Key, lpCA, 0, True, option1, tmpFileMailer)
                             If lnSuccess = 0 Then
-                                _AccessLog.WriteLog(enmLogKind.LogOnly, Now, enmMessageLevel.Info, "RestoreOrDelete", _
+                                _AccessLog.WriteLog(enmLogKind.RESTORE, Now, enmMessageLevel.INFORMATION, "RestoreOrDelete", _
                                             System.Reflection.MethodBase.GetCurrentMethod().Name, 1, 0, 0, FolderBackupTo, strReadResult(2), strReadResult(3), strReadResult(0))
                                 cntOkD += 1
                             Else
-                                _AccessLog.WriteLog(enmLogKind.LogOnly, Now, enmMessageLevel.Error, "RestoreOrDelete", _
+                                _AccessLog.WriteLog(enmLogKind.RESTORE, Now, enmMessageLevel.ERR, "RestoreOrDelete", _
                                             System.Reflection.MethodBase.GetCurrentMethod().Name, 1, 0, 0, FolderBackupTo, strReadResult(2), strReadResult(3), strReadResult(0))
                                 cntNgD += 1
                             End If
@@ -615,7 +615,7 @@ Public Class RestoreOrDelete
                 resultFile = sr.ReadLine()
                 If resultFile <> "" Then
                     Dim strLines As String() = resultFile.Split(vbTab.ToCharArray)
-                    AccessLog.WriteLog(enmLogKind.LogOnly, Now, enmMessageLevel.Info, "RestoreOrDelete", _
+                    AccessLog.WriteLog(enmLogKind.RESTORE, Now, enmMessageLevel.INFORMATION, "RestoreOrDelete", _
                                             System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, CInt(strLines(4)), FolderBackupTo, strLines(1), strLines(2), kindMailer)
                 End If
             End While
@@ -924,7 +924,7 @@ Public Class RestoreOrDelete
                                             End If
                                         Catch ex As Exception
                                             If i2 >= 10 Then
-                                                _AccessLog.WriteLog(enmLogKind.LogAndMessage, Now, enmMessageLevel.Warning, "RestoreOrDelete", _
+                                                _AccessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.WARNNING, "RestoreOrDelete", _
                                                                             System.Reflection.MethodBase.GetCurrentMethod().Name & "(file)", 0, 0, GetLastError, strDelete(2), "", " ", "")
                                             Else
                                                 Thread.Sleep(100)
@@ -949,7 +949,7 @@ Public Class RestoreOrDelete
                                     End If
                                 Catch ex As Exception
                                     If i3 >= 10 Then
-                                        _AccessLog.WriteLog(enmLogKind.LogAndMessage, Now, enmMessageLevel.Warning, "RestoreOrDelete", _
+                                        _AccessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.WARNNING, "RestoreOrDelete", _
                                             System.Reflection.MethodBase.GetCurrentMethod().Name & "(file)", 0, 0, GetLastError, strDelete(2), "", " ", "")
                                     Else
                                         Thread.Sleep(100)
@@ -963,7 +963,7 @@ Public Class RestoreOrDelete
                                 Continue For
                             End If
                         Catch ex As Exception
-                            _AccessLog.WriteLog(enmLogKind.LogAndMessage, Now, enmMessageLevel.Warning, "RestoreOrDelete", _
+                            _AccessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.WARNNING, "RestoreOrDelete", _
                                     System.Reflection.MethodBase.GetCurrentMethod().Name & "(File)", 0, 0, GetLastError, strDelete(2), "", " ", "")
                             cntNgF += 1
                         End Try
@@ -989,7 +989,7 @@ Public Class RestoreOrDelete
                                             End If
                                         Catch ex As Exception
                                             If i2 >= 10 Then
-                                                _AccessLog.WriteLog(enmLogKind.LogAndMessage, Now, enmMessageLevel.Warning, "RestoreOrDelete", _
+                                                _AccessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.WARNNING, "RestoreOrDelete", _
                                                                             System.Reflection.MethodBase.GetCurrentMethod().Name & "(folder)", 0, 0, GetLastError, strDelete(2), "", " ", "")
                                             Else
                                                 Thread.Sleep(100)
@@ -1024,7 +1024,7 @@ Public Class RestoreOrDelete
                                     End If
                                 Catch ex As Exception
                                     If i3 >= 10 Then
-                                        _AccessLog.WriteLog(enmLogKind.LogAndMessage, Now, enmMessageLevel.Warning, "RestoreOrDelete", _
+                                        _AccessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.WARNNING, "RestoreOrDelete", _
                                             System.Reflection.MethodBase.GetCurrentMethod().Name & "(folder)", 0, 0, GetLastError, strDelete(2), "", " ", "")
                                     Else
                                         Thread.Sleep(100)
@@ -1036,7 +1036,7 @@ Public Class RestoreOrDelete
                                 Continue For
                             End If
                         Catch ex As Exception
-                            _AccessLog.WriteLog(enmLogKind.LogAndMessage, Now, enmMessageLevel.Warning, "RestoreOrDelete", _
+                            _AccessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.WARNNING, "RestoreOrDelete", _
                                     System.Reflection.MethodBase.GetCurrentMethod().Name & "(Folder)", 0, 0, GetLastError, strDelete(2), "", " ", "")
                             cntNgD += 1
                         End Try

@@ -58,17 +58,17 @@ Public Class UserStatusMonitor
                 Exit Sub
             End If
 
-            Dim eLogKind As AccessLog.AccessLog.enmLogKind = AccessLog.AccessLog.enmLogKind.RUNLOG
+            Dim eLogKind As AccessLog.AccessLog.enmLogKind = AccessLog.AccessLog.enmLogKind.BACKUP
             Dim LogName As String = ""
 
             ' The mode names cross over: OPERATELOG opens the bk_ log and RUNLOG opens the rt_
             ' log. The date comes from _dtDisp, which only SetData sets.
             Select Case _eLogMode
                 Case CommonFunc.enmLogMode.OPERATELOG
-                    eLogKind = AccessLog.AccessLog.enmLogKind.RUNLOG
+                    eLogKind = AccessLog.AccessLog.enmLogKind.BACKUP
                     LogName = MakeFileName(eLogKind, Format(_dtDisp, "yyyyMMdd"), strTitle)
                 Case CommonFunc.enmLogMode.RUNLOG
-                    eLogKind = AccessLog.AccessLog.enmLogKind.RESULT
+                    eLogKind = AccessLog.AccessLog.enmLogKind.RESTORE
                     LogName = MakeFileName(eLogKind, Format(_dtDisp, "yyyyMMdd"), CommonFunc._Backup(CInt(strTitle)))
             End Select
             If File.Exists(LogName) = False Then
@@ -119,12 +119,12 @@ Public Class UserStatusMonitor
 
         Try
             Select Case LogKind
-                Case AccessLog.AccessLog.enmLogKind.RUNLOG
+                Case AccessLog.AccessLog.enmLogKind.BACKUP
                     ' Example: StrExtract "LDdocs" gives bk_LDdocs_<yyyyMMdd>.log under _LogPath.
                     FileName = Path.Combine(_LogPath, "bk_" & StrExtract & "_" & ReadDate & ".log")
                 Case AccessLog.AccessLog.enmLogKind.OPERATION
                     FileName = Path.Combine(_LogPath, "op_" & ReadDate & ".log")
-                Case AccessLog.AccessLog.enmLogKind.RESULT
+                Case AccessLog.AccessLog.enmLogKind.RESTORE
                     FileName = Path.Combine(_LogPath, "rt_" & StrExtract & "_" & ReadDate & ".log")
                 Case Else
                     FileName = ""
@@ -344,7 +344,7 @@ Public Class UserStatusMonitor
     Private Function GetLogKey(ByVal tSet As ReadWriteXML.ReadWriteConfigXML.clsSetting) As String
 
         Select Case tSet.BackupKind
-            Case CommonFunc.enmBackupKind.SELECTFOLDER
+            Case CommonFunc.enmBackupKind.LD
                 ' A UNC path or a network-drive setting gives "NP", anything else gives "LD".
                 If tSet.BackupObject.StartsWith("\\") Then
                     Return "NP" & tSet.logPrefix

@@ -151,39 +151,39 @@ Public Class dlgCheckList
                                              Optional value As String = "") As String
 
         Select Case eBackupKind
-            Case CommonVB.CommonFunc.enmBackupKind.Desktop
+            Case CommonVB.CommonFunc.enmBackupKind.DT
                 Return "デスクトップ"
-            Case CommonVB.CommonFunc.enmBackupKind.Document
+            Case CommonVB.CommonFunc.enmBackupKind.MD
                 Return "ドキュメント"
-            Case CommonVB.CommonFunc.enmBackupKind.Music
+            Case CommonVB.CommonFunc.enmBackupKind.MM
                 Return "ミュージック"
-            Case CommonVB.CommonFunc.enmBackupKind.Pictures
+            Case CommonVB.CommonFunc.enmBackupKind.MP
                 Return "ピクチャ"
-            Case CommonVB.CommonFunc.enmBackupKind.Video
+            Case CommonVB.CommonFunc.enmBackupKind.MV
                 Return "ビデオ"
-            Case CommonVB.CommonFunc.enmBackupKind.OutlookExpress
+            Case CommonVB.CommonFunc.enmBackupKind.OE
                 Return "Outlook Express"
-            Case CommonVB.CommonFunc.enmBackupKind.Outlook
+            Case CommonVB.CommonFunc.enmBackupKind.OL
                 Return "Outlook"
-            Case CommonVB.CommonFunc.enmBackupKind.Thunderbird
+            Case CommonVB.CommonFunc.enmBackupKind.TB
                 Return "Thunderbird"
-            Case CommonVB.CommonFunc.enmBackupKind.WindowsMail
+            Case CommonVB.CommonFunc.enmBackupKind.WM
                 Return "Windows Mail"
-            Case CommonVB.CommonFunc.enmBackupKind.WindowsLiveMail
+            Case CommonVB.CommonFunc.enmBackupKind.WL
                 Return "Windows Live Mail"
-            Case CommonVB.CommonFunc.enmBackupKind.Becky
+            Case CommonVB.CommonFunc.enmBackupKind.BK
                 Return "Becky!"
-            Case CommonVB.CommonFunc.enmBackupKind.InternetExplore
+            Case CommonVB.CommonFunc.enmBackupKind.IE
                 Return "Internet Explorer"
-            Case CommonVB.CommonFunc.enmBackupKind.Firefox
+            Case CommonVB.CommonFunc.enmBackupKind.FF
                 Return "Firefox"
-            Case CommonVB.CommonFunc.enmBackupKind.Chrome
+            Case CommonVB.CommonFunc.enmBackupKind.GC
                 Return "Chrome"
-            Case CommonVB.CommonFunc.enmBackupKind.MSEdge
+            Case CommonVB.CommonFunc.enmBackupKind.EG
                 Return "Microsoft Edge"
-            Case CommonVB.CommonFunc.enmBackupKind.Secret
+            Case CommonVB.CommonFunc.enmBackupKind.SF
                 Return "シークレットフォルダー"
-            Case CommonVB.CommonFunc.enmBackupKind.Folder
+            Case CommonVB.CommonFunc.enmBackupKind.LD
                 ' Only folder items show their path, in brackets.
                 Return "任意のフォルダ" & "[" & value & "]"
             ' Unknown kinds show an empty cell.

@@ -268,7 +268,7 @@ Public Class dlgCheckReadWrite
                 For j = 0 To _SettingsSeparate(i).tSetting.Count - 1
 
                     ' Only active entries of the folder kind are checked as sources.
-                    If _SettingsSeparate(i).tSetting(j).BackupKind = enmBackupKind.Folder And _SettingsSeparate(i).tSetting(j).IsDoAct Then
+                    If _SettingsSeparate(i).tSetting(j).BackupKind = enmBackupKind.LD And _SettingsSeparate(i).tSetting(j).IsDoAct Then
 
                         ReDim Preserve _tRX77PermissionFrom(cnt)
 

@@ -50,10 +50,10 @@ Public Class dlgResult
         Select Case _eActMode
             ' The suffix is appended to the designer title, giving "Air Back Restore リストア処理結果";
             ' any other mode keeps the bare title.
-            Case RestoreOrDelete.enmActModeUI.eRestore
+            Case RestoreOrDelete.enmActModeUI.Restore
                 Me.Text = Me.Text & " リストア処理結果"         ' ダイアログタイトル
 
-            Case RestoreOrDelete.enmActModeUI.eDeleteFile
+            Case RestoreOrDelete.enmActModeUI.Delete
                 Me.Text = Me.Text & " 削除処理結果"             ' ダイアログタイトル
 
         End Select

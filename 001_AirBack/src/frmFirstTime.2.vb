@@ -6,7 +6,7 @@ Partial Public Class frmFirstTime
 
     Private Sub frmFirstTime_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OtherLog, DateAndTime.Now, AccessLog.AccessLog.enmMessageLevel.Info, _
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, DateAndTime.Now, AccessLog.AccessLog.enmMessageLevel.INFORMATION, _
              System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, _
              System.Reflection.MethodBase.GetCurrentMethod().Name, _
              0, 0, 0, "", "初回設定ウィザード開始", "", "")
@@ -45,20 +45,20 @@ Partial Public Class frmFirstTime
             ' source control's Act and the header image as set in the designer.
             Select Case _enmProVersion
                 Case CommonVB.CommonFunc.enmProVersion.StandardVersion
-                    SetBackupFromEasy.Act = SetBackupFrom2.SetBackupFrom2.enmActMode.Backup
+                    SetBackupFromEasy.Act = SetBackupFrom2.SetBackupFrom2.enmActMode.PC
                     PnlHead.BackgroundImage = My.Resources.RI_airback2_hachimaki_Std
                 Case CommonVB.CommonFunc.enmProVersion.ProVersion
-                    SetBackupFromEasy.Act = SetBackupFrom2.SetBackupFrom2.enmActMode.DRBackup
+                    SetBackupFromEasy.Act = SetBackupFrom2.SetBackupFrom2.enmActMode.PCPro
                     PnlHead.BackgroundImage = My.Resources.RI_airback2_hachimaki_Pro
             End Select
-            SetBackupFromEasy.Mode = SetBackupFrom2.SetBackupFrom2.enmScrMode.First
+            SetBackupFromEasy.Mode = SetBackupFrom2.SetBackupFrom2.enmScrMode.Easy
             SetBackupFromEasy.Dock = DockStyle.Fill
 
             'XMLファイル初期化
             _SettingMain.Initialize()
             _SeparateFile.Initialize()
             _SettingsSeparate(0) = New ReadWriteXML.ReadWriteConfigXML.clsSeparateSettings
-            _SettingsSeparate(0).Initialize(ReadWriteXML.ReadWriteConfigXML.enmMode.AllSeparate)
+            _SettingsSeparate(0).Initialize(ReadWriteXML.ReadWriteConfigXML.enmMode.ForPC)
 
             ' The shared drive list instance is handed to the drive panel rather than creating a
             ' new one.
@@ -81,7 +81,7 @@ Partial Public Class frmFirstTime
         Catch ex As Exception
             ' The error is logged and shown, but the form still opens with whatever was set before
             ' the failure.
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OtherLog, DateAndTime.Now, AccessLog.AccessLog.enmMessageLevel.Err, _
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, DateAndTime.Now, AccessLog.AccessLog.enmMessageLevel.ERR, _
                           System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, _
                           System.Reflection.MethodBase.GetCurrentMethod().Name, _
                           0, 0, 0, "", ex.Message, "", "")
@@ -118,7 +118,7 @@ Partial Public Class frmFirstTime
         Catch ex As Exception
             ' Errors are only logged and shown; the close is not cancelled, so the form still
             ' closes and End may not have run.
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OtherLog, DateAndTime.Now, AccessLog.AccessLog.enmMessageLevel.Err, _
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, DateAndTime.Now, AccessLog.AccessLog.enmMessageLevel.ERR, _
                           System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, _
                           System.Reflection.MethodBase.GetCurrentMethod().Name, _
                           0, 0, 0, "", ex.Message, "", "")

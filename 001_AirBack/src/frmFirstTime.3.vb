@@ -109,7 +109,7 @@ Partial Public Class frmFirstTime
 
             Catch ex As Exception
                 ' The error is logged and shown, and the timer resumes after the box is closed.
-                _AccessLog.WriteLog(enmLogKind.Normal, DateAndTime.Now, enmMessageLevel.enmErr, Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
+                _AccessLog.WriteLog(enmLogKind.OPERATION, DateAndTime.Now, enmMessageLevel.ERR, Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
                 MessageBox.Show(Me, Reflection.MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & Reflection.MethodBase.GetCurrentMethod().Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         Finally
@@ -118,7 +118,7 @@ Partial Public Class frmFirstTime
     End Sub
 
     Private Sub btnEnd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnEnd.Click
-        _AccessLog.WriteLog(enmLogKind.Normal, DateAndTime.Now, enmMessageLevel.enmStart, Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", "初回設定ウィザード中断", "", "")
+        _AccessLog.WriteLog(enmLogKind.OPERATION, DateAndTime.Now, enmMessageLevel.INFORMATION, Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", "初回設定ウィザード中断", "", "")
 
         ' Settings are saved even when the wizard is abandoned.
         My.Settings.Save()
@@ -225,7 +225,7 @@ Partial Public Class frmFirstTime
                 Me.ChangePanel(_ePage)
 
             Catch ex As Exception
-                _AccessLog.WriteLog(enmLogKind.Normal, DateAndTime.Now, enmMessageLevel.enmErr, Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
+                _AccessLog.WriteLog(enmLogKind.OPERATION, DateAndTime.Now, enmMessageLevel.ERR, Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
                 MessageBox.Show(Me, Reflection.MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & Reflection.MethodBase.GetCurrentMethod().Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
             End Try
@@ -361,21 +361,21 @@ Partial Public Class frmFirstTime
                     ' An INI failure is only logged. The user sees no message and the XML is not
                     ' written.
                     If Not (Me.UpdateIniFile) Then
-                        _AccessLog.WriteLog(enmLogKind.Normal, DateAndTime.Now, enmMessageLevel.enmErr, Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", "初回ウィザードINIファイル更新失敗", "", "")
+                        _AccessLog.WriteLog(enmLogKind.OPERATION, DateAndTime.Now, enmMessageLevel.ERR, Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", "初回ウィザードINIファイル更新失敗", "", "")
                         Exit Sub
                     End If
 
                     Dim Erro As String = ""
-                    Dim objConfig As New ReadWriteXML.ReadWriteConfigXML(_SetPath, _LogPath, ReadWriteXML.ReadWriteConfigXML.enmMode.NoEvent, _AccessLog)
+                    Dim objConfig As New ReadWriteXML.ReadWriteConfigXML(_SetPath, _LogPath, ReadWriteXML.ReadWriteConfigXML.enmMode.ForPC, _AccessLog)
                     ' Both writes must succeed. If the second fails, the first has already been
                     ' written and nothing is rolled back.
                     If Not objConfig.Write(_SetPath, _SettingMain, _SettingsSeparate, Erro, True, 0) Then
-                        _AccessLog.WriteLog(enmLogKind.Normal, DateAndTime.Now, enmMessageLevel.enmErr, Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", Erro, "", "")
+                        _AccessLog.WriteLog(enmLogKind.OPERATION, DateAndTime.Now, enmMessageLevel.ERR, Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", Erro, "", "")
                         MessageBox.Show(Me, Erro, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Exit Sub
                     End If
                     If Not objConfig.Write(_SetPath, _SettingMain, _SettingsSeparate, Erro, False, -1) Then
-                        _AccessLog.WriteLog(enmLogKind.Normal, DateAndTime.Now, enmMessageLevel.enmErr, Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", Erro, "", "")
+                        _AccessLog.WriteLog(enmLogKind.OPERATION, DateAndTime.Now, enmMessageLevel.ERR, Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", Erro, "", "")
                         MessageBox.Show(Me, Erro, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Exit Sub
                     End If
@@ -383,7 +383,7 @@ Partial Public Class frmFirstTime
                     'リストア用ツールコピー
                     CopyAirBackRestore(Path.Combine(_SettingMain.tSeparateFile(0).BackupToFolder, "RI"))
 
-                    _AccessLog.WriteLog(enmLogKind.Normal, DateAndTime.Now, enmMessageLevel.enmStart, Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", "初回設定ウィザード完了", "", "")
+                    _AccessLog.WriteLog(enmLogKind.OPERATION, DateAndTime.Now, enmMessageLevel.INFORMATION, Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", "初回設定ウィザード完了", "", "")
                     Me._IsFinalSetted = True
 
                     'フィンガープリント作成
@@ -411,7 +411,7 @@ Partial Public Class frmFirstTime
 
             End Select
         Catch ex As Exception
-            _AccessLog.WriteLog(enmLogKind.Normal, DateAndTime.Now, enmMessageLevel.enmErr, Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
+            _AccessLog.WriteLog(enmLogKind.OPERATION, DateAndTime.Now, enmMessageLevel.ERR, Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
             MessageBox.Show(Me, Reflection.MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & Reflection.MethodBase.GetCurrentMethod().Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             ' The cursor is reset on every exit, including the wait cursor set before saving.
@@ -438,7 +438,7 @@ Partial Public Class frmFirstTime
             sBackupPath = Path.Combine(Path.Combine(tGetData.BackupToFolder, "RI"), Environment.UserName)
             If Not Directory.Exists(sBackupPath) Then Return True
 
-            Dim objConfig As New ReadWriteXML.ReadWriteConfigXML(sBackupPath, _LogPath, ReadWriteXML.ReadWriteConfigXML.enmMode.NoEvent, _AccessLog)
+            Dim objConfig As New ReadWriteXML.ReadWriteConfigXML(sBackupPath, _LogPath, ReadWriteXML.ReadWriteConfigXML.enmMode.ForPC, _AccessLog)
             tSettingMain = Nothing
             tSeparateSetting = Nothing
             Erro = ""
@@ -467,7 +467,7 @@ Partial Public Class frmFirstTime
 
             Return True
         Catch ex As Exception
-            _AccessLog.WriteLog(enmLogKind.Normal, DateAndTime.Now, enmMessageLevel.enmErr, Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
+            _AccessLog.WriteLog(enmLogKind.OPERATION, DateAndTime.Now, enmMessageLevel.ERR, Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
             MessageBox.Show(Me, Reflection.MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & Reflection.MethodBase.GetCurrentMethod().Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return True
         End Try

@@ -140,9 +140,9 @@ Partial Public Class frmFirstTime
             End Select
 
 
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Debug _
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION _
                                           , DateTime.Now _
-                                          , AccessLog.AccessLog.enmMessageLevel.Message _
+                                          , AccessLog.AccessLog.enmMessageLevel.INFORMATION _
                                           , System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name _
                                           , System.Reflection.MethodBase.GetCurrentMethod().Name _
                                           , 0 _
@@ -157,9 +157,9 @@ Partial Public Class frmFirstTime
 
         Catch ex As Exception
             Call _AccessLog.WriteLog( _
-                    AccessLog.AccessLog.enmLogKind.Debug _
+                    AccessLog.AccessLog.enmLogKind.OPERATION _
                     , DateTime.Now _
-                    , AccessLog.AccessLog.enmMessageLevel.ErrorLevel _
+                    , AccessLog.AccessLog.enmMessageLevel.ERR _
                     , System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name _
                     , System.Reflection.MethodBase.GetCurrentMethod().Name _
                     , 0 _
@@ -260,9 +260,9 @@ Partial Public Class frmFirstTime
 
         Catch ex As Exception
             Call _AccessLog.WriteLog( _
-                        AccessLog.AccessLog.enmLogKind.Debug _
+                        AccessLog.AccessLog.enmLogKind.OPERATION _
                         , DateTime.Now _
-                        , AccessLog.AccessLog.enmMessageLevel.ErrorLevel _
+                        , AccessLog.AccessLog.enmMessageLevel.ERR _
                         , System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name _
                         , System.Reflection.MethodBase.GetCurrentMethod().Name _
                         , 0 _
@@ -309,9 +309,9 @@ Partial Public Class frmFirstTime
 
         Catch ex As Exception
             Call _AccessLog.WriteLog( _
-                        AccessLog.AccessLog.enmLogKind.Debug _
+                        AccessLog.AccessLog.enmLogKind.OPERATION _
                         , DateTime.Now _
-                        , AccessLog.AccessLog.enmMessageLevel.ErrorLevel _
+                        , AccessLog.AccessLog.enmMessageLevel.ERR _
                         , System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name _
                         , System.Reflection.MethodBase.GetCurrentMethod().Name _
                         , 0 _
@@ -345,9 +345,9 @@ Partial Public Class frmFirstTime
 
         Catch ex As Exception
             Call _AccessLog.WriteLog( _
-                        AccessLog.AccessLog.enmLogKind.Debug _
+                        AccessLog.AccessLog.enmLogKind.OPERATION _
                         , DateTime.Now _
-                        , AccessLog.AccessLog.enmMessageLevel.ErrorLevel _
+                        , AccessLog.AccessLog.enmMessageLevel.ERR _
                         , System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name _
                         , System.Reflection.MethodBase.GetCurrentMethod().Name _
                         , 0 _
@@ -373,7 +373,7 @@ Partial Public Class frmFirstTime
 
             ' The node is found by its display text. The same image index is set after both
             ' collapse and expand, so this node shows image 8 in both states.
-            If e.Node.Text = BackupKind(DumpBackupKind(enmBackupKind.FullBackup)) Then
+            If e.Node.Text = BackupKind(DumpBackupKind(enmBackupKind.LD)) Then
 
                 e.Node.ImageIndex = 8
                 e.Node.SelectedImageIndex = 8
@@ -382,9 +382,9 @@ Partial Public Class frmFirstTime
 
         Catch ex As Exception
             Call _AccessLog.WriteLog( _
-                        AccessLog.AccessLog.enmLogKind.Debug _
+                        AccessLog.AccessLog.enmLogKind.OPERATION _
                         , DateTime.Now _
-                        , AccessLog.AccessLog.enmMessageLevel.ErrorLevel _
+                        , AccessLog.AccessLog.enmMessageLevel.ERR _
                         , System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name _
                         , System.Reflection.MethodBase.GetCurrentMethod().Name _
                         , 0 _
@@ -408,7 +408,7 @@ Partial Public Class frmFirstTime
 
         Try
 
-            If e.Node.Text = BackupKind(DumpBackupKind(enmBackupKind.FullBackup)) Then
+            If e.Node.Text = BackupKind(DumpBackupKind(enmBackupKind.LD)) Then
 
                 e.Node.ImageIndex = 8
                 e.Node.SelectedImageIndex = 8
@@ -417,9 +417,9 @@ Partial Public Class frmFirstTime
 
         Catch ex As Exception
             Call _AccessLog.WriteLog( _
-                        AccessLog.AccessLog.enmLogKind.Debug _
+                        AccessLog.AccessLog.enmLogKind.OPERATION _
                         , DateTime.Now _
-                        , AccessLog.AccessLog.enmMessageLevel.ErrorLevel _
+                        , AccessLog.AccessLog.enmMessageLevel.ERR _
                         , System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name _
                         , System.Reflection.MethodBase.GetCurrentMethod().Name _
                         , 0 _
@@ -646,9 +646,9 @@ Partial Public Class frmFirstTime
 
         Catch ex As Exception
             Call _AccessLog.WriteLog( _
-                        AccessLog.AccessLog.enmLogKind.Debug _
+                        AccessLog.AccessLog.enmLogKind.OPERATION _
                         , DateTime.Now _
-                        , AccessLog.AccessLog.enmMessageLevel.ErrorLevel _
+                        , AccessLog.AccessLog.enmMessageLevel.ERR _
                         , System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name _
                         , System.Reflection.MethodBase.GetCurrentMethod().Name _
                         , 0 _

@@ -2,14 +2,14 @@ Partial Public Class frmFirstTime
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' This returns True when the given page may be left. pgIntro, pgWork4 and pgExit always pass.
+    ''' This returns True when the given page may be left. ManagePanel1, ManagePanel6 and ManagePanel7 always pass.
     ''' Any exception is logged and shown, and the page then counts as not valid.
     ''' </summary>
     Private Function CheckPageContent(ByVal ePage As frmFirstTime.enmPage) As Boolean
         Try
             Select Case ePage
-                Case enmPage.pgIntro
-                Case enmPage.pgWork1
+                Case enmPage.ManagePanel1
+                Case enmPage.ManagePanel3
                     'ロジックを移動するときには注意
                     '1.入力内容のチェック。入力内容に問題が無ければreturn true
                     '2.フォーカスセット先のコントロールのフォーカスセット
@@ -20,7 +20,7 @@ Partial Public Class frmFirstTime
                         MessageBox.Show(Me, "バックアップ元が選択がされていません。", "AirBack 注意", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         Return False
                     End If
-                Case enmPage.pgWork2
+                Case enmPage.ManagePanel4
                     'バックアップ先の存在チェック
                     If Me.txtFolder.Text.Trim = "" Then
                         Me.btnRefer.Focus()
@@ -61,7 +61,7 @@ Partial Public Class frmFirstTime
                             Return True
                         End If
                     End If
-                Case enmPage.pgWork3
+                Case enmPage.ManagePanel5
                     If Me.chbEncryption.Checked = True Then
                         If Me.txtPassphrase.Text = "" Then
                             'パスワード入力がない
@@ -83,13 +83,13 @@ Partial Public Class frmFirstTime
                             Return False
                         End If
                     End If
-                Case enmPage.pgWork4
-                Case enmPage.pgExit
+                Case enmPage.ManagePanel6
+                Case enmPage.ManagePanel7
             End Select
 
             Return True
         Catch ex As System.Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.プログラムログ, Now, AccessLog.AccessLog.enmMessageLevel.Err, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
             MessageBox.Show(Me, System.Reflection.MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End Try
@@ -129,7 +129,7 @@ Partial Public Class frmFirstTime
                 End If
             Next
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.プログラムログ, Now, AccessLog.AccessLog.enmMessageLevel.Err, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
             MessageBox.Show(Me, System.Reflection.MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -146,8 +146,8 @@ Partial Public Class frmFirstTime
             SettingMain.Initialize()
             With SettingMain
                 .IsUpdateProg = True
-                .Edition = enmEdition.Premium
-                .LogLevel = CommonVB.AccessLog.enmMessageLevel.Info
+                .Edition = ReadWriteXML.ReadWriteConfigXML.enmMode.ForPC
+                .LogLevel = AccessLog.AccessLog.enmMessageLevel.INFORMATION
                 .SaveLogInterval = 30
                 .CompareOption = CommonVB.CommonFunc.enmCompareOption.ModifidDate
                 ' IsOneGeneration is the inverse of the "leave generations" checkbox.
@@ -193,11 +193,11 @@ Partial Public Class frmFirstTime
                 SettingsSeparate(0).MediaType = CommonVB.CommonFunc.enmMediaType.NetworkDrive
             Else
                 Dim Drv As New System.IO.DriveInfo(System.IO.Path.GetPathRoot(Me.txtFolder.Text))
-                ' Removable drives map to CdRm. DriveType.CDRom, Ram, NoRootDirectory and Unknown
+                ' Removable drives map to Removable. DriveType.CDRom, Ram, NoRootDirectory and Unknown
                 ' all fall to NotSet.
                 Select Case Drv.DriveType
                     Case System.IO.DriveType.Removable
-                        SettingsSeparate(0).MediaType = CommonVB.CommonFunc.enmMediaType.CdRm
+                        SettingsSeparate(0).MediaType = CommonVB.CommonFunc.enmMediaType.Removable
                     Case System.IO.DriveType.Fixed
                         SettingsSeparate(0).MediaType = CommonVB.CommonFunc.enmMediaType.Fixed
                     Case System.IO.DriveType.Network
@@ -247,7 +247,7 @@ Partial Public Class frmFirstTime
 
             Return True
         Catch ex As System.Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.プログラムログ, Now, AccessLog.AccessLog.enmMessageLevel.Err, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
             MessageBox.Show(Me, System.Reflection.MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End Try
@@ -269,7 +269,7 @@ Partial Public Class frmFirstTime
             Next
             _DispDriveInfo.Clear()
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.プログラムログ, Now, AccessLog.AccessLog.enmMessageLevel.Err, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
             MessageBox.Show(Me, System.Reflection.MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -288,10 +288,10 @@ Partial Public Class frmFirstTime
             Dim NodeWork() As TreeNode
             ' The 個別フォルダ group is keyed by its enum name and searched only among the direct
             ' children of the library root.
-            NodeWork = TreeViewTmp.Nodes(0).Nodes.Find(CommonVB.CommonFunc.enmBackupKind.個別フォルダ.ToString, False)
+            NodeWork = TreeViewTmp.Nodes(0).Nodes.Find(CommonVB.CommonFunc.enmBackupKind.LD.ToString, False)
             If NodeWork.Length = 0 Then
                 With TreeViewTmp.Nodes(0)
-                    .Nodes.Add(CommonVB.CommonFunc.enmBackupKind.個別フォルダ.ToString, CommonVB.CommonFunc.BackupKind.Item(modCommon.DumpBackupKind(CommonVB.CommonFunc.enmBackupKind.個別フォルダ)))
+                    .Nodes.Add(CommonVB.CommonFunc.enmBackupKind.LD.ToString, CommonVB.CommonFunc.BackupKind.Item(modCommon.DumpBackupKind(CommonVB.CommonFunc.enmBackupKind.LD)))
                     .Nodes(.Nodes.Count - 1).Checked = IsChecked
                     .Nodes(.Nodes.Count - 1).ImageIndex = 7
                     .Nodes(.Nodes.Count - 1).SelectedImageIndex = 7
@@ -316,7 +316,7 @@ Partial Public Class frmFirstTime
             TreeViewTmp.Nodes(0).Nodes(TreeViewTmp.Nodes(0).Nodes.Count - 1).Expand()
 
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.プログラムログ, Now, AccessLog.AccessLog.enmMessageLevel.Err, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
             MessageBox.Show(Me, System.Reflection.MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -335,29 +335,29 @@ Partial Public Class frmFirstTime
 
             'XMLのconfigListに書き込まれている配列を一行ずつTreviewに表示
             TreeViewTmp.Nodes.Add("ライブラリ", "ライブラリ")
-            TreeViewTmp.Nodes(0).Nodes.Add(CommonVB.CommonFunc.enmBackupKind.書類.ToString, CommonVB.CommonFunc.BackupKind.Item(CommonVB.CommonFunc.enmBackupKind.書類))
+            TreeViewTmp.Nodes(0).Nodes.Add(CommonVB.CommonFunc.enmBackupKind.MD.ToString, CommonVB.CommonFunc.BackupKind.Item(CommonVB.CommonFunc.enmBackupKind.MD))
             TreeViewTmp.Nodes(0).Nodes(TreeViewTmp.Nodes(0).Nodes.Count - 1).ImageIndex = 1
             TreeViewTmp.Nodes(0).Nodes(TreeViewTmp.Nodes(0).Nodes.Count - 1).SelectedImageIndex = 1
             ' When SettingS is given, tSetting indexes 0 to 4 must follow the order 書類, ピクチャ, ビデオ,
             ' ミュージック, アドレス帳. When SettingS is Nothing, no node gets a Tag.
             If Not SettingS Is Nothing Then TreeViewTmp.Nodes(0).Nodes(TreeViewTmp.Nodes(0).Nodes.Count - 1).Tag = SettingS.tSetting(0).BackupObject
 
-            TreeViewTmp.Nodes(0).Nodes.Add(CommonVB.CommonFunc.enmBackupKind.ピクチャ.ToString, CommonVB.CommonFunc.BackupKind.Item(CommonVB.CommonFunc.enmBackupKind.ピクチャ))
+            TreeViewTmp.Nodes(0).Nodes.Add(CommonVB.CommonFunc.enmBackupKind.MP.ToString, CommonVB.CommonFunc.BackupKind.Item(CommonVB.CommonFunc.enmBackupKind.MP))
             TreeViewTmp.Nodes(0).Nodes(TreeViewTmp.Nodes(0).Nodes.Count - 1).ImageIndex = 2
             TreeViewTmp.Nodes(0).Nodes(TreeViewTmp.Nodes(0).Nodes.Count - 1).SelectedImageIndex = 2
             If Not SettingS Is Nothing Then TreeViewTmp.Nodes(0).Nodes(TreeViewTmp.Nodes(0).Nodes.Count - 1).Tag = SettingS.tSetting(1).BackupObject
 
-            TreeViewTmp.Nodes(0).Nodes.Add(CommonVB.CommonFunc.enmBackupKind.ビデオ.ToString, CommonVB.CommonFunc.BackupKind.Item(CommonVB.CommonFunc.enmBackupKind.ビデオ))
+            TreeViewTmp.Nodes(0).Nodes.Add(CommonVB.CommonFunc.enmBackupKind.MV.ToString, CommonVB.CommonFunc.BackupKind.Item(CommonVB.CommonFunc.enmBackupKind.MV))
             TreeViewTmp.Nodes(0).Nodes(TreeViewTmp.Nodes(0).Nodes.Count - 1).ImageIndex = 3
             TreeViewTmp.Nodes(0).Nodes(TreeViewTmp.Nodes(0).Nodes.Count - 1).SelectedImageIndex = 3
             If Not SettingS Is Nothing Then TreeViewTmp.Nodes(0).Nodes(TreeViewTmp.Nodes(0).Nodes.Count - 1).Tag = SettingS.tSetting(2).BackupObject
 
-            TreeViewTmp.Nodes(0).Nodes.Add(CommonVB.CommonFunc.enmBackupKind.ミュージック.ToString, CommonVB.CommonFunc.BackupKind.Item(CommonVB.CommonFunc.enmBackupKind.ミュージック))
+            TreeViewTmp.Nodes(0).Nodes.Add(CommonVB.CommonFunc.enmBackupKind.MM.ToString, CommonVB.CommonFunc.BackupKind.Item(CommonVB.CommonFunc.enmBackupKind.MM))
             TreeViewTmp.Nodes(0).Nodes(TreeViewTmp.Nodes(0).Nodes.Count - 1).ImageIndex = 4
             TreeViewTmp.Nodes(0).Nodes(TreeViewTmp.Nodes(0).Nodes.Count - 1).SelectedImageIndex = 4
             If Not SettingS Is Nothing Then TreeViewTmp.Nodes(0).Nodes(TreeViewTmp.Nodes(0).Nodes.Count - 1).Tag = SettingS.tSetting(3).BackupObject
 
-            TreeViewTmp.Nodes(0).Nodes.Add(CommonVB.CommonFunc.enmBackupKind.アドレス帳.ToString, CommonVB.CommonFunc.BackupKind.Item(CommonVB.CommonFunc.enmBackupKind.アドレス帳))
+            TreeViewTmp.Nodes(0).Nodes.Add(CommonVB.CommonFunc.enmBackupKind.DT.ToString, CommonVB.CommonFunc.BackupKind.Item(CommonVB.CommonFunc.enmBackupKind.DT))
             TreeViewTmp.Nodes(0).Nodes(TreeViewTmp.Nodes(0).Nodes.Count - 1).ImageIndex = 5
             TreeViewTmp.Nodes(0).Nodes(TreeViewTmp.Nodes(0).Nodes.Count - 1).SelectedImageIndex = 5
             If Not SettingS Is Nothing Then TreeViewTmp.Nodes(0).Nodes(TreeViewTmp.Nodes(0).Nodes.Count - 1).Tag = SettingS.tSetting(4).BackupObject
@@ -404,7 +404,7 @@ Partial Public Class frmFirstTime
             Next
 
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.プログラムログ, Now, AccessLog.AccessLog.enmMessageLevel.Err, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
             MessageBox.Show(Me, System.Reflection.MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -426,7 +426,7 @@ Partial Public Class frmFirstTime
                 TreeViewTmp.Nodes(0).Nodes(TreeViewTmp.Nodes(0).Nodes.Count - 1).SelectedImageIndex = 8
             Next
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.プログラムログ, Now, AccessLog.AccessLog.enmMessageLevel.Err, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
             MessageBox.Show(Me, System.Reflection.MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub

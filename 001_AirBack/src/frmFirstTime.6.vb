@@ -126,7 +126,7 @@ Partial Public Class frmFirstTime
             End If
 
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Error_Exit, Now, AccessLog.AccessLog.enmMessageLevel.Error, Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
         End Try
     End Sub
 
@@ -269,7 +269,7 @@ Partial Public Class frmFirstTime
             Return True
 
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Error_Exit, Now, AccessLog.AccessLog.enmMessageLevel.Error, Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
             Return False
         End Try
     End Function
@@ -349,27 +349,27 @@ Partial Public Class frmFirstTime
             Dim val As String = ""
             For Each tChild As TreeNode In NodeRoot.Nodes
                 Select Case tChild.Name
-                    Case CommonFunc.enmBackupKind.Documents.ToString
-                        idx = CommonFunc.enmBackupKind.Documents
-                        tBackupKind = CommonFunc.enmBackupKind.Documents
+                    Case CommonFunc.enmBackupKind.MD.ToString
+                        idx = CommonFunc.enmBackupKind.MD
+                        tBackupKind = CommonFunc.enmBackupKind.MD
                         ' These two-letter codes become BackupObject and must stay paired with
                         ' their backup kind.
                         val = "DT"
-                    Case CommonFunc.enmBackupKind.Music.ToString
-                        idx = CommonFunc.enmBackupKind.Music
-                        tBackupKind = CommonFunc.enmBackupKind.Music
+                    Case CommonFunc.enmBackupKind.MM.ToString
+                        idx = CommonFunc.enmBackupKind.MM
+                        tBackupKind = CommonFunc.enmBackupKind.MM
                         val = "MD"
                     Case CommonFunc.enmBackupKind.Mail.ToString
                         idx = CommonFunc.enmBackupKind.Mail
                         tBackupKind = CommonFunc.enmBackupKind.Mail
                         val = "MM"
-                    Case CommonFunc.enmBackupKind.PhotoBook.ToString
-                        idx = CommonFunc.enmBackupKind.PhotoBook
-                        tBackupKind = CommonFunc.enmBackupKind.PhotoBook
+                    Case CommonFunc.enmBackupKind.MP.ToString
+                        idx = CommonFunc.enmBackupKind.MP
+                        tBackupKind = CommonFunc.enmBackupKind.MP
                         val = "MP"
-                    Case CommonFunc.enmBackupKind.Movie.ToString
-                        idx = CommonFunc.enmBackupKind.Movie
-                        tBackupKind = CommonFunc.enmBackupKind.Movie
+                    Case CommonFunc.enmBackupKind.MV.ToString
+                        idx = CommonFunc.enmBackupKind.MV
+                        tBackupKind = CommonFunc.enmBackupKind.MV
                         val = "MV"
                 End Select
                 Dim tSetting As New ReadWriteXML.ReadWriteConfigXML.clsSetting
@@ -390,7 +390,7 @@ Partial Public Class frmFirstTime
             Return cnt
 
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Error_Exit, Now, AccessLog.AccessLog.enmMessageLevel.Error, Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
             MessageBox.Show(Me, System.Reflection.MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             ' On an exception this returns 0, the same result as no checked items.
             Return 0
@@ -406,7 +406,7 @@ Partial Public Class frmFirstTime
 
             listBoxSave.Items.Clear()
 
-            Dim lstRet As List(Of String) = SetBackupFromEasy.GetBackupItemsForEasy(SetBackupFrom2.SetBackupFrom2.enmKindTreeView.Setting)
+            Dim lstRet As List(Of String) = SetBackupFromEasy.GetBackupItemsForEasy(SetBackupFrom2.SetBackupFrom2.enmKindTreeView.Both)
             For i As Integer = 0 To lstRet.Count - 1
                 listBoxSave.Items.Add(lstRet(i))
             Next
@@ -446,7 +446,7 @@ Partial Public Class frmFirstTime
             End Select
 
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Error_Exit, Now, AccessLog.AccessLog.enmMessageLevel.Error, Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
             MessageBox.Show(Me, System.Reflection.MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub

@@ -1700,13 +1700,13 @@ Partial Class frmFirstTime
         '
         'SetBackupFromEasy
         '
-        Me.SetBackupFromEasy.Act = SetBackupFrom2.SetBackupFrom2.enmActMode.modeNONE
+        Me.SetBackupFromEasy.Act = SetBackupFrom2.SetBackupFrom2.enmActMode.PC
         Me.SetBackupFromEasy.BackColor = System.Drawing.Color.FromArgb(CType(CType(237, Byte), Integer), CType(CType(242, Byte), Integer), CType(CType(245, Byte), Integer))
         Me.SetBackupFromEasy.Dock = System.Windows.Forms.DockStyle.Fill
         Me.SetBackupFromEasy.Font = New System.Drawing.Font("Meiryo UI", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.SetBackupFromEasy.Location = New System.Drawing.Point(0, 44)
         Me.SetBackupFromEasy.Margin = New System.Windows.Forms.Padding(4)
-        Me.SetBackupFromEasy.Mode = SetBackupFrom2.SetBackupFrom2.enmScrMode.modeEasy
+        Me.SetBackupFromEasy.Mode = SetBackupFrom2.SetBackupFrom2.enmScrMode.Easy
         Me.SetBackupFromEasy.Name = "SetBackupFromEasy"
         Me.SetBackupFromEasy.Size = New System.Drawing.Size(0, 0)
         Me.SetBackupFromEasy.TabIndex = 29

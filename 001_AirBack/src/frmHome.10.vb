@@ -31,6 +31,25 @@ Partial Public Class frmHome
     End Enum
 
     ''' <summary>
+    ''' 起動モード（My.Settings.ActMode）。0 は初回設定が済んでいない状態
+    ''' </summary>
+    Friend Enum enmActMode
+        'ウィザード未完了
+        FirstTime = 0
+        '通常
+        Normal = 1
+    End Enum
+
+    ''' <summary>
+    ''' _isOptionChanged の添字（共通設定／パフォーマンス／レポートメール）
+    ''' </summary>
+    Private Enum eIsOption
+        Common1 = 0
+        Common2 = 1
+        Common3 = 2
+    End Enum
+
+    ''' <summary>
     ''' Input動作設定XML
     ''' </summary>
     ''' <param name="pathSet">check 設定値格納パス</param>
@@ -245,7 +264,7 @@ Partial Public Class frmHome
         Catch ex As Exception
             ' Every failure, including delete, save and rename, ends up here. It is logged as an
             ' operation error and only False reaches the caller.
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION_LOG, Now, AccessLog.AccessLog.enmMessageLevel.LEVEL_ERROR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
             Return False
         End Try
     End Function

@@ -61,9 +61,9 @@ Partial Public Class frmHome
                 End If
             End If
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.ERR,
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION,
                                 Now,
-                                AccessLog.AccessLog.enmMessageLevel.FUNCERR,
+                                AccessLog.AccessLog.enmMessageLevel.ERR,
                                 System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name,
                                 System.Reflection.MethodBase.GetCurrentMethod().Name,
                                 ,
@@ -119,7 +119,7 @@ Partial Public Class frmHome
             Me.tmrKickOuter.Enabled = False
             Dim strErrMessage As String = ""
 
-            _RdWrSettingXML = New ReadWriteXML.ReadWriteConfigXML(_SetPath, _LogPath, ReadWriteXML.ReadWriteConfigXML.enmMode.READ, _AccessLog)
+            _RdWrSettingXML = New ReadWriteXML.ReadWriteConfigXML(_SetPath, _LogPath, ReadWriteXML.ReadWriteConfigXML.enmMode.ForPC, _AccessLog)
             ' If settings cannot be read, the method exits before layout is suspended or the
             ' refresh flag is set.
             If Not _RdWrSettingXML.Read(_SetPath, _SettingMain, _SettingsSeparate, strErrMessage, True) Then
@@ -146,7 +146,7 @@ Partial Public Class frmHome
             _isRefreshAfterDriveChanged = False
             Me.ResumeLayout()
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.ERR, Now, AccessLog.AccessLog.enmMessageLevel.FUNCERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , "", ex.Message, "", "")
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , "", ex.Message, "", "")
         End Try
     End Sub
 #End Region
@@ -172,7 +172,7 @@ Partial Public Class frmHome
 
             Dim strErrMessage As String = ""
 
-            _RdWrSettingXML = New ReadWriteXML.ReadWriteConfigXML(_SetPath, _LogPath, ReadWriteXML.ReadWriteConfigXML.enmMode.READ, _AccessLog)
+            _RdWrSettingXML = New ReadWriteXML.ReadWriteConfigXML(_SetPath, _LogPath, ReadWriteXML.ReadWriteConfigXML.enmMode.ForPC, _AccessLog)
             If Not _RdWrSettingXML.Read(_SetPath, _SettingMain, _SettingsSeparate, strErrMessage, True) Then
                 MessageBox.Show(Me, "設定ファイルの読込みに失敗しました。" & vbCrLf & strErrMessage, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
@@ -181,7 +181,7 @@ Partial Public Class frmHome
 
             My.Settings.ActMode = frmHome.enmActMode.Normal
 
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.INFO, Now, AccessLog.AccessLog.enmMessageLevel.FUNCIN, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , "", "ノーマル画面表示", "", "")
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.INFORMATION, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , "", "ノーマル画面表示", "", "")
             ' The handler is added before LocationFrmHome is assigned, so this first assignment
             ' also passes through Settings_SettingChanging.
             AddHandler My.Settings.SettingChanging, AddressOf Settings_SettingChanging
@@ -233,7 +233,7 @@ Partial Public Class frmHome
             lblInfo2.Top = PanelDrives.Top - lblInfo2.Height - 2
             Me.ResumeLayout()
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.ERR, Now, AccessLog.AccessLog.enmMessageLevel.FUNCERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , "", ex.Message, "", "")
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , "", ex.Message, "", "")
             MessageBox.Show(Me, System.Reflection.MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & ControlChars.CrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -307,7 +307,7 @@ Partial Public Class frmHome
             Next
 
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.ERR, Now, AccessLog.AccessLog.enmMessageLevel.FUNCERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , "", ex.Message, "", "")
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , "", ex.Message, "", "")
             Throw New ApplicationException(ex.Message & vbCrLf & System.Reflection.MethodBase.GetCurrentMethod().Name)
         End Try
     End Sub
@@ -410,7 +410,7 @@ Partial Public Class frmHome
             End Select
             Me.ResumeLayout()
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.ERR, Now, AccessLog.AccessLog.enmMessageLevel.FUNCERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , "", ex.Message, "", "")
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , "", ex.Message, "", "")
             MessageBox.Show(Me, System.Reflection.MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & ControlChars.CrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -449,11 +449,11 @@ Partial Public Class frmHome
             ' the elevation prompt. That case is left silent; any other start failure is logged
             ' and shown.
             If ex.NativeErrorCode <> 1223 Then
-                _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.ERR, Now, AccessLog.AccessLog.enmMessageLevel.FUNCERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , "", ex.Message, "", "")
+                _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , "", ex.Message, "", "")
                 MessageBox.Show(Me, System.Reflection.MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & ControlChars.CrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.ERR, Now, AccessLog.AccessLog.enmMessageLevel.FUNCERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , "", ex.Message, "", "")
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , "", ex.Message, "", "")
             MessageBox.Show(Me, System.Reflection.MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & ControlChars.CrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub

@@ -88,7 +88,7 @@ Partial Public Class frmHome
             End Select
         Catch ex As Exception
             ''
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.デバッグ, Now, AccessLog.AccessLog.enmMessageLevel.エラー, _
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, _
                                 MethodBase.GetCurrentMethod().DeclaringType.Name, MethodBase.GetCurrentMethod().Name, _
                                 0, 0, 0, "", ex.Message, "", "")
             MessageBox.Show(Me, MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & MethodBase.GetCurrentMethod().Name & ControlChars.CrLf & ex.Message, "AirBack エラー", _
@@ -163,7 +163,7 @@ Partial Public Class frmHome
 
         Catch ex As Exception
             ''
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.デバッグ, Now, AccessLog.AccessLog.enmMessageLevel.エラー, _
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, _
                                 MethodBase.GetCurrentMethod().DeclaringType.Name, MethodBase.GetCurrentMethod().Name, _
                                 0, 0, 0, "", ex.Message, "", "")
             MessageBox.Show(Me, MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & MethodBase.GetCurrentMethod().Name & ControlChars.CrLf & ex.Message, "AirBack エラー", _
@@ -209,7 +209,7 @@ Partial Public Class frmHome
             End Select
         Catch ex As Exception
             ''
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.デバッグ, Now, AccessLog.AccessLog.enmMessageLevel.エラー, _
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, _
                                 MethodBase.GetCurrentMethod().DeclaringType.Name, MethodBase.GetCurrentMethod().Name, _
                                 0, 0, 0, "", ex.Message, "", "")
             MessageBox.Show(Me, MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & MethodBase.GetCurrentMethod().Name & ControlChars.CrLf & ex.Message, "AirBack エラー", _
@@ -368,7 +368,7 @@ Partial Public Class frmHome
 
             If bRet = False Then
                 ''通信エラーが発生した旨の記録
-                _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.デバッグ, Now, AccessLog.AccessLog.enmMessageLevel.エラー, _
+                _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, _
                                     MethodBase.GetCurrentMethod().DeclaringType.Name, MethodBase.GetCurrentMethod().Name, _
                                     0, 0, 0, "", "Agentとの通信に失敗", "", "")
             End If
@@ -400,7 +400,7 @@ Partial Public Class frmHome
         Catch ex As Exception
             ''
             Me.Cursor = Cursors.Default
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.デバッグ, Now, AccessLog.AccessLog.enmMessageLevel.エラー, _
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, _
                                 MethodBase.GetCurrentMethod().DeclaringType.Name, MethodBase.GetCurrentMethod().Name, _
                                 0, 0, 0, "", ex.Message, "", "")
             MessageBox.Show(Me, MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & MethodBase.GetCurrentMethod().Name & ControlChars.CrLf & ex.Message, "AirBack エラー", _
@@ -441,7 +441,7 @@ Partial Public Class frmHome
                     ' (False, -1). The first failed destination write returns before the common
                     ' settings are written.
                     If _RdWrSettingXML.Write(_SetPath, SettingMainAf, SettingsSeparate, strErr, True, i) = False Then
-                        _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.デバッグ, Now, AccessLog.AccessLog.enmMessageLevel.エラー, _
+                        _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, _
                                             MethodBase.GetCurrentMethod().DeclaringType.Name, MethodBase.GetCurrentMethod().Name, _
                                             0, 0, 0, "", strErr, "", "")
                         Return False
@@ -456,13 +456,13 @@ Partial Public Class frmHome
             If _RdWrSettingXML.Write(_SetPath, SettingMainAf, SettingsSeparate, strErr, False, -1) = False Then
                 MessageBox.Show(Me, "設定ファイルの書込みに失敗しました。" & ControlChars.CrLf & strErr, "AirBack エラー", _
                                 MessageBoxButtons.OK, MessageBoxIcon.Error)
-                _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.デバッグ, Now, AccessLog.AccessLog.enmMessageLevel.エラー, _
+                _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, _
                                     MethodBase.GetCurrentMethod().DeclaringType.Name, MethodBase.GetCurrentMethod().Name, _
                                     0, 0, 0, "", strErr, "", "")
                 Return False
             End If
             ''バックアップ設定が変更されたので、ログ記録を行う
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.デバッグ, Now, AccessLog.AccessLog.enmMessageLevel.正常通知, _
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.INFORMATION, _
                                 MethodBase.GetCurrentMethod().DeclaringType.Name, MethodBase.GetCurrentMethod().Name, _
                                 0, 0, 0, "", "バックアップ設定が更新されました。", "", "")
             Return True

@@ -117,8 +117,8 @@ Partial Public Class frmHome
             End Select
 
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.eActInformation, _
-                                DateAndTime.Now, AccessLog.AccessLog.enmMessageLevel.eError, _
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, _
+                                DateAndTime.Now, AccessLog.AccessLog.enmMessageLevel.ERR, _
                                 System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, _
                                 System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
             MessageBox.Show(Me, System.Reflection.MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & vbCrLf & ex.Message, _
@@ -159,8 +159,8 @@ Partial Public Class frmHome
                     ' below, because both shift every later index.
                     Dim tDelOldData As Boolean = _SetBackupTo(_IndexTabOfBackupTo).GetDestroy
                     Dim tBackupToFolder As String = _SettingMain.tSeparateFile(_IndexTabOfBackupTo).BackupToFolder
-                    _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.eActInformation, _
-                                        DateAndTime.Now, AccessLog.AccessLog.enmMessageLevel.eInformation, _
+                    _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, _
+                                        DateAndTime.Now, AccessLog.AccessLog.enmMessageLevel.INFORMATION, _
                                         System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, _
                                         System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, _
                                         _SettingMain.tSeparateFile(_IndexTabOfBackupTo).BackupToFolder, "バックアップ先情報削除", "", "")
@@ -178,8 +178,8 @@ Partial Public Class frmHome
                         tBackupRoot = System.IO.Path.Combine(tBackupRoot, Environment.UserName)
                         If CommonVB.CommonFunc.directoryExistsWithTimeout(tBackupRoot, _TimeOut) Then
 
-                            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.eActInformation, _
-                                                DateAndTime.Now, AccessLog.AccessLog.enmMessageLevel.eInformation, _
+                            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, _
+                                                DateAndTime.Now, AccessLog.AccessLog.enmMessageLevel.INFORMATION, _
                                                 System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, _
                                                 System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", "初回ウィザード既存バックアップ削除実行", "", "")
 
@@ -259,8 +259,8 @@ Partial Public Class frmHome
 
                         MessageBox.Show(Me, "設定ファイルの書込みに失敗しました。" & vbCrLf & tErrReason, _
                                         "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                        _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.eActInformation, _
-                                           DateAndTime.Now, AccessLog.AccessLog.enmMessageLevel.eError, _
+                        _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, _
+                                           DateAndTime.Now, AccessLog.AccessLog.enmMessageLevel.ERR, _
                                            System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, _
                                            System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", tErrReason, "", "")
                         Return
@@ -395,7 +395,7 @@ Partial Public Class frmHome
                     ' length 3.
                     ReDim Preserve _SettingsSeparate(_SettingMain.tSeparateFile.Count - 1)
                     _SettingsSeparate(_SettingsSeparate.Length - 1) = New ReadWriteXML.ReadWriteConfigXML.clsSeparateSettings
-                    _SettingsSeparate(_SettingMain.tSeparateFile.Count - 1).Initialize(ReadWriteXML.ReadWriteConfigXML.enmMode.eInitial)
+                    _SettingsSeparate(_SettingMain.tSeparateFile.Count - 1).Initialize(ReadWriteXML.ReadWriteConfigXML.enmMode.ForPC)
 
                     Dim tMediaType As CommonVB.CommonFunc.enmMediaType = CommonVB.CommonFunc.enmMediaType.eOther
                     If tClsSeparate.BackupToFolder.StartsWith("\\") Then
@@ -421,8 +421,8 @@ Partial Public Class frmHome
 
                         MessageBox.Show(Me, "設定ファイルの書込みに失敗しました。" & vbCrLf & tErrReason, _
                                         "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                        _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.eActInformation, _
-                                           DateAndTime.Now, AccessLog.AccessLog.enmMessageLevel.eError, _
+                        _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, _
+                                           DateAndTime.Now, AccessLog.AccessLog.enmMessageLevel.ERR, _
                                            System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, _
                                            System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", tErrReason, "", "")
                         Return
@@ -434,8 +434,8 @@ Partial Public Class frmHome
                     _TabPageManagerTo.SelectedIndex = _TabPageManagerTo.Length - 1
 
 
-                    _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.eActInformation, _
-                                        DateAndTime.Now, AccessLog.AccessLog.enmMessageLevel.eInformation, _
+                    _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, _
+                                        DateAndTime.Now, AccessLog.AccessLog.enmMessageLevel.INFORMATION, _
                                         System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, _
                                         System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, _
                                         _SettingMain.tSeparateFile(_SetBackupTo.Count - 1).BackupToFolder, "バックアップ先情報追加", "", "")
@@ -453,8 +453,8 @@ Partial Public Class frmHome
 
 
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.eActInformation, _
-                                DateAndTime.Now, AccessLog.AccessLog.enmMessageLevel.eError, _
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, _
+                                DateAndTime.Now, AccessLog.AccessLog.enmMessageLevel.ERR, _
                                 System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, _
                                 System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
             MessageBox.Show(Me, System.Reflection.MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & vbCrLf & ex.Message, _

@@ -14,13 +14,13 @@ Partial Public Class frmHome
     Private Function CheckDeleteOldBackupFolder(ByVal tGetData As clsSeparateFile) As Boolean
         Try
             If Not directoryExistsWithTimeout(tGetData.BackupToFolder, _TimeOut) Then Return True         ' NWDisconnect時は削除しない          2.1.0.0
-            ' The old folder is BackupToFolder\Contoso\<user name>. For example, "D:\Backup"
-            ' becomes "D:\Backup\Contoso\<user>".
-            Dim pOldBackupFolder As String = System.IO.Path.Combine(System.IO.Path.Combine(tGetData.BackupToFolder, "Contoso"), Environment.UserName)
+            ' The old folder is BackupToFolder\RI\<user name>. For example, "D:\Backup"
+            ' becomes "D:\Backup\RI\<user>".
+            Dim pOldBackupFolder As String = System.IO.Path.Combine(System.IO.Path.Combine(tGetData.BackupToFolder, "RI"), Environment.UserName)
             If Not directoryExistsWithTimeout(pOldBackupFolder, _TimeOut) Then
                 Return True
             End If
-            Dim pRdWrSettingXML As New ReadWriteXML.ReadWriteConfigXML(pOldBackupFolder, _LogPath, enmMode.Normal, _AccessLog)
+            Dim pRdWrSettingXML As New ReadWriteXML.ReadWriteConfigXML(pOldBackupFolder, _LogPath, enmMode.ForPC, _AccessLog)
             Dim pSettingMain As clsSettingMain = Nothing
             Dim pSettingsSeparate As clsSeparateSettings() = Nothing
             Dim pMsg As String = ""
@@ -44,7 +44,7 @@ Partial Public Class frmHome
             End If
             Return True
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.SystemLog, Now, AccessLog.AccessLog.enmMessageLevel.ErrorLevel, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , , ex.Message)
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , , ex.Message)
             MessageBox.Show(Me, System.Reflection.MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return True
         End Try
@@ -98,7 +98,7 @@ Partial Public Class frmHome
                     End If
             End Select
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.SystemLog, Now, AccessLog.AccessLog.enmMessageLevel.ErrorLevel, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , , ex.Message)
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , , ex.Message)
             MessageBox.Show(Me, System.Reflection.MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -136,7 +136,7 @@ Partial Public Class frmHome
                 .Dispose()
             End With
         Catch ex As System.Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.SystemLog, Now, AccessLog.AccessLog.enmMessageLevel.ErrorLevel, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , , ex.Message)
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , , ex.Message)
             MessageBox.Show(Me, System.Reflection.MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)		' "AirBack エラー"
         End Try
     End Sub
@@ -195,24 +195,24 @@ Partial Public Class frmHome
                     For ix As Integer = 0 To _SettingMain.tSeparateFile.Count - 1
                         If Not _RdWrSettingXML.Write(_SetPath, _SettingMain, _SettingsSeparate, p2ndMsg, True, ix) Then
                             MessageBox.Show(Me, "設定ファイルの書込みに失敗しました[1]。" & vbCrLf & p2ndMsg, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)		' "設定ファイルの書込みに失敗しました。\nAirBack エラー
-                            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.SystemLog, Now, AccessLog.AccessLog.enmMessageLevel.ErrorLevel, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , , p2ndMsg)
+                            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , , p2ndMsg)
                             Return
                         End If
                     Next
                     If Not _RdWrSettingXML.Write(_SetPath, _SettingMain, _SettingsSeparate, p2ndMsg) Then
                         MessageBox.Show(Me, "設定ファイルの書込みに失敗しました。[2]" & vbCrLf & p2ndMsg, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)         ' "設定ファイルの書込みに失敗しました。
-                        _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.SystemLog, Now, AccessLog.AccessLog.enmMessageLevel.ErrorLevel, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , , p2ndMsg)
+                        _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , , p2ndMsg)
                         Return
                     End If
                     ' SendWRF runs only after every write has succeeded.
                     My.Forms.frmStartup.SendWRF(False)
-                    _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.SystemLog, Now, AccessLog.AccessLog.enmMessageLevel.Message, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , , "オプション(共通設定)設定")
+                    _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.INFORMATION, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , , "オプション(共通設定)設定")
                 Case sender Is btnPanel5Cancel
                     SetCommon1Data()
             End Select
             _isOptionChanged(eIsOption.Common1) = False                                   '                                        2.0.0.0
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.SystemLog, Now, AccessLog.AccessLog.enmMessageLevel.ErrorLevel, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , , ex.Message)
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , , ex.Message)
             MessageBox.Show(Me, System.Reflection.MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -280,9 +280,9 @@ Partial Public Class frmHome
                     ' The logger switches to the new folder before anything is saved, so later log
                     ' lines, including a write failure, go to the new folder.
                     _AccessLog.ChgLogPath = _LogPath
-                    ' This ini path is built under CommonApplicationData\Contoso\<exe
+                    ' This ini path is built under CommonApplicationData\RI\<exe
                     ' name>\<user>, independently of _SetPath used for the panel 5 ini write.
-                    Dim pPath As String = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\Contoso\" & System.IO.Path.GetFileNameWithoutExtension(Application.ExecutablePath) & "\" & Environment.UserName
+                    Dim pPath As String = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\RI\" & System.IO.Path.GetFileNameWithoutExtension(Application.ExecutablePath) & "\" & Environment.UserName
                     Dim pIniPath As String = System.IO.Path.Combine(pPath, System.IO.Path.GetFileNameWithoutExtension(Application.ExecutablePath) & ".ini")
                     WriteToIni(pIniPath, "Folder", "Log", _LogPath)
                     WriteToIni(pIniPath, "Logging", "Level", TrackBarLv.Value.ToString)
@@ -331,17 +331,17 @@ Partial Public Class frmHome
                     For ix As Integer = 0 To _SettingMain.tSeparateFile.Count - 1
                         If Not _RdWrSettingXML.Write(_SetPath, _SettingMain, _SettingsSeparate, pMsg, True, ix) Then
                             MessageBox.Show(Me, "設定ファイルの書込みに失敗しました。[1]" & vbCrLf & pMsg, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)		' "設定ファイルの書込みに失敗しました。\nAirBack エラー
-                            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.SystemLog, Now, AccessLog.AccessLog.enmMessageLevel.ErrorLevel, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , , pMsg)
+                            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , , pMsg)
                             Return
                         End If
                     Next
                     If Not _RdWrSettingXML.Write(_SetPath, _SettingMain, _SettingsSeparate, pMsg) Then
                         MessageBox.Show(Me, "設定ファイルの書込みに失敗しました。[2]" & vbCrLf & pMsg, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)         ' "設定ファイルの書込みに失敗しました。\nAirBack エラー
-                        _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.SystemLog, Now, AccessLog.AccessLog.enmMessageLevel.ErrorLevel, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , , pMsg)
+                        _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , , pMsg)
                         Return
                     End If
                     My.Forms.frmStartup.SendWRF(False)
-                    _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.SystemLog, Now, AccessLog.AccessLog.enmMessageLevel.Message, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , , "オプション(パフォーマンス)設定")
+                    _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.INFORMATION, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , , "オプション(パフォーマンス)設定")
                 Case sender Is btnPanel7Cancel
                     SetCommon2Data()
                 Case sender Is btnPanel8Cancel
@@ -349,7 +349,7 @@ Partial Public Class frmHome
             End Select
             _isOptionChanged(eIsOption.Common2) = False                                   '					  2.0.0.0
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.SystemLog, Now, AccessLog.AccessLog.enmMessageLevel.ErrorLevel, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , , ex.Message)
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , , ex.Message)
             MessageBox.Show(Me, System.Reflection.MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -365,7 +365,7 @@ Partial Public Class frmHome
                     ProcCommNext(btnPanel7Next, btnPanel7Prev, cmbPanel7SelectDay)
             End Select
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.SystemLog, Now, AccessLog.AccessLog.enmMessageLevel.ErrorLevel, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , , ex.Message)
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , , ex.Message)
             MessageBox.Show(Me, System.Reflection.MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -385,7 +385,7 @@ Partial Public Class frmHome
                     ProcCommNext(btnPanel8Next, btnPanel8Prev, cmbPanel8SelectDay)
             End Select
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.SystemLog, Now, AccessLog.AccessLog.enmMessageLevel.ErrorLevel, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , , ex.Message)
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , , ex.Message)
             MessageBox.Show(Me, System.Reflection.MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub

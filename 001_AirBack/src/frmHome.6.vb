@@ -17,8 +17,8 @@ Partial Public Class frmHome
     ''' <summary> 日付が選択されたときの処理 </summary>
     Private Sub cmbPanel8SelectDay_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbPanel8SelectDay.SelectedIndexChanged
 
-        ' The selected item itself is passed as the day, together with the backup log mode.
-        DispLogBackupOrRestore(CommonVB.CommonFunc.enmLogMode.Backupmode, cmbPanel8SelectDay.Items(cmbPanel8SelectDay.SelectedIndex))
+        ' The selected item itself is passed as the day, together with the restore log mode.
+        DispLogBackupOrRestore(CommonVB.CommonFunc.enmLogMode.Restore, cmbPanel8SelectDay.Items(cmbPanel8SelectDay.SelectedIndex))
 
     End Sub
 
@@ -42,7 +42,7 @@ Partial Public Class frmHome
         Catch ex As Exception
             ' Event handlers log and show the error instead of rethrowing, since nothing above
             ' them would catch it.
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.AllLog, Now(), AccessLog.AccessLog.enmMessageLevel.Exception, System.Reflection.MethodBase.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message, "", "")
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now(), AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message, "", "")
             MessageBox.Show(Me, System.Reflection.MethodBase.GetCurrentMethod.ReflectedType.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod.Name & vbNewLine & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -87,7 +87,7 @@ Partial Public Class frmHome
             CType(sender, ListView).ListViewItemSorter = Nothing
 
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.AllLog, Now(), AccessLog.AccessLog.enmMessageLevel.Exception, System.Reflection.MethodBase.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message, "", "")
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now(), AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message, "", "")
             MessageBox.Show(Me, System.Reflection.MethodBase.GetCurrentMethod.ReflectedType.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod.Name & vbNewLine & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
@@ -241,7 +241,7 @@ Partial Public Class frmHome
             End Select
 
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.AllLog, Now(), AccessLog.AccessLog.enmMessageLevel.Exception, System.Reflection.MethodBase.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message, "", "")
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now(), AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message, "", "")
             ' Helper methods log, then rethrow with the method name added so the calling handler
             ' can report where it failed.
             Throw New ApplicationException(ex.Message & vbNewLine & System.Reflection.MethodBase.GetCurrentMethod.Name)
@@ -286,7 +286,7 @@ Partial Public Class frmHome
             btnComm33.Visible = CType(IIf(btnComm33.Text = "", False, True), Boolean)
 
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.AllLog, Now(), AccessLog.AccessLog.enmMessageLevel.Exception, System.Reflection.MethodBase.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message, "", "")
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now(), AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message, "", "")
             Throw New ApplicationException(ex.Message & vbNewLine & System.Reflection.MethodBase.GetCurrentMethod.Name)
         End Try
 
@@ -370,7 +370,7 @@ Partial Public Class frmHome
                 MessageBox.Show(Me, "バックアップ先が見つかりません。バックアップメディアを接続してください。", "AirBack 注意", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.AllLog, Now(), AccessLog.AccessLog.enmMessageLevel.Exception, System.Reflection.MethodBase.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message, "", "")
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now(), AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message, "", "")
             Throw New ApplicationException(ex.Message & vbNewLine & System.Reflection.MethodBase.GetCurrentMethod.Name)
         End Try
 
@@ -402,9 +402,9 @@ Partial Public Class frmHome
                 ' Only 0 and 1 set Act; any other value leaves Act at the control's default.
                 Select Case _enmProVersion
                     Case 0
-                        DispAddBackupFrom.Act = Global.SetBackupFrom2.SetBackupFrom2.enmActMode.Backup
+                        DispAddBackupFrom.Act = Global.SetBackupFrom2.SetBackupFrom2.enmActMode.PC
                     Case 1
-                        DispAddBackupFrom.Act = Global.SetBackupFrom2.SetBackupFrom2.enmActMode.BackupPro
+                        DispAddBackupFrom.Act = Global.SetBackupFrom2.SetBackupFrom2.enmActMode.PCPro
                 End Select
 
                 SetBackupFrom2.Add(DispAddBackupFrom)
@@ -433,7 +433,7 @@ Partial Public Class frmHome
             Me.ResumeLayout()
 
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.AllLog, Now(), AccessLog.AccessLog.enmMessageLevel.Exception, System.Reflection.MethodBase.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message, "", "")
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now(), AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message, "", "")
             Throw New ApplicationException(ex.Message & vbNewLine & System.Reflection.MethodBase.GetCurrentMethod.Name)
         End Try
     End Sub
@@ -462,7 +462,7 @@ Partial Public Class frmHome
             _SetBackupTo(_SetBackupTo.Count - 1).Top = 20
             _TabPageManagerTo.SelectedIndex = _TabPageManagerTo.Length - 1
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.AllLog, Now(), AccessLog.AccessLog.enmMessageLevel.Exception, System.Reflection.MethodBase.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message, "", "")
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now(), AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message, "", "")
             Throw New ApplicationException(ex.Message & vbNewLine & System.Reflection.MethodBase.GetCurrentMethod.Name)
         End Try
 

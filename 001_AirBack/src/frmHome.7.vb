@@ -97,8 +97,8 @@ Partial Public Class frmHome
             txtPass.Text = w_Password
 
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Operation, DateAndTime.Now, _
-                                       AccessLog.AccessLog.enmMessageLevel.ExceptionErr, _
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, DateAndTime.Now, _
+                                       AccessLog.AccessLog.enmMessageLevel.ERR, _
                                        MethodInfo.GetCurrentMethod.DeclaringType.Name, _
                                        System.Reflection.MethodInfo.GetCurrentMethod.Name, 0, 0, 0, _
                                        "", ex.Message, "", "")
@@ -131,7 +131,7 @@ Partial Public Class frmHome
             'SplashScreenを表示するかを設定する
 
             'iniファイルの名称を取得
-            Dim strCompanyNm As String = System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\ExampleVendor\" & System.IO.Path.GetFileNameWithoutExtension(Application.ExecutablePath) & "\" & System.Environment.UserName
+            Dim strCompanyNm As String = System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\RI\" & System.IO.Path.GetFileNameWithoutExtension(Application.ExecutablePath) & "\" & System.Environment.UserName
             w_File = IO.Path.Combine(strCompanyNm, System.IO.Path.GetFileNameWithoutExtension(System.Windows.Forms.Application.ExecutablePath) & ".ini")
             ' The splash box is checked only when Splash/Set reads 1. A missing key reads as 0 and
             ' leaves it unchecked.
@@ -174,8 +174,8 @@ Partial Public Class frmHome
             End If
 
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Operation, DateAndTime.Now, _
-                                        AccessLog.AccessLog.enmMessageLevel.ExceptionErr, _
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, DateAndTime.Now, _
+                                        AccessLog.AccessLog.enmMessageLevel.ERR, _
                                         MethodInfo.GetCurrentMethod.DeclaringType.Name, _
                                         System.Reflection.MethodInfo.GetCurrentMethod.Name, 0, 0, 0, _
                                         "", ex.Message, "", "")
@@ -214,8 +214,8 @@ Partial Public Class frmHome
             Return True
 
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Operation, DateAndTime.Now, _
-                                        AccessLog.AccessLog.enmMessageLevel.ExceptionErr, _
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, DateAndTime.Now, _
+                                        AccessLog.AccessLog.enmMessageLevel.ERR, _
                                         MethodInfo.GetCurrentMethod.DeclaringType.Name, _
                                         System.Reflection.MethodInfo.GetCurrentMethod.Name, 0, 0, 0, _
                                         "", ex.Message, "", "")
@@ -244,8 +244,8 @@ Partial Public Class frmHome
             Return True
 
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Operation, DateAndTime.Now, _
-                                        AccessLog.AccessLog.enmMessageLevel.ExceptionErr, _
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, DateAndTime.Now, _
+                                        AccessLog.AccessLog.enmMessageLevel.ERR, _
                                         MethodInfo.GetCurrentMethod.DeclaringType.Name, _
                                         System.Reflection.MethodInfo.GetCurrentMethod.Name, 0, 0, 0, _
                                         "", ex.Message, "", "")
@@ -303,8 +303,8 @@ Partial Public Class frmHome
             btnNext.Enabled = True
 
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Operation, DateAndTime.Now, _
-                                        AccessLog.AccessLog.enmMessageLevel.ExceptionErr, _
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, DateAndTime.Now, _
+                                        AccessLog.AccessLog.enmMessageLevel.ERR, _
                                         MethodInfo.GetCurrentMethod.DeclaringType.Name, _
                                         System.Reflection.MethodInfo.GetCurrentMethod.Name, 0, 0, 0, _
                                         "", ex.Message, "", "")
@@ -326,8 +326,8 @@ Partial Public Class frmHome
             btnPrev.Enabled = True
 
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Operation, DateAndTime.Now, _
-                                        AccessLog.AccessLog.enmMessageLevel.ExceptionErr, _
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, DateAndTime.Now, _
+                                        AccessLog.AccessLog.enmMessageLevel.ERR, _
                                         MethodInfo.GetCurrentMethod.DeclaringType.Name, _
                                         System.Reflection.MethodInfo.GetCurrentMethod.Name, 0, 0, 0, _
                                         "", ex.Message, "", "")
@@ -479,8 +479,8 @@ Partial Public Class frmHome
             tDateList = Nothing
 
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Operation, DateAndTime.Now, _
-                                        AccessLog.AccessLog.enmMessageLevel.ExceptionErr, _
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, DateAndTime.Now, _
+                                        AccessLog.AccessLog.enmMessageLevel.ERR, _
                                         MethodInfo.GetCurrentMethod.DeclaringType.Name, _
                                         System.Reflection.MethodInfo.GetCurrentMethod.Name, 0, 0, 0, _
                                         "", ex.Message, "", "")
@@ -531,8 +531,8 @@ Partial Public Class frmHome
             End If
 
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Operation, DateAndTime.Now, _
-                                        AccessLog.AccessLog.enmMessageLevel.ExceptionErr, _
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, DateAndTime.Now, _
+                                        AccessLog.AccessLog.enmMessageLevel.ERR, _
                                         MethodInfo.GetCurrentMethod.DeclaringType.Name, _
                                         System.Reflection.MethodInfo.GetCurrentMethod.Name, 0, 0, 0, _
                                         "", ex.Message, "", "")
@@ -568,8 +568,8 @@ Partial Public Class frmHome
             End Select
 
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Operation, DateAndTime.Now, _
-                                        AccessLog.AccessLog.enmMessageLevel.ExceptionErr, _
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, DateAndTime.Now, _
+                                        AccessLog.AccessLog.enmMessageLevel.ERR, _
                                         MethodInfo.GetCurrentMethod.DeclaringType.Name, _
                                         System.Reflection.MethodInfo.GetCurrentMethod.Name, 0, 0, 0, _
                                         "", ex.Message, "", "")
@@ -593,7 +593,7 @@ Partial Public Class frmHome
             Dim w_LogBuff() As AccessLog.AccessLog.typLogRecordVar = Nothing
 
             ' The date is passed as yyyyMMdd, the same form the log file names carry.
-            _AccessLog.ReadLogVar(AccessLog.AccessLog.enmLogKind.Operation, 0, w_LogBuff, 0, -1, dtDisp.ToString("yyyyMMdd"), "")
+            _AccessLog.ReadLogVar(AccessLog.AccessLog.enmLogKind.OPERATION, 0, w_LogBuff, 0, -1, dtDisp.ToString("yyyyMMdd"), "")
             Me.SuspendLayout()
             'バッファの全クリア
             ListViewTmp.Items.Clear()
@@ -626,8 +626,8 @@ Partial Public Class frmHome
             Me.ResumeLayout()
 
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Operation, DateAndTime.Now, _
-                                        AccessLog.AccessLog.enmMessageLevel.ExceptionErr, _
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, DateAndTime.Now, _
+                                        AccessLog.AccessLog.enmMessageLevel.ERR, _
                                         MethodInfo.GetCurrentMethod.DeclaringType.Name, _
                                         System.Reflection.MethodInfo.GetCurrentMethod.Name, 0, 0, 0, _
                                         "", ex.Message, "", "")

@@ -26,7 +26,7 @@ Partial Public Class frmHome
 
         '作業中の項目
         Select Case CType(eScrMode, enmScrMode)
-            Case enmScrMode.KindSetFrom '---バックアップ元
+            Case enmScrMode.BackupMode1 '---バックアップ元
                 If _SetBackupFrom2 IsNot Nothing Then
                     ' The loop stops at the first changed entry. An empty or missing list counts
                     ' as unchanged.
@@ -37,7 +37,7 @@ Partial Public Class frmHome
                         End If
                     Next i
                 End If
-            Case enmScrMode.KindSetTo '---バックアップ先
+            Case enmScrMode.BackupMode2 '---バックアップ先
                 If _SetBackupTo IsNot Nothing Then
                     For i As Integer = 0 To _SetBackupTo.Count - 1
                         isChanged = _SetBackupTo(i).GetChanged
@@ -46,13 +46,13 @@ Partial Public Class frmHome
                         End If
                     Next i
                 End If
-            Case enmScrMode.KindRestoreOption '---復元オプション
+            Case enmScrMode.OptionMode1 '---復元オプション
                 ' Slots 0, 1 and 2 of _isOptionChanged hold the restore, common and backup option
                 ' flags, so the array needs at least three elements.
                 isChanged = _isOptionChanged(0)
-            Case enmScrMode.KindComOption '---共通オプション
+            Case enmScrMode.OptionMode3 '---共通オプション
                 isChanged = _isOptionChanged(1)
-            Case enmScrMode.KindBackupOption '---バックアップオプション
+            Case enmScrMode.OptionMode4 '---バックアップオプション
                 isChanged = _isOptionChanged(2)
             Case Else
                 Return True
@@ -75,7 +75,7 @@ Partial Public Class frmHome
     '20160825
     Private Sub DeleteFolderCollectively(ByVal tSepFile As clsSeparateFile, ByVal listDelete As List(Of String))
         Try
-            _AccessLog.WriteLog(enmLogKind.SystemLog, Now, enmMessageLevel.InfoMsg, _
+            _AccessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.INFORMATION, _
                                 System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.Name, _
                                 System.Reflection.MethodInfo.GetCurrentMethod.Name, 0, 0, 0, _
                                 "", "設定変更によるバックアップ先削除実行")
@@ -89,13 +89,13 @@ Partial Public Class frmHome
             tDelFilesNum = 0
 
             _RestoreOrDelete = New RestoreOrDelete()
-            _RestoreOrDelete.DoAction(RestoreOrDelete.enmActModeUI.AccessWaitDelFrmDstDir, _
+            _RestoreOrDelete.DoAction(RestoreOrDelete.enmActModeUI.Delete, _
                                         listDelete, Me, tSepFile, False, True, tSize, tDelFilesNum, True, True, False, True)
             If _RestoreOrDelete IsNot Nothing Then _RestoreOrDelete.Dispose()
             listDelete = Nothing
             Me.Enabled = True
         Catch ex As Exception
-            _AccessLog.WriteLog(enmLogKind.SystemLog, Now, enmMessageLevel.ErrMsg, _
+            _AccessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.ERR, _
                                            System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.Name, _
                                            System.Reflection.MethodInfo.GetCurrentMethod.Name, 0, 0, 0, _
                                            "", ex.Message)
@@ -114,7 +114,7 @@ Partial Public Class frmHome
             SetPanel1DiskSpace()
             Return True
         Catch ex As Exception
-            _AccessLog.WriteLog(enmLogKind.SystemLog, Now, enmMessageLevel.ErrMsg, _
+            _AccessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.ERR, _
                 System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.Name, _
                 System.Reflection.MethodInfo.GetCurrentMethod.Name, 0, 0, 0, _
                 "", ex.Message)
@@ -196,7 +196,7 @@ Partial Public Class frmHome
 
             Return True
         Catch ex As Exception
-            _AccessLog.WriteLog(enmLogKind.SystemLog, Now, enmMessageLevel.ErrMsg, _
+            _AccessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.ERR, _
                 System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.Name, _
                 System.Reflection.MethodInfo.GetCurrentMethod.Name, 0, 0, 0, _
                 "", ex.Message)
@@ -372,7 +372,7 @@ Partial Public Class frmHome
 
             Return True
         Catch ex As Exception
-            _AccessLog.WriteLog(enmLogKind.SystemLog, Now, enmMessageLevel.ErrMsg, _
+            _AccessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.ERR, _
                 System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.Name, _
                 System.Reflection.MethodInfo.GetCurrentMethod.Name, 0, 0, 0, _
                 "", ex.Message)
@@ -420,7 +420,7 @@ Partial Public Class frmHome
 
                 Dim p As Process = Process.Start(pi)
             Catch ex As Exception
-                _AccessLog.WriteLog(enmLogKind.SystemLog, Now, enmMessageLevel.ErrMsg, _
+                _AccessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.ERR, _
            System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, 0, 0, 0, _
            "", ex.Message)
                 ' The outer handler discards this exception, so a failed start is only logged and
@@ -467,7 +467,7 @@ Partial Public Class frmHome
             For idx As Integer = 0 To _SettingMain.tSeparateFile.Count - 1
                 _RdWrSettingXML.LicenceKey = _LicenceKey
                 If _RdWrSettingXML.Write(_SetPath, _SettingMain, _SettingsSeparate, msg, True, idx) = False Then
-                    _AccessLog.WriteLog(enmLogKind.SystemLog, Now, enmMessageLevel.ErrMsg, _
+                    _AccessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.ERR, _
                             System.Reflection.MethodBase.GetCurrentMethod.ReflectedType.Name, _
                             System.Reflection.MethodBase.GetCurrentMethod.Name, 0, 0, 0, _
                             "", msg)

@@ -190,7 +190,7 @@ Partial Public Class frmHome
                         WriteToIni(Dbfile, "Mail", "Sendtime", "")
                 End Select
 
-                _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.SysLog, Now(), AccessLog.AccessLog.enmMessageLevel.Info, System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, Nothing, Nothing, Nothing, "", "オプション(メール送信設定)設定更新されました。", "", "")
+                _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now(), AccessLog.AccessLog.enmMessageLevel.INFORMATION, System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, Nothing, Nothing, Nothing, "", "オプション(メール送信設定)設定更新されました。", "", "")
 
             End If
 
@@ -198,7 +198,7 @@ Partial Public Class frmHome
             ' No return earlier and keep the tab marked changed.
             _isOptionChanged(2) = False
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.SysLog, Now(), AccessLog.AccessLog.enmMessageLevel.Error, System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, Nothing, Nothing, Nothing, "", ex.Message, "", "")
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now(), AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, Nothing, Nothing, Nothing, "", ex.Message, "", "")
 
             MessageBox.Show(Me, System.Reflection.MethodInfo.GetCurrentMethod.ReflectedType.Name & ":" & System.Reflection.MethodInfo.GetCurrentMethod.Name & vbCrLf & ex.Message, _
                     "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -308,7 +308,7 @@ Partial Public Class frmHome
             End If
 
         Catch ex As Exception
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.SysLog, Now(), AccessLog.AccessLog.enmMessageLevel.Error, System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, Nothing, Nothing, Nothing, "", ex.Message, "", "")
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now(), AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, Nothing, Nothing, Nothing, "", ex.Message, "", "")
             MessageBox.Show(Me, System.Reflection.MethodInfo.GetCurrentMethod.ReflectedType.Name & ":" & System.Reflection.MethodInfo.GetCurrentMethod.Name & vbCrLf & ex.Message, _
                     "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -441,7 +441,7 @@ Partial Public Class frmHome
             End If
         Catch ex As Exception
             ' Errors here are only logged, with no message box, and the button keeps its colour.
-            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.SysLog, Now(), AccessLog.AccessLog.enmMessageLevel.Error, System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, Nothing, Nothing, Nothing, "", ex.Message, "", "")
+            _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now(), AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, Nothing, Nothing, Nothing, "", ex.Message, "", "")
         End Try
     End Sub
 

@@ -3219,18 +3219,18 @@ Partial Class frmHome
         'UserControlSupport
         '
         Me.UserControlSupport._Activation = Nothing
-        Me.UserControlSupport.actMode = AirBackSupport.userControlSupport.enmMode.Pc
+        Me.UserControlSupport.actMode = AirBackSupport.userControlSupport.enmMode.AtNormal
         Me.UserControlSupport.BackColor = System.Drawing.Color.Transparent
         Me.UserControlSupport.BaseColor = System.Drawing.Color.Transparent
         Me.UserControlSupport.CausesValidation = False
         Me.UserControlSupport.Font = New System.Drawing.Font("MS UI Gothic", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.UserControlSupport.kindVersion = AirBackSupport.userControlSupport.enmVersion.PC
+        Me.UserControlSupport.kindVersion = AirBackSupport.userControlSupport.enmVersion.REGULAR
         Me.UserControlSupport.Location = New System.Drawing.Point(141, 59)
         Me.UserControlSupport.logDirectory = ""
         Me.UserControlSupport.Margin = New System.Windows.Forms.Padding(41, 22, 41, 22)
         Me.UserControlSupport.MaximumSize = New System.Drawing.Size(5925, 3198)
         Me.UserControlSupport.MinimumSize = New System.Drawing.Size(450, 433)
-        Me.UserControlSupport.ModeAirBack = AirBackSupport.clsActivation.enmAirBack.Quavazo
+        Me.UserControlSupport.ModeAirBack = AirBackSupport.clsActivation.enmAirBack.ForPC
         Me.UserControlSupport.ModeDebug = False
         Me.UserControlSupport.Name = "UserControlSupport"
         Me.UserControlSupport.proxyPass = ""

@@ -157,13 +157,13 @@ Module modCommon
         ' The level arrives as the enum's integer written as a string, so it is compared against
         ' CInt(...).ToString.
         Select Case MessageLevel
-            Case CInt(enmMessageLevel.exception).ToString
+            Case CInt(enmMessageLevel.INFORMATION).ToString
                 Return _AccessLog.rm.GetString("I")
-            Case CInt(enmMessageLevel.info).ToString
+            Case CInt(enmMessageLevel.ALERT).ToString
                 Return _AccessLog.rm.GetString("A")
-            Case CInt(enmMessageLevel.warning).ToString
+            Case CInt(enmMessageLevel.WARNNING).ToString
                 Return _AccessLog.rm.GetString("W")
-            Case CInt(enmMessageLevel.[error]).ToString
+            Case CInt(enmMessageLevel.ERR).ToString
                 Return _AccessLog.rm.GetString("E")
             Case Else
                 Return ""
@@ -201,7 +201,7 @@ Module modCommon
             ' Child node keys must stay equal to the enum names. SetCheckTreeView and
             ' SetInfoOfNodesToSet find the nodes by those keys.
             With TreeViewTmp.Nodes(0)
-                .Nodes.Add(enmBackupKind.Desktop.ToString, BackupKind(enmBackupKind.Desktop))
+                .Nodes.Add(enmBackupKind.DT.ToString, BackupKind(enmBackupKind.DT))
                 ' Image indexes 0 to 8 are fixed positions in the image list. Mail and browser
                 ' icons are appended after them.
                 .Nodes(.Nodes.Count - 1).ImageIndex = 1
@@ -211,25 +211,25 @@ Module modCommon
                 If SettingS.tSetting Is Nothing = False Then
                     .Nodes(.Nodes.Count - 1).Tag = SettingS.tSetting(0).BackupObject
                 End If
-                .Nodes.Add(enmBackupKind.Document.ToString, BackupKind(enmBackupKind.Document))
+                .Nodes.Add(enmBackupKind.MD.ToString, BackupKind(enmBackupKind.MD))
                 .Nodes(.Nodes.Count - 1).ImageIndex = 2
                 .Nodes(.Nodes.Count - 1).SelectedImageIndex = 2
                 If SettingS.tSetting Is Nothing = False Then
                     .Nodes(.Nodes.Count - 1).Tag = SettingS.tSetting(1).BackupObject
                 End If
-                .Nodes.Add(enmBackupKind.Music.ToString, BackupKind(enmBackupKind.Music))
+                .Nodes.Add(enmBackupKind.MM.ToString, BackupKind(enmBackupKind.MM))
                 .Nodes(.Nodes.Count - 1).ImageIndex = 3
                 .Nodes(.Nodes.Count - 1).SelectedImageIndex = 3
                 If SettingS.tSetting Is Nothing = False Then
                     .Nodes(.Nodes.Count - 1).Tag = SettingS.tSetting(2).BackupObject
                 End If
-                .Nodes.Add(enmBackupKind.Pictuer.ToString, BackupKind(enmBackupKind.Pictuer))
+                .Nodes.Add(enmBackupKind.MP.ToString, BackupKind(enmBackupKind.MP))
                 .Nodes(.Nodes.Count - 1).ImageIndex = 4
                 .Nodes(.Nodes.Count - 1).SelectedImageIndex = 4
                 If SettingS.tSetting Is Nothing = False Then
                     .Nodes(.Nodes.Count - 1).Tag = SettingS.tSetting(3).BackupObject
                 End If
-                .Nodes.Add(enmBackupKind.Other.ToString, BackupKind(enmBackupKind.Other))
+                .Nodes.Add(enmBackupKind.LD.ToString, BackupKind(enmBackupKind.LD))
                 .Nodes(.Nodes.Count - 1).ImageIndex = 5
                 .Nodes(.Nodes.Count - 1).SelectedImageIndex = 5
                 If SettingS.tSetting Is Nothing = False Then
@@ -280,7 +280,7 @@ Module modCommon
 
                 If IsWithOutFolder Then
                 Else
-                    .Nodes.Add(enmBackupKind.WithoutFolder.ToString, BackupKind(enmBackupKind.WithoutFolder))
+                    .Nodes.Add(enmBackupKind.LD.ToString, BackupKind(enmBackupKind.LD))
                     .Nodes(.Nodes.Count - 1).ImageIndex = 8
                     .Nodes(.Nodes.Count - 1).SelectedImageIndex = 8
                     ' With IsOneTree the manual folders are not listed, but the root is still
@@ -288,7 +288,7 @@ Module modCommon
                     If IsOneTree Then GoTo CheckCheck
                     If SettingS.tSetting Is Nothing = False Then
                         For Each cls As clsSetting In SettingS.tSetting
-                            If cls.BackupKind = enmBackupKind.WithoutFolder Then
+                            If cls.BackupKind = enmBackupKind.LD Then
                                 Dim strFName As String = cls.BackupObject
                                 .Nodes(.Nodes.Count - 1).Nodes.Add(strFName, strFName)
                                 .Nodes(.Nodes.Count - 1).Nodes(.Nodes(.Nodes.Count - 1).Nodes.Count - 1).ImageIndex = 8
@@ -344,8 +344,8 @@ CheckCheck:
                     If .tSetting(cnt).IsDoAct = False Then Continue For
 
                     Select Case .tSetting(cnt).BackupKind
-                        Case enmBackupKind.Desktop, enmBackupKind.Document,
-                                enmBackupKind.Music, enmBackupKind.Pictuer
+                        Case enmBackupKind.DT, enmBackupKind.MD,
+                                enmBackupKind.MM, enmBackupKind.MP
                             ' The fixed kinds are searched through the whole tree. All other kinds
                             ' are looked up only among the direct children of the root, and
                             ' skipped unless exactly one node matches.
@@ -375,7 +375,7 @@ CheckCheck:
                                     ' A child that matches no setting is removed only when
                                     ' IsWithDelNode is set. It is removed when the generation
                                     ' folder "00" under its target base does not exist.
-                                    If .tSetting(cnt).BackupKind <> enmBackupKind.WithoutFolder AndAlso IsWithDelNode Then
+                                    If .tSetting(cnt).BackupKind <> enmBackupKind.LD AndAlso IsWithDelNode Then
                                         Dim rx77Kind As enmRX77SourceType = ChgRx77SourceType(nodeTarget.Name)
                                         Dim strTarget As String = GetTargetBase(rx77Kind, BackupFolder) & "00"
                                         If Directory.Exists(strTarget) = False Then
@@ -391,7 +391,7 @@ NextTarget:
                 Next
 
                 If .tSetting.Count <= 16 Then
-                    Dim nodeSelectTmp() As TreeNode = TreeViewTmp.Nodes(0).Nodes.Find(enmBackupKind.WithoutFolder.ToString, False)
+                    Dim nodeSelectTmp() As TreeNode = TreeViewTmp.Nodes(0).Nodes.Find(enmBackupKind.LD.ToString, False)
                     If nodeSelectTmp Is Nothing = False AndAlso nodeSelectTmp.Length = 1 Then
                         nodeSelectTmp(0).Remove()
                     End If
@@ -549,29 +549,29 @@ NextTarget:
             ' and internet, leave tSetting untouched here.
             For Each nodeKind As TreeNode In NodeRoot.Nodes
                 Select Case nodeKind.Name
-                    Case enmBackupKind.Desktop.ToString, enmBackupKind.Document.ToString,
-                        enmBackupKind.Music.ToString, enmBackupKind.Pictuer.ToString
+                    Case enmBackupKind.DT.ToString, enmBackupKind.MD.ToString,
+                        enmBackupKind.MM.ToString, enmBackupKind.MP.ToString
 
                         'ノードの種類ごとに作成
                         Dim BackupObject As String = ""
                         Dim cnt As Integer
                         Dim eKind As enmBackupKind
                         Select Case nodeKind.Name
-                            Case enmBackupKind.Desktop.ToString
+                            Case enmBackupKind.DT.ToString
                                 cnt = 0
-                                eKind = enmBackupKind.Desktop
+                                eKind = enmBackupKind.DT
                                 BackupObject = System.Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
-                            Case enmBackupKind.Document.ToString
+                            Case enmBackupKind.MD.ToString
                                 cnt = 1
-                                eKind = enmBackupKind.Document
+                                eKind = enmBackupKind.MD
                                 BackupObject = System.Environment.GetFolderPath(Environment.SpecialFolder.Personal)
-                            Case enmBackupKind.Music.ToString
+                            Case enmBackupKind.MM.ToString
                                 cnt = 2
-                                eKind = enmBackupKind.Music
+                                eKind = enmBackupKind.MM
                                 BackupObject = System.Environment.GetFolderPath(Environment.SpecialFolder.MyMusic)
-                            Case enmBackupKind.Pictuer.ToString
+                            Case enmBackupKind.MP.ToString
                                 cnt = 3
-                                eKind = enmBackupKind.Pictuer
+                                eKind = enmBackupKind.MP
                                 BackupObject = System.Environment.GetFolderPath(Environment.SpecialFolder.MyPictures)
                         End Select
                         setBackupTmp.Initialize(eKind, False)
@@ -589,18 +589,18 @@ NextTarget:
                         End If
                         tSeparate.tSetting(cnt) = setBackupTmp.CloneCopy
 
-                    Case enmBackupKind.WithoutFolder.ToString
+                    Case enmBackupKind.LD.ToString
                         '手動
                         For Each nodeTmp As TreeNode In nodeKind.Nodes
-                            setBackupTmp.Initialize(enmBackupKind.WithoutFolder, False)
+                            setBackupTmp.Initialize(enmBackupKind.LD, False)
 
                             Dim IsFind As Boolean = False
                             Dim cntFind As Integer
                             ' Manual folders are searched from the index equal to the numeric
-                            ' value of enmBackupKind.WithoutFolder. This relies on the enum value
+                            ' value of enmBackupKind.LD. This relies on the enum value
                             ' being the first slot after the fixed kinds. Matching ignores case,
                             ' and a folder that is not found is appended as a new setting.
-                            For cntFind = enmBackupKind.WithoutFolder To tSeparate.tSetting.Count - 1
+                            For cntFind = enmBackupKind.LD To tSeparate.tSetting.Count - 1
                                 If tSeparate.tSetting(cntFind).BackupObject.ToLower = nodeTmp.Name.ToString.ToLower Then
                                     IsFind = True
                                     Exit For
@@ -798,7 +798,7 @@ NextTarget:
             Return enmRetMakeList.OK
 
         Catch ex As Exception
-            _AccessLog.WriteLog(enmLogKind.mErrLog, Now, enmMessageLevel.error, "modCommon", MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
+            _AccessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.ERR, "modCommon", MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
             Return enmRetMakeList.NG
         End Try
     End Function
@@ -856,7 +856,7 @@ NextTarget:
             Return True
 
         Catch ex As Exception
-            _AccessLog.WriteLog(enmLogKind.mErrLog, Now, enmMessageLevel.error, "modCommon", MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
+            _AccessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.ERR, "modCommon", MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
             Return False
         End Try
     End Function
@@ -918,7 +918,7 @@ NextTarget:
             Return blnRet
 
         Catch ex As Exception
-            _AccessLog.WriteLog(enmLogKind.mErrLog, Now, enmMessageLevel.error, Reflection.MethodBase.GetCurrentMethod.DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
+            _AccessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.ERR, Reflection.MethodBase.GetCurrentMethod.DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
             Throw New ApplicationException(ex.Message & vbCrLf & MethodBase.GetCurrentMethod().Name)
         Finally
             If pd Is Nothing = False Then pd.Close()
@@ -961,7 +961,7 @@ NextTarget:
             pd.Message = "削除リスト作成中... " & pd.Total.ToString
             Return enmRetMakeList.OK
         Catch ex As Exception
-            _AccessLog.WriteLog(enmLogKind.mErrLog, Now, enmMessageLevel.error, Reflection.MethodBase.GetCurrentMethod.DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
+            _AccessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.ERR, Reflection.MethodBase.GetCurrentMethod.DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
             Return enmRetMakeList.NG
         End Try
     End Function
@@ -1008,7 +1008,7 @@ NextTarget:
             Return retDeleteBackup
 
         Catch ex As Exception
-            _AccessLog.WriteLog(enmLogKind.mErrLog, Now, enmMessageLevel.error, Reflection.MethodBase.GetCurrentMethod.DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
+            _AccessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.ERR, Reflection.MethodBase.GetCurrentMethod.DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
             Return enmRetMakeList.NG
         End Try
 
@@ -1052,7 +1052,7 @@ NextTarget:
 
             Return True
         Catch ex As Exception
-            _AccessLog.WriteLog(enmLogKind.mErrLog, Now, enmMessageLevel.error, Reflection.MethodBase.GetCurrentMethod.DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
+            _AccessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.ERR, Reflection.MethodBase.GetCurrentMethod.DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
             Return False
         End Try
     End Function
@@ -1092,7 +1092,7 @@ NextTarget:
 
             Return True
         Catch ex As Exception
-            _AccessLog.WriteLog(enmLogKind.mErrLog, Now, enmMessageLevel.error, Reflection.MethodBase.GetCurrentMethod.DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
+            _AccessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.ERR, Reflection.MethodBase.GetCurrentMethod.DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
             ' On failure only user and password are reset. Host and isUseIESetting keep whatever
             ' value the caller passed in.
             proxyUser = ""
@@ -1138,7 +1138,7 @@ NextTarget:
             End Try
             Return tExitCode.ToString("0")
         Catch ex As Exception
-            _AccessLog.WriteLog(enmLogKind.mErrLog, Now, enmMessageLevel.error, "modCommon", Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
+            _AccessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.ERR, "modCommon", Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
             Return "999"
         End Try
     End Function
@@ -1218,7 +1218,7 @@ NextTarget:
                 End If
             Next
         Catch ex As Exception
-            _AccessLog.WriteLog(enmLogKind.mErrLog, Now, enmMessageLevel.error, "modCommon", Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
+            _AccessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.ERR, "modCommon", Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
         End Try
     End Sub
 End Module

@@ -135,9 +135,9 @@ Partial Public Class SetBackupFrom2
                 ' only when it is still missing.
                 Dim eRoot As Integer = 0
                 Select Case _eModeAct
-                    Case enmActMode.FS, enmActMode.OS
-                        eRoot = 2
                     Case enmActMode.PC, enmActMode.PCPro
+                        eRoot = 2
+                    Case enmActMode.FS, enmActMode.FSPro
                         eRoot = 3
                 End Select
 
@@ -162,9 +162,9 @@ Partial Public Class SetBackupFrom2
                 Dim tnFind As TreeNode = Nothing
                 Dim eRoot As Integer = 0
                 Select Case _eModeAct
-                    Case enmActMode.FS, enmActMode.OS
-                        eRoot = 0
                     Case enmActMode.PC, enmActMode.PCPro
+                        eRoot = 0
+                    Case enmActMode.FS, enmActMode.FSPro
                         eRoot = 1
                 End Select
 
@@ -194,7 +194,7 @@ Partial Public Class SetBackupFrom2
             If callback Then
 
                 Dim myFromSetting As New clsSetting
-                myFromSetting.Initialize(enmBackupKind.From, False)
+                myFromSetting.Initialize(enmBackupKind.LD, False)
                 myFromSetting.BackupObject = modFileName
                 myFromSetting.isNetworkDrive = False
 
@@ -205,9 +205,9 @@ Partial Public Class SetBackupFrom2
 
                 Dim eRoot As Integer = 0
                 Select Case _eModeAct
-                    Case enmActMode.FS, enmActMode.OS
-                        eRoot = 1
                     Case enmActMode.PC, enmActMode.PCPro
+                        eRoot = 1
+                    Case enmActMode.FS, enmActMode.FSPro
                         '自ＰＣ内フォルダについては若干の処理が必要である
                         If CheckOwnSharedPath(modFileName) Then
                             eRoot = 0
@@ -231,16 +231,16 @@ Partial Public Class SetBackupFrom2
             Else
 
                 Dim myFromSetting As New clsSetting
-                myFromSetting.Initialize(enmBackupKind.From, False)
+                myFromSetting.Initialize(enmBackupKind.LD, False)
                 myFromSetting.BackupObject = Me.txtFolder.Text.Trim
                 myFromSetting.IsDoAct = True
                 myFromSetting.isNetworkDrive = False
 
                 Dim eRoot As Integer = 0
                 Select Case _eModeAct
-                    Case enmActMode.FS, enmActMode.OS
-                        eRoot = 0
                     Case enmActMode.PC, enmActMode.PCPro
+                        eRoot = 0
+                    Case enmActMode.FS, enmActMode.FSPro
                         eRoot = 1
                 End Select
 
@@ -382,11 +382,11 @@ Partial Public Class SetBackupFrom2
         Dim sPath As String = ""
 
         Select Case _eModeAct
-            Case enmActMode.FS, enmActMode.OS
+            Case enmActMode.PC, enmActMode.PCPro
                 ' FullPath joins labels with "\", so "<コンピュータ>\C:\Windows" becomes "C:\Windows",
                 ' the form compared against the unselectable list.
                 sPath = e.Node.FullPath.Replace("<コンピュータ>\", "")
-            Case enmActMode.PC, enmActMode.PCPro
+            Case enmActMode.FS, enmActMode.FSPro
                 sPath = e.Node.FullPath.Replace("<ローカル>\", "")
         End Select
 
@@ -447,7 +447,7 @@ Partial Public Class SetBackupFrom2
             Dim tnParent As TreeNode = Nothing
             tnParent = GetParentNode(e.Node)
 
-            tmpSetting.Initialize(enmBackupKind.From, False)
+            tmpSetting.Initialize(enmBackupKind.LD, False)
             ' The node key (Name), not its display text, is the backup path.
             tmpSetting.BackupObject = e.Node.Name
             tmpSetting.BackupMode = enmBackupMode.None

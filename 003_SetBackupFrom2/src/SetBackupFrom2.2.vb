@@ -113,7 +113,7 @@ Partial Public Class SetBackupFrom2
                 SearchCategoryNodeOfChecked(TreeViewCategory.Nodes(0), listBackup)
                 SearchCategoryNodeOfChecked(TreeViewCategory.Nodes(1), listBackup)
                 SearchCategoryNodeOfChecked(TreeViewCategory.Nodes(2), listBackup)
-            Case enmKindTreeView.Windows
+            Case enmKindTreeView.Folder
                 ' At most three root folders are searched; further roots are ignored.
                 If TreeViewFolder.Nodes.Count >= 1 Then
                     SearchNodeOfChecked(TreeViewFolder.Nodes(0), listBackup)
@@ -124,7 +124,7 @@ Partial Public Class SetBackupFrom2
                 If TreeViewFolder.Nodes.Count >= 3 Then
                     SearchNodeOfChecked(TreeViewFolder.Nodes(2), listBackup)
                 End If
-            Case enmKindTreeView.All
+            Case enmKindTreeView.Both
                 SearchCategoryNodeOfChecked(TreeViewCategory.Nodes(0), listBackup)
                 SearchCategoryNodeOfChecked(TreeViewCategory.Nodes(1), listBackup)
                 SearchCategoryNodeOfChecked(TreeViewCategory.Nodes(2), listBackup)

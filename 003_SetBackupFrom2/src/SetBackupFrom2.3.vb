@@ -189,7 +189,7 @@ Partial Public Class SetBackupFrom2
                 Case enmActMode.PC, enmActMode.PCPro
                     tSeparateSettingTreeView.Initialize()
                 Case enmActMode.FS, enmActMode.FSPro
-                    tSeparateSettingTreeView.Initialize(enmMode.ForBackupTarget)        '2.4.0.0 Expert対応
+                    tSeparateSettingTreeView.Initialize(enmMode.ForFS)        '2.4.0.0 Expert対応
             End Select
             ' Fills the fresh object from the checked folder nodes of every root.
             SetSeparateSettingFromTreeViewFolder(tSeparateSettingTreeView)
@@ -211,7 +211,7 @@ Partial Public Class SetBackupFrom2
             For i As Integer = indexs To _tSeparateSetting.tSetting.Count - 1
 
                 '2.3.0.0 
-                If Not _tSeparateSetting.tSetting(i).BackupKind = enmBackupKind.USB Then Continue For
+                If Not _tSeparateSetting.tSetting(i).BackupKind = enmBackupKind.LD Then Continue For
 
                 flag = False
                 flagParent = False
@@ -259,7 +259,7 @@ Partial Public Class SetBackupFrom2
                     If flagParent Then
                         ListIndex.Add(i)
                     Else
-                        If _tSeparateSetting.tSetting(i).BackupKind = enmBackupKind.USB Then
+                        If _tSeparateSetting.tSetting(i).BackupKind = enmBackupKind.LD Then
                             _tSeparateSetting.tSetting(i).IsDoAct = False
                         End If
                     End If
@@ -269,7 +269,7 @@ Partial Public Class SetBackupFrom2
             For i As Integer = indexf To tSeparateSettingTreeView.tSetting.Count - 1
 
                 '2.3.0.0 
-                If Not tSeparateSettingTreeView.tSetting(i).BackupKind = enmBackupKind.USB Then Continue For
+                If Not tSeparateSettingTreeView.tSetting(i).BackupKind = enmBackupKind.LD Then Continue For
 
                 flag = False
                 ' A tree entry is appended only when no stored entry has the same path, ignoring

@@ -22,45 +22,45 @@ Partial Public Class SetBackupFrom2
 				' The node key is the enum name and the text is its display label. In this group
 				' the Tag holds only the BackupObject string, not a clsSetting as the other trees
 				' do.
-				.Nodes(0).Nodes.Add(enmBackupKind.ドキュメント.ToString, BackupKind(enmBackupKind.ドキュメント))
+				.Nodes(0).Nodes.Add(enmBackupKind.DT.ToString, BackupKind(enmBackupKind.DT))
 				.Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).ImageIndex = 1
 				.Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).SelectedImageIndex = 1
 				If tSeparateSetting IsNot Nothing Then
-					.Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).Tag = tSeparateSetting.tSetting(enmBackupKind.ドキュメント).BackupObject
-					.Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).ForeColor = GetNodeTextForeColor(tSeparateSetting.tSetting(enmBackupKind.ドキュメント))
-					If tSeparateSetting.tSetting(enmBackupKind.ドキュメント).IsDoAct Then .Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).Checked = True
+					.Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).Tag = tSeparateSetting.tSetting(enmBackupKind.DT).BackupObject
+					.Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).ForeColor = GetNodeTextForeColor(tSeparateSetting.tSetting(enmBackupKind.DT))
+					If tSeparateSetting.tSetting(enmBackupKind.DT).IsDoAct Then .Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).Checked = True
 				End If
-				.Nodes(0).Nodes.Add(enmBackupKind.ピクチャー.ToString, BackupKind(enmBackupKind.ピクチャー))
+				.Nodes(0).Nodes.Add(enmBackupKind.MD.ToString, BackupKind(enmBackupKind.MD))
 				.Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).ImageIndex = 2
 				.Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).SelectedImageIndex = 2
 				If tSeparateSetting IsNot Nothing Then
-					.Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).Tag = tSeparateSetting.tSetting(enmBackupKind.ピクチャー).BackupObject
-					.Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).ForeColor = GetNodeTextForeColor(tSeparateSetting.tSetting(enmBackupKind.ピクチャー))
-					If tSeparateSetting.tSetting(enmBackupKind.ピクチャー).IsDoAct Then .Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).Checked = True
+					.Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).Tag = tSeparateSetting.tSetting(enmBackupKind.MD).BackupObject
+					.Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).ForeColor = GetNodeTextForeColor(tSeparateSetting.tSetting(enmBackupKind.MD))
+					If tSeparateSetting.tSetting(enmBackupKind.MD).IsDoAct Then .Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).Checked = True
 				End If
-				.Nodes(0).Nodes.Add(enmBackupKind.ビデオ.ToString, BackupKind(enmBackupKind.ビデオ))
+				.Nodes(0).Nodes.Add(enmBackupKind.MM.ToString, BackupKind(enmBackupKind.MM))
 				.Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).ImageIndex = 3
 				.Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).SelectedImageIndex = 3
 				If tSeparateSetting IsNot Nothing Then
-					.Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).Tag = tSeparateSetting.tSetting(enmBackupKind.ビデオ).BackupObject
-					.Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).ForeColor = GetNodeTextForeColor(tSeparateSetting.tSetting(enmBackupKind.ビデオ))
-					If tSeparateSetting.tSetting(enmBackupKind.ビデオ).IsDoAct Then .Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).Checked = True
+					.Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).Tag = tSeparateSetting.tSetting(enmBackupKind.MM).BackupObject
+					.Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).ForeColor = GetNodeTextForeColor(tSeparateSetting.tSetting(enmBackupKind.MM))
+					If tSeparateSetting.tSetting(enmBackupKind.MM).IsDoAct Then .Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).Checked = True
 				End If
-				.Nodes(0).Nodes.Add(enmBackupKind.ミュージック.ToString, BackupKind(enmBackupKind.ミュージック))
+				.Nodes(0).Nodes.Add(enmBackupKind.MP.ToString, BackupKind(enmBackupKind.MP))
 				.Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).ImageIndex = 4
 				.Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).SelectedImageIndex = 4
 				If tSeparateSetting IsNot Nothing Then
-					.Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).Tag = tSeparateSetting.tSetting(enmBackupKind.ミュージック).BackupObject
-					.Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).ForeColor = GetNodeTextForeColor(tSeparateSetting.tSetting(enmBackupKind.ミュージック))
-					If tSeparateSetting.tSetting(enmBackupKind.ミュージック).IsDoAct Then .Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).Checked = True
+					.Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).Tag = tSeparateSetting.tSetting(enmBackupKind.MP).BackupObject
+					.Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).ForeColor = GetNodeTextForeColor(tSeparateSetting.tSetting(enmBackupKind.MP))
+					If tSeparateSetting.tSetting(enmBackupKind.MP).IsDoAct Then .Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).Checked = True
 				End If
-				.Nodes(0).Nodes.Add(enmBackupKind.その他.ToString, BackupKind(enmBackupKind.その他))
+				.Nodes(0).Nodes.Add(enmBackupKind.MV.ToString, BackupKind(enmBackupKind.MV))
 				.Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).ImageIndex = 5
 				.Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).SelectedImageIndex = 5
 				If tSeparateSetting IsNot Nothing Then
-					.Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).Tag = tSeparateSetting.tSetting(enmBackupKind.その他).BackupObject
-					.Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).ForeColor = GetNodeTextForeColor(tSeparateSetting.tSetting(enmBackupKind.その他))
-					If tSeparateSetting.tSetting(enmBackupKind.その他).IsDoAct Then .Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).Checked = True
+					.Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).Tag = tSeparateSetting.tSetting(enmBackupKind.MV).BackupObject
+					.Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).ForeColor = GetNodeTextForeColor(tSeparateSetting.tSetting(enmBackupKind.MV))
+					If tSeparateSetting.tSetting(enmBackupKind.MV).IsDoAct Then .Nodes(0).Nodes(.Nodes(0).Nodes.Count - 1).Checked = True
 				End If
 				.Nodes.Add("メール", "メール")
 				.Nodes(1).ForeColor = Color.Black
@@ -189,7 +189,7 @@ Partial Public Class SetBackupFrom2
 						' child.
 						.Nodes(nodeNo).Nodes(.Nodes(nodeNo).Nodes.Count - 1).Nodes.Add("<<dummy>>", "<<dummy>>")
 						tSetting = New ReadWriteXML.ReadWriteConfigXML.clsSetting
-						tSetting.Initialize(enmBackupKind.自由フォルダー, False)
+						tSetting.Initialize(enmBackupKind.LD, False)
 						tSetting.BackupObject = "\\" & My.Computer.Name & "\" & shareName
 						tSetting.isNetworkDrive = False
 						tSetting.myShare = True
@@ -250,7 +250,7 @@ Partial Public Class SetBackupFrom2
 						.Nodes(nodeNo).Nodes(.Nodes(nodeNo).Nodes.Count - 1).SelectedImageIndex = nImageIndex
 						.Nodes(nodeNo).Nodes(.Nodes(nodeNo).Nodes.Count - 1).Nodes.Add("<<dummy>>", "<<dummy>>")
 						tSetting = New ReadWriteXML.ReadWriteConfigXML.clsSetting
-						tSetting.Initialize(enmBackupKind.自由フォルダー, False)
+						tSetting.Initialize(enmBackupKind.LD, False)
 						tSetting.BackupObject = myName
 						tSetting.isNetworkDrive = (myDrive.DriveType = DriveType.Network)
 						tSetting.myShare = False
@@ -288,7 +288,7 @@ Partial Public Class SetBackupFrom2
 				' UNC paths that are neither this machine's own shares nor mapped network drives
 				' appear here.
 				For i As Integer = 0 To tSeparateSetting.tSetting.Count - 1
-					If tSeparateSetting.tSetting(i).BackupKind <> enmBackupKind.自由フォルダー Then Continue For
+					If tSeparateSetting.tSetting(i).BackupKind <> enmBackupKind.LD Then Continue For
 					If tSeparateSetting.tSetting(i).myShare Then Continue For
 					If (Not tSeparateSetting.tSetting(i).BackupObject.StartsWith("\\")) Or tSeparateSetting.tSetting(i).isNetworkDrive Then Continue For
 					targetFolder = tSeparateSetting.tSetting(i).BackupObject

@@ -255,7 +255,7 @@ Partial Public Class SetBackupFrom2
                             grpBoxSaveDel.Enabled = False
                         End If
 
-                    ' Library kinds and folder sources (DC). Here the map is NotBackUp 0,
+                    ' Library kinds and folder sources (LD). Here the map is NotBackUp 0,
                     ' AllBackUp 1, JustTime 2, ContinueBackUp 3, except for the case below.
                     Case Else
 
@@ -532,7 +532,7 @@ Partial Public Class SetBackupFrom2
                 ElseIf parentTitle = KeywordFolder Then
                     ' Every node with a parent on the folder tab is a folder source. Its Name, not
                     ' its Text, is the lookup key.
-                    eBackupKind = enmBackupKind.DC
+                    eBackupKind = enmBackupKind.LD
                     backupKind = node.Name
                 End If
             End With

@@ -391,7 +391,7 @@ Partial Public Class SetBackupFrom2
                     If TreeViewCategory.SelectedNode Is Nothing Then
                         Exit Sub
                     End If
-                    Dim expectBackupKind As enmBackupKind = enmBackupKind.UnIdentify
+                    Dim expectBackupKind As enmBackupKind = enmBackupKind.NULL
                     Dim keywordMailer As String = ""
                     GetBackupKind(TreeViewCategory.SelectedNode, expectBackupKind, keywordMailer)
 

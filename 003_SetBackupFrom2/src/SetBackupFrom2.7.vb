@@ -575,7 +575,7 @@ Partial Public Class SetBackupFrom2
 
             Else
                 Select Case CType(tSetting, clsSetting).BackupKind
-                    Case enmBackupKind.AppData
+                    Case enmBackupKind.EG
                         chbVSS.Enabled = _eModeAct = enmActMode.PCPro
                         chbVSS.Visible = _eModeAct = enmActMode.PCPro
 
@@ -592,7 +592,7 @@ Partial Public Class SetBackupFrom2
                     If cmbBackupMethod.SelectedIndex >= 0 Then
                         ' The combo's display text and its numeric code are separate.
                         ' AutoCompleteCustomSource holds the code for each item at the same index,
-                        ' and the code is -1 unused, 0 real-time, 1 interval, 2 schedule, 3 app.
+                        ' and the code is -1 unused, 0 real-time, 1 schedule, 2 interval, 3 app.
                         ' Both lists must stay aligned.
                         Select Case CInt(cmbBackupMethod.AutoCompleteCustomSource.Item(cmbBackupMethod.SelectedIndex))
                             Case -1
@@ -604,14 +604,14 @@ Partial Public Class SetBackupFrom2
                                 tSetting.BackupMode = enmBackupMode.RealTime
 
                             Case 1
-                                tSetting.BackupMode = enmBackupMode.Interval
+                                tSetting.BackupMode = enmBackupMode.Schedule
 
                             Case 2
-                                tSetting.BackupMode = enmBackupMode.Schedule
+                                tSetting.BackupMode = enmBackupMode.Interval
 
                             Case 3
                                 tSetting.BackupMode = enmBackupMode.App
-                                If tSetting.BackupKind = enmBackupKind.AppData AndAlso _eModeAct = enmActMode.PCPro Then
+                                If tSetting.BackupKind = enmBackupKind.EG AndAlso _eModeAct = enmActMode.PCPro Then
                                     chbVSS.Enabled = False
                                     chbVSS.Visible = False
 
@@ -661,9 +661,9 @@ Partial Public Class SetBackupFrom2
                     End If
             End Select
 
-            ' This runs after the sender-specific step and overrides it. Inter_AP always ends with
+            ' This runs after the sender-specific step and overrides it. SF always ends with
             ' DeleteMode 0 and no shadow-copy box.
-            If tSetting.BackupKind = enmBackupKind.Inter_AP Then
+            If tSetting.BackupKind = enmBackupKind.SF Then
                 chbVSS.Enabled = False
                 chbVSS.Visible = False
                 tSetting.DeleteMode = 0

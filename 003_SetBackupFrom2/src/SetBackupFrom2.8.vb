@@ -22,14 +22,14 @@ Partial Public Class SetBackupFrom2
             ' Reset before searching so that a miss always reports -1.
             index = -1
 
-            If eBackupKind = enmBackupKind.PCFS Then
+            If eBackupKind = enmBackupKind.LD Then
                 Dim start As Integer
                 Select Case _eModeAct
-                    ' In Backup and FS modes the first five entries of tSetting are never matched
-                    ' by path; in the Restore modes every entry is searched. Any other mode leaves
+                    ' In the PC modes the first five entries of tSetting are never matched
+                    ' by path; in the FS modes every entry is searched. Any other mode leaves
                     ' start at 0.
-                    Case enmActMode.Backup, enmActMode.FS : start = 5
-                    Case enmActMode.Restore, enmActMode.RestoreFS : start = 0
+                    Case enmActMode.PC, enmActMode.PCPro : start = 5
+                    Case enmActMode.FS, enmActMode.FSPro : start = 0
                 End Select
 
                 For ix As Integer = start To _tSeparateSetting.tSetting.Count - 1
@@ -113,7 +113,7 @@ Partial Public Class SetBackupFrom2
             cmbBackupMethod.Items.Clear()
             cmbBackupMethod.AutoCompleteCustomSource.Clear()
             Select Case _eModeAct
-                Case enmActMode.Backup, enmActMode.FS
+                Case enmActMode.PC, enmActMode.PCPro
                     ' Level 0 is excluded before Parent is read, because a root node has no
                     ' parent.
                     If e.Node.Level = 1 AndAlso e.Node.Parent.Text = "<その他>" Then
@@ -123,7 +123,7 @@ Partial Public Class SetBackupFrom2
                         cmbBackupMethod.Items.AddRange(BackUpFolderPC)
                         cmbBackupMethod.AutoCompleteCustomSource.AddRange(BackUpItemFolderPC)
                     End If
-                Case enmActMode.Restore, enmActMode.RestoreFS
+                Case enmActMode.FS, enmActMode.FSPro
                     If e.Node.Level = 1 AndAlso e.Node.Parent.Text = "<その他>" Then
                         cmbBackupMethod.Items.AddRange(BackUpFolderFSOther)
                         cmbBackupMethod.AutoCompleteCustomSource.AddRange(BackUpItemFolderFSOther)

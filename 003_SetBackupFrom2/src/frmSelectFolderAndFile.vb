@@ -119,20 +119,20 @@ Public Class frmSelectFolderAndFile
             ' The source path is refreshed only if at least one item stays ticked. Only the
             ' "other" kind keeps the path the user entered.
             If Not (lstFolder.Count + lstFile.Count) = Me.ListViewExclude.Items.Count Then
-                If Not _tSetting.BackupKind = CommonVB.CommonFunc.enmBackupKind.other Then
+                If Not _tSetting.BackupKind = CommonVB.CommonFunc.enmBackupKind.LD Then
                     _tSetting.BackupObject = ""
                 End If
 
                 Select Case _tSetting.BackupKind
-                    Case CommonVB.CommonFunc.enmBackupKind.Desktop
+                    Case CommonVB.CommonFunc.enmBackupKind.DT
                         _tSetting.BackupObject = System.Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
-                    Case CommonVB.CommonFunc.enmBackupKind.MyDocument
+                    Case CommonVB.CommonFunc.enmBackupKind.MD
                         _tSetting.BackupObject = System.Environment.GetFolderPath(Environment.SpecialFolder.Personal)
-                    Case CommonVB.CommonFunc.enmBackupKind.Music
+                    Case CommonVB.CommonFunc.enmBackupKind.MM
                         _tSetting.BackupObject = System.Environment.GetFolderPath(Environment.SpecialFolder.MyMusic)
-                    Case CommonVB.CommonFunc.enmBackupKind.Picture
+                    Case CommonVB.CommonFunc.enmBackupKind.MP
                         _tSetting.BackupObject = System.Environment.GetFolderPath(Environment.SpecialFolder.MyPictures)
-                    Case CommonVB.CommonFunc.enmBackupKind.Vedio
+                    Case CommonVB.CommonFunc.enmBackupKind.MV
                         _tSetting.BackupObject = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(System.Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)), "videos")
                 End Select
             End If
@@ -178,19 +178,19 @@ Public Class frmSelectFolderAndFile
             Dim backupTarget = ""
             Try
                 Select Case _tSetting.BackupKind
-                    Case CommonVB.CommonFunc.enmBackupKind.Desktop
+                    Case CommonVB.CommonFunc.enmBackupKind.DT
                         backupTarget = System.Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
-                    Case CommonVB.CommonFunc.enmBackupKind.MyDocument
+                    Case CommonVB.CommonFunc.enmBackupKind.MD
                         backupTarget = System.Environment.GetFolderPath(Environment.SpecialFolder.Personal)
-                    Case CommonVB.CommonFunc.enmBackupKind.Music
+                    Case CommonVB.CommonFunc.enmBackupKind.MM
                         backupTarget = System.Environment.GetFolderPath(Environment.SpecialFolder.MyMusic)
-                    Case CommonVB.CommonFunc.enmBackupKind.Picture
+                    Case CommonVB.CommonFunc.enmBackupKind.MP
                         backupTarget = System.Environment.GetFolderPath(Environment.SpecialFolder.MyPictures)
-                    Case CommonVB.CommonFunc.enmBackupKind.Vedio
+                    Case CommonVB.CommonFunc.enmBackupKind.MV
                         backupTarget = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(System.Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)), "videos")
                     ' Any kind not matched here leaves backupTarget empty, and the method returns
                     ' with an empty list.
-                    Case CommonVB.CommonFunc.enmBackupKind.other
+                    Case CommonVB.CommonFunc.enmBackupKind.LD
                         backupTarget = _tSetting.BackupObject
                 End Select
             Catch ex As Exception
@@ -253,7 +253,7 @@ Public Class frmSelectFolderAndFile
 
             ' isPathCheck is False only for Desktop with an empty BackupObject. It is passed on to
             ' AddItemToListView2.
-            If _tSetting.BackupKind = CommonVB.CommonFunc.enmBackupKind.Desktop Then
+            If _tSetting.BackupKind = CommonVB.CommonFunc.enmBackupKind.DT Then
                 'Desktopの場合できれば存在チェックを省く
                 If _tSetting.BackupObject = "" Then
                     isPathCheck = False
@@ -276,7 +276,7 @@ Public Class frmSelectFolderAndFile
                 ElseIf CommonVB.CommonFunc.SystemRecoveryFolder.IndexOf(objDir.FullName.Replace(System.IO.Path.GetPathRoot(backupTarget), "")) >= 0 Then
                     '隠しフォルダは無視
                     iErrCount += 1
-                ElseIf _tSetting.BackupKind = enmBackupKind.MyDocument AndAlso (objDir.FullName = System.Environment.GetFolderPath(System.Environment.SpecialFolder.MyMusic) Or _
+                ElseIf _tSetting.BackupKind = enmBackupKind.MD AndAlso (objDir.FullName = System.Environment.GetFolderPath(System.Environment.SpecialFolder.MyMusic) Or _
                         objDir.FullName = System.Environment.GetFolderPath(System.Environment.SpecialFolder.MyPictures)) Then
                     iErrCount += 1
                 Else

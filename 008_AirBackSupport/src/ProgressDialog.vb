@@ -377,6 +377,14 @@ Public Class ProgressDialog
     End Sub
 
     ''' <summary>
+    ''' ProgressDialogを閉じます。closing を立ててから閉じるので、form_Closing はキャンセルにしません。
+    ''' </summary>
+    Public Sub Close()
+        closing = True
+        form.Invoke(New MethodInvoker(AddressOf form.Close))
+    End Sub
+
+    ''' <summary>
     ''' ProgressDialogを閉じます。
     ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -465,7 +473,7 @@ Public Class ProgressDialog
 
     ''' <summary>
     ''' A user close is refused and turned into a cancel request, so the dialog goes away only
-    ''' through Dispose.
+    ''' through Close or Dispose.
     ''' </summary>
     Private Sub form_Closing(ByVal sender As Object, ByVal e As CancelEventArgs)
         If Not closing Then

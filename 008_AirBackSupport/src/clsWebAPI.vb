@@ -21,9 +21,9 @@ Public Class clsWebAPI
 
         Dim URL As String = ""
         If _isDebug Then
-            URL = URL_UPLOAD_D & LKey & "/" & permitNo & ".zip"
+            URL = ApplyHostSetting(URL_UPLOAD_D) & LKey & "/" & permitNo & ".zip"
         Else
-            URL = URL_UPLOAD & LKey & "/" & permitNo & ".zip"
+            URL = ApplyHostSetting(URL_UPLOAD) & LKey & "/" & permitNo & ".zip"
         End If
 
         Try
@@ -348,7 +348,7 @@ Public Class clsWebAPI
         Try
             Dim wClient As WebClient = New WebClient
             Dim enc As System.Text.Encoding = System.Text.Encoding.UTF8
-            Dim objReturn As Byte() = wClient.DownloadData("http://zip.ricollab.jp/" & zipCode & ".json")
+            Dim objReturn As Byte() = wClient.DownloadData(ApplyHostSetting("http://zip.ricollab.jp/" & zipCode & ".json"))
             Dim strbuff As String = enc.GetString(objReturn)
             Dim lines() As String = strbuff.Split(Chr(10))
             For Each line As String In lines

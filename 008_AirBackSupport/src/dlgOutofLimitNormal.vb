@@ -22,9 +22,9 @@ Public Class dlgOutofLimitNormal
         Select Case _eAirBack
             Case clsActivation.enmAirBack.ForPC
                 sAirBack = "Air Back 2 for PC"
-            Case clsActivation.enmAirBack.ForServer
+            Case clsActivation.enmAirBack.ForFS
                 sAirBack = "Air Back 2 for File Server"
-            Case clsActivation.enmAirBack.ForMSSQL
+            Case clsActivation.enmAirBack.ForSQL
                 sAirBack = "Air Back for MSSQL"
         End Select
 

@@ -30,9 +30,9 @@ Public Class dlgOutofLimitPersonal
         Select Case _eAirBack
             Case clsActivation.enmAirBack.ForPC
                 strAirBack = "Air Back Personal"
-            Case clsActivation.enmAirBack.ForFileServer
+            Case clsActivation.enmAirBack.ForFS
                 strAirBack = "Air Back for File Server"
-            Case clsActivation.enmAirBack.ForMSSQL
+            Case clsActivation.enmAirBack.ForSQL
                 strAirBack = "Air Back for MSSQL"
 
         End Select

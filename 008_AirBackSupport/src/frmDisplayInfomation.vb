@@ -303,13 +303,13 @@ Public Class frmDisplayInfomation
             ' The initial value doubles as the path for the AirBack edition and for any edition
             ' not listed below.
             Select Case _eAirBack
-                Case clsActivation.enmAirBack.AirBack
+                Case clsActivation.enmAirBack.ForPC
                     dirPath = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\RI\AirBack\" + Environment.UserName + "\Information"
-                Case clsActivation.enmAirBack.AirBackFS
+                Case clsActivation.enmAirBack.ForFS
                     dirPath = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\RI\AirBackFS\Information"
-                Case clsActivation.enmAirBack.AirBackMSSQL
+                Case clsActivation.enmAirBack.ForSQL
                     dirPath = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\RI\AirBack for MSSQL\Information"
-                Case clsActivation.enmAirBack.AirBackPersonal
+                Case clsActivation.enmAirBack.Personal
                     ' The Personal edition reads from the per-user ApplicationData folder. The
                     ' other editions read from the machine-wide CommonApplicationData folder.
                     dirPath = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) + "\RI\AirBackPersonal\Information"

@@ -192,6 +192,16 @@ Module modActivation
     ''' is replaced by the browser's ProxyServer value. With no host and no browser setting, all
     ''' four are cleared. isWithoutDlgProxy makes every web failure return False.
     ''' </summary>
+    ''' <summary>
+    ''' 環境変数 AIRBACK_WEBAPI_HOST（例 "http://127.0.0.1:8080/"）があれば、固定URLのスキームとホストを
+    ''' その値に置き換えて返す（Web APIの代替サーバに向けるための設定）。無ければ url をそのまま返す。
+    ''' </summary>
+    Public Function ApplyHostSetting(ByVal url As String) As String
+        Dim host As String = Environment.GetEnvironmentVariable("AIRBACK_WEBAPI_HOST")
+        If String.IsNullOrEmpty(host) Then Return url
+        Return host.TrimEnd("/"c) & New Uri(url).PathAndQuery
+    End Function
+
     Public Function IsInternetConnected(ByRef proxyUser As String, ByRef proxyPass As String, ByRef proxyHost As String, ByRef isUseIESetting As Boolean, Optional ByVal isWithoutDlgProxy As Boolean = False) As Boolean
 
         Dim req As System.Net.HttpWebRequest = Nothing
@@ -199,7 +209,7 @@ Module modActivation
 
         Try
             Dim proxyHost2 As String = ""
-            req = DirectCast(WebRequest.Create(URL_HOST), HttpWebRequest)
+            req = DirectCast(WebRequest.Create(ApplyHostSetting(URL_HOST)), HttpWebRequest)
             ' Only the ProxyServer string is taken here. The ProxyEnable flag returned by
             ' IsUseProxyFromIE is not consulted.
             If isUseIESetting = True Then

@@ -553,10 +553,10 @@ Public Class userControlSupport
                 EzCrypt(tmpUrl, buf(0))
                 _apiUrl = Encoding.ASCII.GetString(buf).TrimEnd(Chr(0))
             Else
-                _apiUrl = URL_BASE
+                _apiUrl = ApplyHostSetting(URL_BASE)
             End If
 
-            If _modeDebug Then _apiUrl = URL_BASE_D
+            If _modeDebug Then _apiUrl = ApplyHostSetting(URL_BASE_D)
 
             If _apiUrl = "" Then
                 MessageBox.Show(Me, _
@@ -1622,9 +1622,16 @@ localApplyActivation:
 
             zipCommand = """" & Application.StartupPath & "\zip.exe"" -r """ & sMakeFileName & """ """ & IO.Path.GetFileName(tempZipFolder) & """"
 
-            Shell(zipCommand, AppWinStyle.Hide, True)
+            If IO.File.Exists(IO.Path.Combine(Application.StartupPath, "zip.exe")) Then
+                Shell(zipCommand, AppWinStyle.Hide, True)
+            Else
+                ' zip.exe の無い環境（Mono）では、同じ構成（フォルダ名から始まる）の zip を .NET で作る
+                If IO.File.Exists(sMakeFileName) Then IO.File.Delete(sMakeFileName)
+                IO.Compression.ZipFile.CreateFromDirectory(tempZipFolder, sMakeFileName, IO.Compression.CompressionLevel.Optimal, True)
+            End If
 
-            System.IO.Directory.SetCurrentDirectory(System.Environment.GetFolderPath(System.Environment.SpecialFolder.DesktopDirectory))
+            Dim desktop As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.DesktopDirectory)
+            If IO.Directory.Exists(desktop) Then System.IO.Directory.SetCurrentDirectory(desktop)
             Return True
 
         Catch ex As Exception

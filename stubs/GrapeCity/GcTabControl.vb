@@ -51,6 +51,14 @@ Namespace GrapeCity.Win.Containers
 
     Public Class GcTabControl
         Inherits System.Windows.Forms.TabControl
+        Implements System.ComponentModel.ISupportInitialize
+
+        ' The designers bracket the control with BeginInit/EndInit; nothing is deferred here.
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
 
         Private _Appearance As TabAppearance = TabAppearance.Normal
 

@@ -15,15 +15,17 @@ Public Module TestEnv
     End Property
 
     Public Sub Init()
-        If _root IsNot Nothing Then Exit Sub
-        _root = Path.Combine(Path.GetTempPath(), "airback-tests-" & Process.GetCurrentProcess().Id)
-        For Each v In {"windir", "SystemRoot", "ProgramData", "ProgramFiles", "ProgramFiles(x86)", "APPDATA", "LOCALAPPDATA", "USERPROFILE", "ABNATIVE_DIR"}
-            Dim d = Path.Combine(_root, v.Replace("(", "").Replace(")", ""))
-            Directory.CreateDirectory(d)
-            If Environment.GetEnvironmentVariable(v) Is Nothing OrElse v = "ABNATIVE_DIR" Then Environment.SetEnvironmentVariable(v, d)
-        Next
-        If Environment.GetEnvironmentVariable("SystemDrive") Is Nothing Then Environment.SetEnvironmentVariable("SystemDrive", "C:")
-        Environment.SetEnvironmentVariable("MONO_IOMAP", "all")
+        SyncLock GetType(TestEnv)
+            If _root IsNot Nothing Then Exit Sub
+            Dim root = Path.Combine(Path.GetTempPath(), "airback-tests-" & Process.GetCurrentProcess().Id)
+            For Each v In {"windir", "SystemRoot", "ProgramData", "ProgramFiles", "ProgramFiles(x86)", "APPDATA", "LOCALAPPDATA", "USERPROFILE", "ABNATIVE_DIR"}
+                Dim d = Path.Combine(root, v.Replace("(", "").Replace(")", ""))
+                Directory.CreateDirectory(d)
+                If Environment.GetEnvironmentVariable(v) Is Nothing OrElse v = "ABNATIVE_DIR" Then Environment.SetEnvironmentVariable(v, d)
+            Next
+            If Environment.GetEnvironmentVariable("SystemDrive") Is Nothing Then Environment.SetEnvironmentVariable("SystemDrive", "C:")
+            _root = root
+        End SyncLock
     End Sub
 
     ''' <summary>A new empty folder under the data folder.</summary>

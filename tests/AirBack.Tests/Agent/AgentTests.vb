@@ -6,9 +6,8 @@ Imports CommonVB.CommonFunc
 Imports ReadWriteXML.ReadWriteConfigXML
 
 ''' <summary>
-''' バックアップエージェントの代替 (AirBackAgent.exe) を mono で起動し、ABCommunication.memory で要求して答えを見る。
-''' 共有メモリは clsSharedMemoryForCommunication の配置 (旗 0..7、errorMessage 8、runBackupRequestParam 520、
-''' expirationDate 536、licenseErrorMessage 568) をこのテストで直接読み書きする。
+''' バックアップエージェントの代替 (AirBackAgent.exe) を mono で起動し、プログラムの clsSharedMemoryForCommunication で
+''' 要求して答えを見る。
 ''' </summary>
 Public Class AgentTests
     Private Declare Ansi Function OpenFileMapping Lib "kernel32" Alias "OpenFileMappingA" (ByVal dwDesiredAccess As UInt32, ByVal bInheritHandle As Boolean, ByVal lpName As String) As IntPtr
@@ -16,15 +15,12 @@ Public Class AgentTests
     Private Declare Function UnmapViewOfFile Lib "kernel32" (ByVal lpBaseAddress As IntPtr) As Boolean
     Private Declare Function CloseHandle Lib "kernel32" (ByVal hObject As IntPtr) As Boolean
     Private Const FILE_MAP_ALL_ACCESS As UInt32 = &HF001F
-    Private Const ON_ As Byte = &H31
-    Private Const OFF As Byte = &H30
 
-    ''' <summary>起動したエージェントとその共有メモリ</summary>
+    ''' <summary>起動したエージェントと、プログラム側の通信クラス</summary>
     Private Class Agent
         Implements IDisposable
         Public Proc As Process
-        Public hMap As IntPtr
-        Public pView As IntPtr
+        Public Sm As AirBack.clsSharedMemoryForCommunication
 
         Public Sub New(setDir As String, logDir As String)
             Dim exe As String = Path.Combine(Path.GetDirectoryName(GetType(AgentTests).Assembly.Location), "AirBackAgent.exe")
@@ -32,43 +28,25 @@ Public Class AgentTests
             psi.UseShellExecute = False
             Proc = Process.Start(psi)
             Assert.True(WaitFor(Function()
-                                    hMap = OpenFileMapping(FILE_MAP_ALL_ACCESS, False, "ABCommunication.memory")
-                                    Return hMap <> IntPtr.Zero
+                                    Dim h As IntPtr = OpenFileMapping(FILE_MAP_ALL_ACCESS, False, "ABCommunication.memory")
+                                    If h <> IntPtr.Zero Then CloseHandle(h)
+                                    Return h <> IntPtr.Zero
                                 End Function), "ABCommunication.memory ができない")
-            pView = MapViewOfFile(hMap, FILE_MAP_ALL_ACCESS, 0, 0, 0)
-            Assert.NotEqual(IntPtr.Zero, pView)
-            ' 起動直後の旗の初期化を待つ
-            Assert.True(WaitFor(Function() Flag(5) = OFF))
+            Sm = New AirBack.clsSharedMemoryForCommunication
+            Assert.True(Sm.Alive)
         End Sub
 
-        Public Function Flag(ofs As Integer) As Byte
-            Return Runtime.InteropServices.Marshal.ReadByte(pView, ofs)
-        End Function
-
-        Public Function Text(ofs As Integer, chars As Integer) As String
-            Dim buf(chars * 2 - 1) As Byte
-            Runtime.InteropServices.Marshal.Copy(IntPtr.Add(pView, ofs), buf, 0, buf.Length)
-            Return Encoding.Unicode.GetString(buf).Split(ChrW(0))(0)
-        End Function
-
-        ''' <summary>要求の旗を '1' にし、エージェントが '0' に戻すまで待つ</summary>
-        Public Function Request(ofs As Integer, Optional param As String = Nothing) As Boolean
-            If param IsNot Nothing Then
-                Dim buf(15) As Byte
-                Encoding.Unicode.GetBytes(param, 0, param.Length, buf, 0)
-                Runtime.InteropServices.Marshal.Copy(buf, 0, IntPtr.Add(pView, 520), buf.Length)
-            End If
-            Runtime.InteropServices.Marshal.WriteByte(pView, ofs, ON_)
-            Return WaitFor(Function() Flag(ofs) = OFF)
-        End Function
+        ''' <summary>今すぐバックアップを要求し、エージェントが終えた (IsReadyBackupRequest) のを待つ</summary>
+        Public Sub BackupNow(prefix As String)
+            Assert.True(Sm.BackupNow(prefix))
+            Assert.True(WaitFor(Function() Sm.IsReadyBackupRequest()))
+        End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
             If Not Proc.HasExited Then
-                Runtime.InteropServices.Marshal.WriteByte(pView, 0, ON_)
+                Sm.RequestClose()
                 If Not Proc.WaitForExit(15000) Then Proc.Kill()
             End If
-            UnmapViewOfFile(pView)
-            CloseHandle(hMap)
         End Sub
     End Class
 
@@ -114,20 +92,23 @@ Public Class AgentTests
         Dim dst As String = TestEnv.NewDir("agent-dst")
         WriteSettings(setDir, logDir, dst, TestEnv.NewDir("agent-src1"))
         Using ag As New Agent(setDir, logDir)
-            ' ライセンス確認: 有効なライセンスは無く、保守契約も無い
-            Assert.True(ag.Request(6))
-            Assert.Equal(OFF, ag.Flag(5))
-            Assert.Equal(OFF, ag.Flag(4))
-            Assert.Equal("0000-00-00", ag.Text(536, 16))
-            Assert.NotEqual("", ag.Text(568, 256))
+            ' ライセンス確認: 知らせを消してから確認を頼むと、有効なライセンスは無く保守契約も無いと答え直す
+            ag.Sm.ClearLicenseError()
+            ag.Sm.ChkLicenseRequest()
+            Assert.True(WaitFor(Function() ag.Sm.GetLicenseError() <> ""))
+            Assert.False(ag.Sm.IsValidLicense())
+            Assert.False(ag.Sm.IsPeriodMaintenance())
+            Dim isContract As Boolean = True
+            ag.Sm.GetLimitMentenace(isContract)
+            Assert.False(isContract)
 
-            ' 設定の読み直し: 有効なタスクが 2 つになればモニターも 2 つ
+            ' 設定の読み直し: 有効なタスクが 2 つになればモニター (ABHeadMonitor.memory のタスク数) も 2 つ
             WriteSettings(setDir, logDir, dst, TestEnv.NewDir("agent-src1"), TestEnv.NewDir("agent-src2"))
-            Assert.True(ag.Request(1))
+            Assert.True(ag.Sm.RequestReload())
             Dim hHead As IntPtr = OpenFileMapping(FILE_MAP_ALL_ACCESS, False, "ABHeadMonitor.memory")
             Dim pHead As IntPtr = MapViewOfFile(hHead, FILE_MAP_ALL_ACCESS, 0, 0, 0)
             Assert.Equal("ABMonitor", Runtime.InteropServices.Marshal.PtrToStringAnsi(pHead))
-            Assert.Equal(2, Runtime.InteropServices.Marshal.ReadInt32(pHead, 32))
+            Assert.True(WaitFor(Function() Runtime.InteropServices.Marshal.ReadInt32(pHead, 32) = 2))
             Dim hChild As IntPtr = OpenFileMapping(FILE_MAP_ALL_ACCESS, False, "ABMonitor2.memory")
             Assert.NotEqual(IntPtr.Zero, hChild)
             CloseHandle(hChild)
@@ -135,7 +116,7 @@ Public Class AgentTests
             CloseHandle(hHead)
 
             ' 終了
-            Assert.True(ag.Request(0))
+            Assert.True(ag.Sm.RequestClose())
             Assert.True(ag.Proc.WaitForExit(15000))
             Assert.Equal(0, ag.Proc.ExitCode)
         End Using
@@ -160,7 +141,7 @@ Public Class AgentTests
         Dim statusOf = Function(key As String) File.ReadAllLines(status).First(Function(l) l.StartsWith(key & "=")).Substring(key.Length + 1)
 
         Using ag As New Agent(setDir, logDir)
-            Assert.True(ag.Request(2, "00000"))
+            ag.BackupNow("00000")
             ' 世代 00 にバックアップ元のパスの形で写る (除外の *.lnk は写らない)
             Dim gen00 As String = Path.Combine(dst, "RI", "$AFS", "LD", "00", ChangeShareToBackupPath(src))
             Assert.Equal("a", File.ReadAllText(Path.Combine(gen00, "a.txt")))
@@ -170,12 +151,17 @@ Public Class AgentTests
             Assert.Equal("3,0,1,", statusOf("LD" & prefixes(0)))
             Assert.Equal("0,1,0,", statusOf("LD" & prefixes(1)))
             ' バックアップ元が無い失敗はエラーとして知らせる
-            Assert.Equal(ON_, ag.Flag(3))
-            Assert.NotEqual("", ag.Text(8, 256))
+            Dim errFindFlag As Byte = 0
+            Dim errMessage As String = ""
+            Assert.True(WaitFor(Function()
+                                    ag.Sm.GetErrorInfo(errFindFlag, errMessage)
+                                    Return errFindFlag = AscW("1"c)
+                                End Function))
+            Assert.NotEqual("", errMessage)
 
             ' 1 つだけ変えて、そのタスクだけ今すぐバックアップ: 変わったファイルだけ写り、その日の数に足される
             File.WriteAllText(Path.Combine(src, "b.txt"), "bb")
-            Assert.True(ag.Request(2, prefixes(0)))
+            ag.BackupNow(prefixes(0))
             Assert.Equal("bb", File.ReadAllText(Path.Combine(gen00, "b.txt")))
             Assert.Equal("4,0,1,", statusOf("LD" & prefixes(0)))
             Assert.Equal("0,1,0,", statusOf("LD" & prefixes(1)))

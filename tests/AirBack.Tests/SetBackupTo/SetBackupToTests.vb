@@ -21,7 +21,7 @@ Public Class SetBackupToTests
         frm.Show()
         Dim watch As New Timer With {.Interval = 200}
         AddHandler watch.Tick, Sub() CloseBoxes()
-        AddHandler frm.FormClosed, Sub() watch.Dispose()
+        AddHandler frm.Disposed, Sub() watch.Dispose()
         watch.Start()
         Return frm
     End Function
