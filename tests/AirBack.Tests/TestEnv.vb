@@ -23,6 +23,8 @@ Public Module TestEnv
                 Directory.CreateDirectory(d)
                 If Environment.GetEnvironmentVariable(v) Is Nothing OrElse v = "ABNATIVE_DIR" Then Environment.SetEnvironmentVariable(v, d)
             Next
+            ' HKLM/HKCU は Mono のファイル版レジストリ: 最初のレジストリアクセスより前にテスト用のフォルダにする
+            If Environment.GetEnvironmentVariable("MONO_REGISTRY_PATH") Is Nothing Then Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Path.Combine(root, "registry"))
             If Environment.GetEnvironmentVariable("SystemDrive") Is Nothing Then Environment.SetEnvironmentVariable("SystemDrive", "C:")
             _root = root
         End SyncLock

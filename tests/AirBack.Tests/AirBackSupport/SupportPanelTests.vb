@@ -23,35 +23,17 @@ Public Class SupportPanelTests
     Private ReadOnly _handled As New Dictionary(Of Form, Integer)
     Private _onDialog As Action(Of Form, Integer)
     Private ReadOnly _stub As Process
-    Private _wm As Process
     Private ReadOnly _data As String
     Private ReadOnly _ini As String
     Private ReadOnly _logDir As String
 
     Public Sub New()
         TestEnv.Init()
-        ' HKLM は Mono のファイル版レジストリ: このテスト用のフォルダにする（最初のレジストリアクセスより前に）
-        If Environment.GetEnvironmentVariable("MONO_REGISTRY_PATH") Is Nothing Then
-            Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Path.Combine(TestEnv.Root, "registry"))
-        End If
         SetLicenceKey(Nothing)
 
         _data = TestEnv.NewDir("webapi")
         Dim port As Integer = FreePort()
-        Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "WebApiStub.exe")
-        _stub = Process.Start(New ProcessStartInfo("mono", """" & exe & """ " & port & " """ & _data & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Dim host As String = "http://127.0.0.1:" & port & "/"
-        For i As Integer = 1 To 100
-            Try
-                Dim req As HttpWebRequest = DirectCast(WebRequest.Create(host), HttpWebRequest)
-                req.Method = "HEAD"
-                req.GetResponse().Close()
-                Exit For
-            Catch ex As WebException
-                Threading.Thread.Sleep(100)
-            End Try
-        Next
-        Environment.SetEnvironmentVariable("AIRBACK_WEBAPI_HOST", host)
 
         ' ini: [Download] url は EzCrypt した API の基底URL、[Folder] はサポートデータの収集元
         Dim dir As String = TestEnv.NewDir("support")
@@ -64,12 +46,26 @@ Public Class SupportPanelTests
         CommonVB.CommonFunc.EzCrypt(url, buf(0))
         File.WriteAllText(_ini, "[Download]" & vbLf & "url=" & Text.Encoding.ASCII.GetString(buf) & vbLf & _
                                 "[Folder]" & vbLf & "Log=" & _logDir & vbLf & "Set=" & dir & vbLf)
+
+        ' 代替サーバはこのテストが起動し、Dispose で止める
+        _stub = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "WebApiStub.exe") & """ " & port & " """ & _data & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        _stub.BeginOutputReadLine()
+        For i As Integer = 1 To 100
+            Try
+                Dim req As HttpWebRequest = DirectCast(WebRequest.Create(host), HttpWebRequest)
+                req.Method = "HEAD"
+                req.GetResponse().Close()
+                Exit For
+            Catch ex As WebException
+                Threading.Thread.Sleep(100)
+            End Try
+        Next
+        Environment.SetEnvironmentVariable("AIRBACK_WEBAPI_HOST", host)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         SetLicenceKey(Nothing)
         If Not _stub.HasExited Then _stub.Kill()
-        If _wm IsNot Nothing AndAlso Not _wm.HasExited Then _wm.Kill()
     End Sub
 
 #Region "helpers"
@@ -99,7 +95,7 @@ Public Class SupportPanelTests
         frm.Show()
         Dim watch As New Timer With {.Interval = 150}
         AddHandler watch.Tick, Sub() Robot()
-        AddHandler frm.FormClosed, Sub() watch.Dispose()
+        AddHandler frm.Disposed, Sub() watch.Dispose()
         watch.Start()
 
         Dim timeLimit As Ucs.enmTimeLimit
@@ -138,8 +134,10 @@ Public Class SupportPanelTests
         Return CType(ctl.Controls.Find(name, True)(0), T)
     End Function
 
+    ''' <summary>ボタンを押す（タイマーの外で: 押した先の MessageBox もタイマーで閉じられるように）</summary>
     Private Shared Sub Click(ctl As Control, name As String)
-        Find(Of Button)(ctl, name).PerformClick()
+        Dim btn As Button = Find(Of Button)(ctl, name)
+        ctl.BeginInvoke(New MethodInvoker(AddressOf btn.PerformClick))
     End Sub
 
     ''' <summary>サポートデータの収集（AirBack の clsCopySupportFiles の代わり）: ini と期間内のログ</summary>
@@ -204,7 +202,7 @@ Public Class SupportPanelTests
                 Find(Of TextBox)(ucs, "txtKey1" & (i + 1)).Text = _lkey(i)
             Next
 
-            Click(ucs, "btnActivation")
+            Find(Of Button)(ucs, "btnActivation").PerformClick()
             Assert.Single(_boxes)
             Assert.Contains("アクティベーションできません", _boxes(0))
 
@@ -221,7 +219,7 @@ Public Class SupportPanelTests
                                 Click(f, "Cancel_Button")
                             End If
                         End Sub
-            Click(ucs, "btnActivation")
+            Find(Of Button)(ucs, "btnActivation").PerformClick()
             Assert.True(offline)
             Assert.Equal(2, _boxes.Count)
             Assert.Contains("入力されたアクティベーションキーに誤りがあります。", _boxes(1))
@@ -282,13 +280,6 @@ Public Class SupportPanelTests
     <Fact>
     Public Sub SupportData_IsZippedThroughCollector_AndUploaded()
         SetLicenceKey(LKEY_LINE)
-        ' ProgressDialog は Activated を待つのでウィンドウマネージャが要る
-        Try
-            _wm = Process.Start(New ProcessStartInfo("openbox") With {.UseShellExecute = False, .RedirectStandardError = True})
-        Catch ex As System.ComponentModel.Win32Exception
-            _wm = Process.Start(New ProcessStartInfo("twm") With {.UseShellExecute = False, .RedirectStandardError = True})
-        End Try
-        Threading.Thread.Sleep(1000)
 
         Dim outPath As String = Path.Combine(TestEnv.NewDir("out"), "support.zip")
         Dim ucs As New Ucs
@@ -305,7 +296,7 @@ Public Class SupportPanelTests
                                 ' SaveFileDialog: ファイル名の欄に入れて保存
                                 Dim names = f.Controls.OfType(Of ComboBox)().Where(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
                                 names.First().Text = outPath
-                                CType(f.AcceptButton, Button).PerformClick()
+                                f.BeginInvoke(New MethodInvoker(AddressOf CType(f.AcceptButton, Button).PerformClick))
                             End If
                         End Sub
             GetType(Ucs).GetMethod("MakeSupportData", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ucs, Nothing)
@@ -317,9 +308,10 @@ Public Class SupportPanelTests
         Assert.Contains("サポートNo.：000001", _boxes(1))
 
         Using zip = ZipFile.OpenRead(outPath)
+            ' 一時フォルダ名から始まる（MONO_IOMAP なしの Mono では "RI\AirBack\SupportData" が一つのフォルダ名）
             Dim names = zip.Entries.Select(Function(e) e.FullName.Replace("\", "/")).ToList()
-            Assert.Contains("SupportData/AirBack.ini", names)
-            Assert.Contains("SupportData/log/op_" & Today.ToString("yyyyMMdd") & ".log", names)
+            Assert.Single(names, Function(n) n.EndsWith("SupportData/AirBack.ini"))
+            Assert.Single(names, Function(n) n.EndsWith("SupportData/log/op_" & Today.ToString("yyyyMMdd") & ".log"))
             Using r As New StreamReader(zip.Entries.First(Function(e) e.FullName.EndsWith("licence.txt")).Open())
                 Assert.Equal(LKEY_LINE, r.ReadLine())
             End Using
