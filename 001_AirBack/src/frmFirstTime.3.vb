@@ -50,8 +50,8 @@ Partial Public Class frmFirstTime
                     Dim DI() As DriveInfo = DriveInfo.GetDrives()
                     For ii As Integer = 0 To DI.Length - 1
                         Dim strDriveLetter As String = DI(ii).Name.Substring(0, 1).ToUpper
-                        ' A and B would give a negative index.
-                        If strDriveLetter = "A" Or strDriveLetter = "B" Then
+                        ' A, B (and "/" under Mono) would give an index outside C to Z.
+                        If strDriveLetter < "C" Or strDriveLetter > "Z" Then
                             Continue For
                         End If
                         ' Only removable and fixed drives are tracked; optical and network drives
@@ -80,7 +80,7 @@ Partial Public Class frmFirstTime
                 Dim DiNow() As DriveInfo = DriveInfo.GetDrives()
                 For ii As Integer = 0 To DiNow.Length - 1
                     Dim strDriveLetter As String = DiNow(ii).Name.Substring(0, 1).ToUpper
-                    If strDriveLetter = "A" Or strDriveLetter = "B" Then
+                    If strDriveLetter < "C" Or strDriveLetter > "Z" Then
                         Continue For
                     End If
                     If ((DiNow(ii).DriveType = DriveType.Removable) Or (DiNow(ii).DriveType = DriveType.Fixed)) Then

@@ -249,8 +249,8 @@ Partial Public Class frmHome
             ' On the first tick both snapshots are filled from the same scan, so that tick finds
             ' no difference and refreshes nothing.
             If _lstDrivesSave Is Nothing And _lstDrivesNow Is Nothing Then
-                ' There are 24 slots, for drive letters C to Z. A and B are skipped below, which
-                ' keeps the index from going negative.
+                ' There are 24 slots, for drive letters C to Z. Any other name (A, B, or "/" under
+                ' Mono) is skipped below, which keeps the index inside the slots.
                 ReDim _lstDrivesSave(23)
                 ReDim _lstDrivesNow(23)
                 For j As Integer = 0 To _lstDrivesSave.Length - 1
@@ -260,7 +260,7 @@ Partial Public Class frmHome
                 Dim drvs() As IO.DriveInfo = IO.DriveInfo.GetDrives()
                 For Each drv As IO.DriveInfo In drvs
                     xdrive = drv.Name.Substring(0, 1).ToUpper
-                    If xdrive <> "A" And xdrive <> "B" Then
+                    If xdrive >= "C" And xdrive <= "Z" Then
                         If drv.DriveType = IO.DriveType.Removable Or drv.DriveType = IO.DriveType.Fixed Then
                             ' The slot index is the letter's offset from C, so "E:\" gives 2.
                             i = Asc(xdrive) - AscW("C"c)
@@ -281,7 +281,7 @@ Partial Public Class frmHome
             Dim drvs2() As IO.DriveInfo = IO.DriveInfo.GetDrives()
             For Each drv As IO.DriveInfo In drvs2
                 xdrive = drv.Name.Substring(0, 1).ToUpper
-                If xdrive <> "A" And xdrive <> "B" Then
+                If xdrive >= "C" And xdrive <= "Z" Then
                     If drv.DriveType = IO.DriveType.Removable Or drv.DriveType = IO.DriveType.Fixed Then
                         i = Asc(xdrive) - AscW("C"c)
                         _lstDrivesNow(i).isRecognized = True

@@ -156,18 +156,18 @@ Module modActivation
     ''' Auto binds to the Unicode entry point on NT-family Windows.
     ''' </summary>
     Private Declare Auto Function GetPrivateProfileString Lib "KERNEL32.DLL" ( _
-                                                          ByVal lpAppName As String, _
-                                                          ByVal lpKeyName As String, _
-                                                          ByVal lpDefault As String, _
+                                                          <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPTStr)> ByVal lpAppName As String, _
+                                                          <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPTStr)> ByVal lpKeyName As String, _
+                                                          <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPTStr)> ByVal lpDefault As String, _
                                                           ByVal lpReturnedString As System.Text.StringBuilder, _
                                                           ByVal nSize As Integer, _
-                                                          ByVal iniFilename As String) As Integer
+                                                          <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPTStr)> ByVal iniFilename As String) As Integer
 
     Private Declare Auto Function WritePrivateProfileString Lib "KERNEL32.DLL" ( _
-                                                          ByVal lpApplicationName As String, _
-                                                          ByVal lpKeyName As String, _
-                                                          ByVal lpString As String, _
-                                                          ByVal lpFilename As String) As Boolean
+                                                          <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPTStr)> ByVal lpApplicationName As String, _
+                                                          <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPTStr)> ByVal lpKeyName As String, _
+                                                          <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPTStr)> ByVal lpString As String, _
+                                                          <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPTStr)> ByVal lpFilename As String) As Boolean
 #End Region
 
 #Region "イベント"

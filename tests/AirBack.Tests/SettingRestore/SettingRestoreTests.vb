@@ -1,0 +1,209 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports Xunit
+Imports CommonVB.CommonFunc
+Imports ReadWriteXML.ReadWriteConfigXML
+
+''' <summary>
+''' リストアツール: AirBackRestore の画面 (frmAirBackRestore) が SettingRestore を AirBackRestore モードで載せる。
+''' バックアップはテストが &lt;dst&gt;\RI\$AFS\LD\NN\&lt;元のパス&gt;\ に置き、設定は AirBack と同じく
+''' &lt;set&gt;\AirBack.xml と &lt;dst&gt;\RI\&lt;ユーザー名&gt;\AirBack.xml に ReadWriteConfigXML.Write で書く。
+''' 出てくる MessageBox・ダイアログはタイマーで答えて記録する (MessageBox は OK)。
+''' </summary>
+<Collection("WinForms")>
+Public Class SettingRestoreTests
+
+    Private ReadOnly _boxes As New List(Of String)
+    Private ReadOnly _handled As New HashSet(Of Form)
+    '暗号パスワードの入力ダイアログに入れる文字
+    Private _passPhrase As String = ""
+    'frmSearch が開いた時の処理
+    Private _onSearch As Action(Of Form) = Nothing
+
+    Private _src, _dst, _set, _log As String
+
+    ''' <summary>元のフォルダ src (sub\ を含む) の 2 世代分のバックアップと設定を作る</summary>
+    Private Sub MakeBackup(Optional passPhrase As String = "")
+        TestEnv.Init()
+        _src = TestEnv.NewDir("sr-src")
+        _dst = TestEnv.NewDir("sr-dst")
+        _set = TestEnv.NewDir("sr-set")
+        _log = TestEnv.NewDir("sr-log")
+        Dim gen0 = Path.Combine(_dst, "RI", "$AFS", "LD", "00", ChangeShareToBackupPath(_src))
+        Dim gen1 = Path.Combine(_dst, "RI", "$AFS", "LD", "01", ChangeShareToBackupPath(_src))
+        Directory.CreateDirectory(Path.Combine(gen0, "sub"))
+        File.WriteAllText(Path.Combine(gen0, "report.txt"), "v2")
+        File.WriteAllText(Path.Combine(gen0, "sub", "memo.txt"), "memo")
+        Directory.CreateDirectory(gen1)
+        File.WriteAllText(Path.Combine(gen1, "report.txt"), "v1")
+        File.WriteAllText(Path.Combine(gen1, "old.txt"), "old")
+
+        Dim main As New clsSettingMain
+        main.Initialize()
+        Dim sf As New clsSeparateFile
+        sf.Initialize()
+        sf.BackupToFolder = _dst
+        If passPhrase <> "" Then
+            sf.IsEncryption = True
+            sf.PassPhrase = DoEncryptPassphrase(passPhrase)
+        End If
+        main.AddSeparateFile(sf)
+        Dim sep As New clsSeparateSettings
+        sep.Initialize()
+        Dim task As New clsSetting
+        task.Initialize(enmBackupKind.LD)
+        task.IsDoAct = True
+        task.BackupObject = _src
+        sep.AddSetting(task)
+        Dim rw As New ReadWriteXML.ReadWriteConfigXML(_set, _log, ReadWriteXML.ReadWriteConfigXML.enmMode.ForPC)
+        Dim msg As String = ""
+        Assert.True(rw.Write(_set, main, {sep}, msg), msg)
+        Assert.True(rw.Write(_set, main, {sep}, msg, True, 0), msg)
+    End Sub
+
+    ''' <summary>AirBackRestore の画面を開き、元のフォルダのノードを選ぶ</summary>
+    Private Function Open() As Form
+        Dim frm As New AirBackRestore.frmAirBackRestore(_set, _log, {"1", "2", "3", "4"})
+        Dim watch As New Timer With {.Interval = 200}
+        AddHandler watch.Tick, Sub() AnswerDialogs()
+        AddHandler frm.Disposed, Sub() watch.Dispose()
+        watch.Start()
+        frm.Show()
+        Dim tree = Find(Of TreeView)(frm, "TreeViewRestore")
+        tree.SelectedNode = tree.Nodes(_src)
+        Return frm
+    End Function
+
+    Private Sub AnswerDialogs()
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If Not _handled.Add(f) Then Continue For
+            Select Case True
+                Case f.GetType().Name.Contains("MessageBox")
+                    Dim fld = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                    _boxes.Add(If(fld Is Nothing, "", CStr(fld.GetValue(f))))
+                    f.DialogResult = DialogResult.OK
+                Case TypeOf f Is SettingRestore.dlgResult
+                    _boxes.Add("result F:" & Count(f, "F") & " D:" & Count(f, "D"))
+                    f.Close()
+                Case TypeOf f Is SettingRestore.dlgDeleteReadonly
+                    Find(Of Button)(f, "btnAll").PerformClick()
+                Case TypeOf f Is SettingRestore.dlgInputPassPhrase
+                    Find(Of TextBox)(f, "txtPassphrese").Text = _passPhrase
+                    Find(Of Button)(f, "OK_Button").PerformClick()
+                Case TypeOf f Is SettingRestore.frmSearch
+                    _onSearch(f)
+                    f.Close()
+            End Select
+        Next
+    End Sub
+
+    Private Shared Function Count(f As Form, kind As String) As String
+        Return Find(Of Label)(f, "lblSum" & kind).Text & "/" & Find(Of Label)(f, "lblOk" & kind).Text & "/" & Find(Of Label)(f, "lblNg" & kind).Text
+    End Function
+
+    Private Shared Function Find(Of T As Control)(ctl As Control, name As String) As T
+        Return CType(ctl.Controls.Find(name, True)(0), T)
+    End Function
+
+    Private Shared Function Items(frm As Form) As List(Of String)
+        Return Find(Of ListView)(frm, "ListViewRestore").Items.Cast(Of ListViewItem).Select(Function(i) i.Text).OrderBy(Function(s) s).ToList()
+    End Function
+
+    Private Shared Sub Check(frm As Form, name As String)
+        Find(Of ListView)(frm, "ListViewRestore").Items.Cast(Of ListViewItem).First(Function(i) i.Text = name).Checked = True
+    End Sub
+
+    ''' <summary>バックアップしたフォルダをツリーに出し、最新と 1 世代前の中身を一覧に出す</summary>
+    <Fact>
+    Public Sub ListsBackedUpFolderAndGenerations()
+        MakeBackup()
+        Using frm = Open()
+            Dim node = Find(Of TreeView)(frm, "TreeViewRestore").SelectedNode
+            Assert.Equal("ローカルディスク<" & _src & ">", node.Text)
+            Assert.Equal({"sub"}, node.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray())
+            Assert.Equal({"report.txt", "sub"}, Items(frm))
+            Assert.Equal("1", Find(Of Label)(frm, "lblMax").Text)
+
+            Find(Of Button)(frm, "btnNext").PerformClick()
+            Assert.Equal("1世代前", Find(Of Label)(frm, "lblGeneration").Text)
+            Assert.Equal({"old.txt", "report.txt"}, Items(frm))
+            Assert.False(Find(Of Button)(frm, "btnNext").Enabled)
+            Assert.Empty(_boxes)
+        End Using
+    End Sub
+
+    ''' <summary>選んだファイルを元の場所と別のフォルダにリストアし、結果の件数を出す</summary>
+    <Fact>
+    Public Sub RestoresChosenFileToOriginalPlaceAndToAnotherFolder()
+        MakeBackup()
+        Using frm = Open()
+            Check(frm, "report.txt")
+            Find(Of RadioButton)(frm, "rdbRestoreSelect1").Checked = True
+            Find(Of Button)(frm, "btnDoRestore").PerformClick()
+            Assert.Equal("v2", File.ReadAllText(Path.Combine(_src, "report.txt")))
+            Assert.False(File.Exists(Path.Combine(_src, "sub", "memo.txt")))
+
+            Dim other = TestEnv.NewDir("sr-other")
+            Find(Of RadioButton)(frm, "rdbRestoreSelect2").Checked = True
+            Find(Of TextBox)(frm, "txtRestoreFolderPath").Text = other
+            Find(Of Button)(frm, "btnDoRestore").PerformClick()
+            Assert.Equal("v2", File.ReadAllText(Path.Combine(other, "report.txt")))
+            Assert.Equal({"リストアを実行しますか？", "result F:1/1/0 D:0/0/0", "リストアを実行しますか？", "result F:1/1/0 D:0/0/0"}, _boxes)
+        End Using
+    End Sub
+
+    ''' <summary>選んだファイルをバックアップから削除し、結果の件数を出して一覧を更新する</summary>
+    <Fact>
+    Public Sub DeletesChosenFileFromBackup()
+        MakeBackup()
+        Using frm = Open()
+            Check(frm, "report.txt")
+            Find(Of Button)(frm, "btnDoDelete").PerformClick()
+            Assert.False(File.Exists(Path.Combine(_dst, "RI", "$AFS", "LD", "00", ChangeShareToBackupPath(_src), "report.txt")))
+            Assert.True(File.Exists(Path.Combine(_dst, "RI", "$AFS", "LD", "01", ChangeShareToBackupPath(_src), "report.txt")))
+            Assert.Equal({"result F:1/1/0 D:0/0/0"}, _boxes)
+            Assert.Equal({"sub"}, Items(frm))
+        End Using
+    End Sub
+
+    ''' <summary>検索はファイル名で全世代から探し、世代を添えて出す</summary>
+    <Fact>
+    Public Sub SearchFindsFileByNameInEveryGeneration()
+        MakeBackup()
+        Dim hits As New List(Of String)
+        _onSearch = Sub(f)
+                        Find(Of TextBox)(f, "txtFreeWord").Text = "report"
+                        Find(Of Button)(f, "btnDoSearch").PerformClick()
+                        For Each it As ListViewItem In Find(Of ListView)(f, "ListViewResult").Items
+                            hits.Add(it.Text & " " & it.SubItems(4).Text)
+                        Next
+                    End Sub
+        Using frm = Open()
+            Find(Of Button)(frm, "btnSearch").PerformClick()
+            hits.Sort()
+            Assert.Equal({"report.txt 00", "report.txt 01"}, hits)
+            Assert.Equal({"検索が終了しました。"}, _boxes)
+        End Using
+    End Sub
+
+    ''' <summary>暗号化したバックアップ先は暗号パスワードが違うとリストアしない (正しいとする)</summary>
+    <Fact>
+    Public Sub WrongPassphraseForEncryptedDestinationIsRefused()
+        MakeBackup("right-Pass1")
+        Using frm = Open()
+            Dim other = TestEnv.NewDir("sr-enc")
+            Check(frm, "report.txt")
+            Find(Of TextBox)(frm, "txtRestoreFolderPath").Text = other
+            _passPhrase = "wrong"
+            Find(Of Button)(frm, "btnDoRestore").PerformClick()
+            Assert.False(File.Exists(Path.Combine(other, "report.txt")))
+            Assert.Equal({"暗号パスワードが一致しません。"}, _boxes)
+
+            _passPhrase = "right-Pass1"
+            Find(Of Button)(frm, "btnDoRestore").PerformClick()
+            Assert.Equal("v2", File.ReadAllText(Path.Combine(other, "report.txt")))
+            Assert.Equal("right-Pass1", SettingRestore.modRestore._inputPassPhrase)
+        End Using
+    End Sub
+
+End Class
