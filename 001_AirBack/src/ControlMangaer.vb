@@ -80,8 +80,8 @@ Public Class TabMangerForGC
     End Sub
     Public Sub RemoveTabPage(ByVal index As Integer)
         Try
+            _tabControl.TabPages.Remove(_tabPageInfos(index).TabPage)
             _tabPageInfos.RemoveAt(index)
-            _tabControl.TabPages.RemoveAt(0)
         Catch ex As Exception
             Throw New ApplicationException(ex.Message & vbCrLf & System.Reflection.MethodBase.GetCurrentMethod().Name)
         End Try

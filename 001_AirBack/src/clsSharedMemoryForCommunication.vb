@@ -188,11 +188,11 @@ Public Class clsSharedMemoryForCommunication
         errorFindFlag = _tABCommunicationMemmapInfo.errFindFlag
         errorMessage = _tABCommunicationMemmapInfo.errorMessage
         _tmrInterval.Enabled = True
+        Return True
     End Function
     ''' <summary>
     ''' With the flag at '0' only the cached message is cleared and nothing is written.
-    ''' Otherwise the flag becomes '9' (error, waiting for the user) and the record is written
-    ''' back.
+    ''' Otherwise the flag becomes '0' (cleared) and the record is written back.
     ''' </summary>
     Public Function ClearErrorInfor(Optional ByRef errMsg As String = "") As Boolean
         _tmrInterval.Stop()
@@ -202,7 +202,7 @@ Public Class clsSharedMemoryForCommunication
             Return True
         Else
             _tABCommunicationMemmapInfo.errorMessage = ""
-            _tABCommunicationMemmapInfo.errFindFlag = Byte_9
+            _tABCommunicationMemmapInfo.errFindFlag = Byte_0
             SetFileMapData(_tABCommunicationMemmapInfo, _lpFileMap, errMsg)
             _tmrInterval.Enabled = True
             Return True

@@ -155,7 +155,7 @@ Partial Public Class frmFirstTime
                                 Me.btnFinish.Enabled = True
                                 _isPushedSkip = False
                             Case enmPage.ManagePanel5
-                            Case enmPage.ManagePanel6
+                            Case enmPage.ManagePanel7
                                 '送信設定パネル
                                 If (Me.rdbReport3.Checked) OrElse (Me.btnSendTest.BackColor <> Color.White) Then
                                     '自動設定不要OR済み
@@ -165,8 +165,8 @@ Partial Public Class frmFirstTime
                                           "もしくはレポート送信無にしてください。", "AirBack 注意", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                                     Exit Sub
                                 End If
-                                ' The mail page is the last step. Next is disabled and Finish
-                                ' becomes "保存" (save).
+                                ' Leaving the mail page onto the summary, the last step. Next is
+                                ' disabled and Finish becomes "保存" (save).
                                 Me.btnNext.Enabled = False
                                 Me.btnFinish.Text = "保存"
                                 Me.btnFinish.Visible = True
@@ -255,15 +255,16 @@ Partial Public Class frmFirstTime
 
             'ドライブ設定・メール設定パネルから「保存」の場合、
             ePageNext = Me.GetNextPage(_ePage)
-            ' Only a next page of ManagePanel1, 5 or 6 gets past this check. ManagePanel1 as the
+            ' Only a next page of ManagePanel1, 4 or 5 gets past this check. ManagePanel1 as the
             ' next page is the save step handled below.
             If (ePageNext <> enmPage.ManagePanel1) And _
-                (ePageNext <> enmPage.ManagePanel5) And _
-                (ePageNext <> enmPage.ManagePanel6) Then Exit Sub
+                (ePageNext <> enmPage.ManagePanel4) And _
+                (ePageNext <> enmPage.ManagePanel5) Then Exit Sub
 
             Select Case ePageNext
                 Case enmPage.ManagePanel4
                     _isPushedSkip = True
+                    _ePage = Me.GetNextPage(_ePage)
                     _ePage = Me.GetNextPage(_ePage)
                     _ePage = Me.GetNextPage(_ePage)
                     _ePage = Me.GetNextPage(_ePage)
@@ -279,6 +280,7 @@ Partial Public Class frmFirstTime
                 Case enmPage.ManagePanel5
                     ' The skip flag lets Prev return over the pages that were jumped.
                     _isPushedSkip = True
+                    _ePage = Me.GetNextPage(_ePage)
                     _ePage = Me.GetNextPage(_ePage)
                     _ePage = Me.GetNextPage(_ePage)
                     Me.ChangePanel(_ePage)

@@ -419,6 +419,7 @@ Partial Public Class frmHome
         Try
             Dim strExePath As String
             strExePath = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles)
+            If strExePath = "" Then strExePath = If(Environment.GetEnvironmentVariable("ProgramFiles"), "")   ' Mono: GetFolderPath(ProgramFiles) は ""
             ' A 32-bit process gets "Program Files (x86)" on 64-bit Windows. Removing the suffix
             ' points at the 64-bit folder, where the image backup program is looked for.
             strExePath = strExePath.Replace(" (x86)", "")

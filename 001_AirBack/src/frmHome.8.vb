@@ -440,7 +440,7 @@ Partial Public Class frmHome
 #End Region
 
 #Region "通話後 画面 関連"
-    Private Sub UserControlSupport_SetLKey(ByVal LKey() As String)
+    Private Sub UserControlSupport_SetLKey(ByVal LKey() As String) Handles UserControlSupport.SetLKey
         Try
             If LKey Is Nothing Then
                 Exit Sub

@@ -826,23 +826,23 @@ NextTarget:
                 System.IO.Directory.CreateDirectory(AddFolderSlash(copyPath))
             End If
             ' Files go into copyPath\AirBackRestore and its "ja" subfolder, and existing files are
-            ' overwritten. If any file is missing, copying stops with False and the files already
-            ' copied stay.
+            ' overwritten. On Windows, if any file is missing, copying stops with False and the files
+            ' already copied stay; elsewhere the files this build does not have are skipped.
             copyPath = System.IO.Path.Combine(copyPath, "AirBackRestore")
             If System.IO.Directory.Exists(copyPath) = False Then
                 System.IO.Directory.CreateDirectory(AddFolderSlash(copyPath))
             End If
             strFrom = System.IO.Path.GetDirectoryName(System.Windows.Forms.Application.ExecutablePath)
-            System.IO.File.Copy(System.IO.Path.Combine(strFrom, "CommonVB.dll"), System.IO.Path.Combine(copyPath, "CommonVB.dll"), True)
-            System.IO.File.Copy(System.IO.Path.Combine(strFrom, "AccessLog.dll"), System.IO.Path.Combine(copyPath, "AccessLog.dll"), True)
-            System.IO.File.Copy(System.IO.Path.Combine(strFrom, "ReadWriteXML.dll"), System.IO.Path.Combine(copyPath, "ReadWriteXML.dll"), True)
-            System.IO.File.Copy(System.IO.Path.Combine(strFrom, "AirBackCommons.dll"), System.IO.Path.Combine(copyPath, "AirBackCommons.dll"), True)
-            System.IO.File.Copy(System.IO.Path.Combine(strFrom, "AirBackMailerDll.dll"), System.IO.Path.Combine(copyPath, "AirBackMailerDll.dll"), True)
-            System.IO.File.Copy(System.IO.Path.Combine(strFrom, "zlib1.dll"), System.IO.Path.Combine(copyPath, "zlib1.dll"), True)
-            System.IO.File.Copy(System.IO.Path.Combine(strFrom, "AirBackRestore.exe"), System.IO.Path.Combine(copyPath, "AirBackRestore.exe"), True)
-            System.IO.File.Copy(System.IO.Path.Combine(strFrom, "AirBackRestore.exe.config"), System.IO.Path.Combine(copyPath, "AirBackRestore.exe.config"), True)
-            System.IO.File.Copy(System.IO.Path.Combine(strFrom, "GrapeCity.Framework.PlusPak.v22.dll"), System.IO.Path.Combine(copyPath, "GrapeCity.Framework.PlusPak.v22.dll"), True)
-            System.IO.File.Copy(System.IO.Path.Combine(strFrom, "GrapeCity.Win.PlusPak.v70.dll"), System.IO.Path.Combine(copyPath, "GrapeCity.Win.PlusPak.v70.dll"), True)
+            CopyIfExists(System.IO.Path.Combine(strFrom, "CommonVB.dll"), System.IO.Path.Combine(copyPath, "CommonVB.dll"))
+            CopyIfExists(System.IO.Path.Combine(strFrom, "AccessLog.dll"), System.IO.Path.Combine(copyPath, "AccessLog.dll"))
+            CopyIfExists(System.IO.Path.Combine(strFrom, "ReadWriteXML.dll"), System.IO.Path.Combine(copyPath, "ReadWriteXML.dll"))
+            CopyIfExists(System.IO.Path.Combine(strFrom, "AirBackCommons.dll"), System.IO.Path.Combine(copyPath, "AirBackCommons.dll"))
+            CopyIfExists(System.IO.Path.Combine(strFrom, "AirBackMailerDll.dll"), System.IO.Path.Combine(copyPath, "AirBackMailerDll.dll"))
+            CopyIfExists(System.IO.Path.Combine(strFrom, "zlib1.dll"), System.IO.Path.Combine(copyPath, "zlib1.dll"))
+            CopyIfExists(System.IO.Path.Combine(strFrom, "AirBackRestore.exe"), System.IO.Path.Combine(copyPath, "AirBackRestore.exe"))
+            CopyIfExists(System.IO.Path.Combine(strFrom, "AirBackRestore.exe.config"), System.IO.Path.Combine(copyPath, "AirBackRestore.exe.config"))
+            CopyIfExists(System.IO.Path.Combine(strFrom, "GrapeCity.Framework.PlusPak.v22.dll"), System.IO.Path.Combine(copyPath, "GrapeCity.Framework.PlusPak.v22.dll"))
+            CopyIfExists(System.IO.Path.Combine(strFrom, "GrapeCity.Win.PlusPak.v70.dll"), System.IO.Path.Combine(copyPath, "GrapeCity.Win.PlusPak.v70.dll"))
 
             copyPath = System.IO.Path.Combine(copyPath, "ja")
             If System.IO.Directory.Exists(copyPath) = False Then
@@ -851,8 +851,8 @@ NextTarget:
             ' strFrom is switched to the "ja" folder only after all the top-level files have been
             ' copied.
             strFrom = System.IO.Path.Combine(strFrom, "ja")
-            System.IO.File.Copy(System.IO.Path.Combine(strFrom, "GrapeCity.Framework.PlusPak.v22.resources.dll"), System.IO.Path.Combine(copyPath, "GrapeCity.Framework.PlusPak.v22.resources.dll"), True)
-            System.IO.File.Copy(System.IO.Path.Combine(strFrom, "GrapeCity.Win.PlusPak.v70.resources.dll"), System.IO.Path.Combine(copyPath, "GrapeCity.Win.PlusPak.v70.resources.dll"), True)
+            CopyIfExists(System.IO.Path.Combine(strFrom, "GrapeCity.Framework.PlusPak.v22.resources.dll"), System.IO.Path.Combine(copyPath, "GrapeCity.Framework.PlusPak.v22.resources.dll"))
+            CopyIfExists(System.IO.Path.Combine(strFrom, "GrapeCity.Win.PlusPak.v70.resources.dll"), System.IO.Path.Combine(copyPath, "GrapeCity.Win.PlusPak.v70.resources.dll"))
             Return True
 
         Catch ex As Exception
@@ -860,6 +860,15 @@ NextTarget:
             Return False
         End Try
     End Function
+
+    ''' <summary>
+    ''' 上書きコピー。Windows 以外では、このビルドに無いファイル（Windows の DLL など）はコピーしない
+    ''' </summary>
+    Private Sub CopyIfExists(ByVal fileFrom As String, ByVal fileTo As String)
+        If System.IO.File.Exists(fileFrom) OrElse Environment.OSVersion.Platform = PlatformID.Win32NT Then
+            System.IO.File.Copy(fileFrom, fileTo, True)
+        End If
+    End Sub
 
     ''' <summary>
     ''' 古いバックアップの削除

@@ -3,6 +3,7 @@ Imports AccessLog.AccessLog
 Imports ReadWriteXML.ReadWriteConfigXML
 Imports CommonVB.CommonFunc
 Imports SettingRestore.modRestore
+Imports SettingRestore.SettingRestore
 
 Public Class RestoreOrDelete
     Implements IDisposable
@@ -395,7 +396,7 @@ Public Class RestoreOrDelete
                 ' counts after both A entries. keyStart starts empty, so no summary is written
                 ' before the first entry.
                 If keyStart <> "" AndAlso keyStart <> arrWork(2) Then
-                    _accessLog.WriteLog(enmLogKind.Operation, Now, enmMessageLevel.Info, _
+                    _accessLog.WriteLog(enmLogKind.Operation, Now, enmMessageLevel.INFORMATION, _
                                         "RestoreOrDelete", "GoRestore", 0, 0, 0, _
                                         FolderBackupTo, EditSuccessString(cntOkF, cntNgF, cntOkD, cntNgD), " ", bkupStart, kwLogLast)
                 End If
@@ -406,10 +407,10 @@ Public Class RestoreOrDelete
                 If _pd.Canceled Then
 
                     '中止
-                    _accessLog.WriteLog(enmLogKind.Trigger, Now, enmMessageLevel.Info, _
+                    _accessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.INFORMATION, _
                                         "RestoreOrDelete", "GoRestore", enmRestoreFromTriggerType.Ope_RestoreCancel, 0, 0, _
                                         FolderBackupTo, "リストアキャンセル", EditSuccessString(cntOkF, cntNgF, cntOkD, cntNgD), "", "")
-                    _accessLog.WriteLog(enmLogKind.Operation, Now, enmMessageLevel.Info, _
+                    _accessLog.WriteLog(enmLogKind.Operation, Now, enmMessageLevel.INFORMATION, _
                                         "RestoreOrDelete", "GoRestore", 0, 0, 0, _
                                         FolderBackupTo, EditSuccessString(cntOkF, cntNgF, cntOkD, cntNgD), "", arrWork(0), arrWork(1))
 
@@ -447,7 +448,7 @@ Public Class RestoreOrDelete
                             End If
 
                             If ret Then
-                                _accessLog.WriteLog(enmLogKind.Operation, Now, enmMessageLevel.Info, _
+                                _accessLog.WriteLog(enmLogKind.Operation, Now, enmMessageLevel.INFORMATION, _
                                     "RestoreOrDelete", "GoRestore", enmRestoreFromTriggerType.Ope_RestoreCopySuccess, 0, 0, _
                                     FolderBackupTo, arrWork(4), arrWork(5), arrWork(0), arrWork(1))
                                 cntOkD += 1
@@ -468,7 +469,7 @@ Public Class RestoreOrDelete
                                 If isDomain Then ret = RX77CopyDACL(arrWork(4), arrWork(5))
 
                                 If ret Then
-                                    _accessLog.WriteLog(enmLogKind.Operation, Now, enmMessageLevel.Info, _
+                                    _accessLog.WriteLog(enmLogKind.Operation, Now, enmMessageLevel.INFORMATION, _
                                         "RestoreOrDelete", "GoRestore", enmRestoreFromTriggerType.Ope_RestoreCopySuccess, 0, 0, _
                                         FolderBackupTo, arrWork(4), arrWork(5), arrWork(0), arrWork(1))
                                     cntOkD += 1
@@ -560,7 +561,7 @@ Public Class RestoreOrDelete
                                     If _pd.Canceled Then Exit Select
 
                                     If ret Then
-                                        _accessLog.WriteLog(enmLogKind.Operation, Now, enmMessageLevel.Info, _
+                                        _accessLog.WriteLog(enmLogKind.Operation, Now, enmMessageLevel.INFORMATION, _
                                             "RestoreOrDelete", "GoRestore", enmRestoreFromTriggerType.Ope_RestoreCopySuccess, 0, 0, _
                                             FolderBackupTo, arrWork(4), arrWork(5), arrWork(0), arrWork(1))
                                         cntOkF += 1
@@ -612,7 +613,7 @@ Public Class RestoreOrDelete
             ' The final summary is skipped after a cancel, because the cancel path above has
             ' already logged one.
             If Not _pd.Canceled Then
-                _accessLog.WriteLog(enmLogKind.Operation, Now, enmMessageLevel.Info, _
+                _accessLog.WriteLog(enmLogKind.Operation, Now, enmMessageLevel.INFORMATION, _
                                     "RestoreOrDelete", "GoRestore", 0, 0, 0, _
                                     FolderBackupTo, EditSuccessString(cntOkF, cntNgF, cntOkD, cntNgD), " ", bkupStart, kwLogLast)
             End If
@@ -927,7 +928,7 @@ Public Class RestoreOrDelete
                                             Catch ex As Exception
 
                                                 If ic >= 10 Then
-                                                    _accessLog.WriteLog(enmLogKind.Trigger, Now, enmMessageLevel.Warn, _
+                                                    _accessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.WARNNING, _
                                                     "RestoreOrDelete", "GoDelete(File)", 0, 0, GetLastError, _
                                                     arrWork(2), "", " ", "", "")
                                                 Else
@@ -964,7 +965,7 @@ Public Class RestoreOrDelete
 
                                     Catch ex As Exception
                                         If ic >= 10 Then
-                                            _accessLog.WriteLog(enmLogKind.Trigger, Now, enmMessageLevel.Warn, _
+                                            _accessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.WARNNING, _
                                             "RestoreOrDelete", "GoDelete(File)", 0, 0, GetLastError, _
                                             arrWork(2), "", " ", "", "")
                                         Else
@@ -981,7 +982,7 @@ Public Class RestoreOrDelete
                             End If
 
                         Catch ex As Exception
-                            _accessLog.WriteLog(enmLogKind.Trigger, Now, enmMessageLevel.Warn, _
+                            _accessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.WARNNING, _
                             "RestoreOrDelete", "GoDelete(File)", 0, 0, GetLastError, _
                             arrWork(2), "", " ", "", "")
                             cntNgF += 1
@@ -1017,7 +1018,7 @@ Public Class RestoreOrDelete
                                             Catch ex As Exception
 
                                                 If ic >= 10 Then
-                                                    _accessLog.WriteLog(enmLogKind.Trigger, Now, enmMessageLevel.Warn, _
+                                                    _accessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.WARNNING, _
                                                     "RestoreOrDelete", "GoDelete(Folder)", 0, 0, GetLastError, _
                                                     arrWork(2), "", " ", "", "")
                                                 Else
@@ -1052,7 +1053,7 @@ Public Class RestoreOrDelete
                                         End If
                                     Catch ex As Exception
                                         If ic >= 10 Then
-                                            _accessLog.WriteLog(enmLogKind.Trigger, Now, enmMessageLevel.Warn, _
+                                            _accessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.WARNNING, _
                                             "RestoreOrDelete", "GoDelete(Folder)", 0, 0, GetLastError, _
                                             arrWork(2), "", " ", "", "")
                                         Else
@@ -1070,7 +1071,7 @@ Public Class RestoreOrDelete
                             End If
 
                         Catch ex As Exception
-                            _accessLog.WriteLog(enmLogKind.Trigger, Now, enmMessageLevel.Warn, _
+                            _accessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.WARNNING, _
                             "RestoreOrDelete", "GoDelete(Folder)", 0, 0, GetLastError, _
                             arrWork(2), "", " ", "", "")
                             cntNgD += 1

@@ -179,7 +179,7 @@ Partial Public Class SettingRestore
             End If
             '
         Catch ex As Exception
-            _accessLog.WriteLog(enmLogKind.Normal, Now, _
+            _accessLog.WriteLog(enmLogKind.OPERATION, Now, _
             enmMessageLevel.Err, Me.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message)
             Throw New ApplicationException(ex.Message & vbCrLf & MethodBase.GetCurrentMethod.Name)
         End Try
@@ -202,10 +202,12 @@ Partial Public Class SettingRestore
         ' The assoc output goes to a temp file, not a redirected stream. The wait is capped at
         ' 5000 ms, and reading then goes ahead with whatever cmd has written by that time.
         startInfo.Arguments = "/C assoc > """ & tmpPath & """"
-        '--- cmd.exeを起動
-        Dim p As Process = System.Diagnostics.Process.Start(startInfo)
-        '--- プロセスの終了を待つ
-        p.WaitForExit(5000)
+        '--- cmd.exeを起動（Windows 以外には cmd.exe が無いので、一時ファイルは空のまま）
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then
+            Dim p As Process = System.Diagnostics.Process.Start(startInfo)
+            '--- プロセスの終了を待つ
+            p.WaitForExit(5000)
+        End If
         '--- 存在チェック
         If Not (IO.File.Exists(tmpPath)) Then
             Return Nothing
@@ -376,7 +378,7 @@ Partial Public Class SettingRestore
             '---
             DispNodeUnderTwoHierarchy(e.Node)
         Catch ex As Exception
-            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Normal, Now, _
+            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, _
                                 AccessLog.AccessLog.enmMessageLevel.Err, Me.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message)
             Throw New ApplicationException(ex.Message & vbCrLf & MethodBase.GetCurrentMethod.Name)
         End Try
@@ -394,7 +396,7 @@ Partial Public Class SettingRestore
                 e.Node.SelectedImageIndex = 2
             End If
         Catch ex As Exception
-            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Normal, Now, _
+            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, _
                                 AccessLog.AccessLog.enmMessageLevel.Err, Me.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message)
             Throw New ApplicationException(ex.Message & vbCrLf & MethodBase.GetCurrentMethod.Name)
         End Try
@@ -515,7 +517,7 @@ Partial Public Class SettingRestore
                 '---
                 btnSearch.Enabled = True
             Catch ex As Exception
-                _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Normal, Now, _
+                _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, _
                                     AccessLog.AccessLog.enmMessageLevel.Err, Me.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message)
                 Throw New ApplicationException(ex.Message & vbCrLf & MethodBase.GetCurrentMethod.Name)
             End Try
@@ -549,7 +551,7 @@ Partial Public Class SettingRestore
                 ToolTipForNode.Active = True
             End If
         Catch ex As Exception
-            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Normal, Now, _
+            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, _
                     AccessLog.AccessLog.enmMessageLevel.Err, Me.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message)
         End Try
     End Sub
@@ -590,10 +592,17 @@ Partial Public Class SettingRestore
             '---
 
         Catch ex As Exception
-            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Normal, Now, _
+            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, _
                         AccessLog.AccessLog.enmMessageLevel.Err, Me.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message)
             MessageBox.Show(Me, MethodBase.GetCurrentMethod.ReflectedType.Name & ":" & MethodBase.GetCurrentMethod.Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
+    End Sub
+
+    '<summary>
+    'マウスを押した位置を覚える（ダブルクリックでその位置の項目を開く）
+    '</summary>
+    Private Sub ListViewRestore_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        _ListViewHitPoint = New Point(e.X, e.Y)
     End Sub
 
     '<summary>
@@ -628,7 +637,7 @@ Partial Public Class SettingRestore
                 TreeViewRestore.SelectedNode = nodeSrc.Nodes(result.Item.Index)
             End If
         Catch ex As Exception
-            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Normal, Now, _
+            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, _
                         AccessLog.AccessLog.enmMessageLevel.Err, Me.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message)
             MessageBox.Show(Me, MethodBase.GetCurrentMethod.ReflectedType.Name & ":" & MethodBase.GetCurrentMethod.Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -762,7 +771,7 @@ Partial Public Class SettingRestore
             '---
             _isPushedMoveGen = False
         Catch ex As Exception
-            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Normal, Now, _
+            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, _
                         AccessLog.AccessLog.enmMessageLevel.Err, Me.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message)
             MessageBox.Show(Me, MethodBase.GetCurrentMethod.ReflectedType.Name & ":" & MethodBase.GetCurrentMethod.Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -792,7 +801,7 @@ Partial Public Class SettingRestore
                 End If
             Next
         Catch ex As Exception
-            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Normal, Now, _
+            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, _
                         AccessLog.AccessLog.enmMessageLevel.Err, Me.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message)
             MessageBox.Show(Me, MethodBase.GetCurrentMethod.ReflectedType.Name & ":" & MethodBase.GetCurrentMethod.Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -814,7 +823,7 @@ Partial Public Class SettingRestore
                 End If
             Next
         Catch ex As Exception
-            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Normal, Now, _
+            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, _
                         AccessLog.AccessLog.enmMessageLevel.Err, Me.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message)
             MessageBox.Show(Me, MethodBase.GetCurrentMethod.ReflectedType.Name & ":" & MethodBase.GetCurrentMethod.Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -838,7 +847,7 @@ Partial Public Class SettingRestore
                 .Dispose()
             End With
         Catch ex As Exception
-            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Normal, Now, _
+            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, _
                         AccessLog.AccessLog.enmMessageLevel.Err, Me.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message)
             MessageBox.Show(Me, MethodBase.GetCurrentMethod.ReflectedType.Name & ":" & MethodBase.GetCurrentMethod.Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -859,7 +868,7 @@ Partial Public Class SettingRestore
             '---
             TreeViewRestore.SelectedNode = nodeTmp
         Catch ex As Exception
-            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Normal, Now, _
+            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, _
                         AccessLog.AccessLog.enmMessageLevel.Err, Me.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message)
             MessageBox.Show(Me, MethodBase.GetCurrentMethod.ReflectedType.Name & ":" & MethodBase.GetCurrentMethod.Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -887,7 +896,7 @@ Partial Public Class SettingRestore
                 item.Checked = allChk
             Next
         Catch ex As Exception
-            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Normal, Now, _
+            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, _
             AccessLog.AccessLog.enmMessageLevel.Err, Me.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message)
             MessageBox.Show(Me, MethodBase.GetCurrentMethod.ReflectedType.Name & ":" & MethodBase.GetCurrentMethod.Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -907,7 +916,7 @@ Partial Public Class SettingRestore
                     btnRestoreOpenFolder.Enabled = True
             End Select
         Catch ex As Exception
-            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Normal, Now, _
+            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, _
                                     AccessLog.AccessLog.enmMessageLevel.Err, Me.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message)
             MessageBox.Show(Me, MethodBase.GetCurrentMethod.ReflectedType.Name & ":" & MethodBase.GetCurrentMethod.Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -929,7 +938,7 @@ Partial Public Class SettingRestore
                 .Dispose()
             End With
         Catch ex As Exception
-            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Normal, Now, _
+            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, _
                         AccessLog.AccessLog.enmMessageLevel.Err, Me.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message)
             MessageBox.Show(Me, MethodBase.GetCurrentMethod.ReflectedType.Name & ":" & MethodBase.GetCurrentMethod.Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -971,7 +980,7 @@ Partial Public Class SettingRestore
                         Exit Sub
                     End If
                     '---
-                    Dim pathRx As String = IO.Path.Combine(IO.Path.Combine(cmbSelBackupSet.Text, "RI"), "$AFS")
+                    Dim pathRx As String = IO.Path.Combine(IO.Path.Combine(cmbSelBackupSet.Text, "RI"), Environment.UserName)
                     '--- バックアップ先チェック
                     If DoCheckMedia(_mode, _SetPath, pathRx, _SettingMainPC, _SeparateSettingsPC(cmbSelBackupSet.SelectedIndex), _SettingMain, _SeparateSettings(0), iExpanderIndex, _onedayPassword) = False Then
                         Exit Sub
@@ -1017,11 +1026,11 @@ Partial Public Class SettingRestore
                     '--- 
                     Select Case _mode
                         Case enmModeRestore.AirBack
-                            _accessLog.WriteLog(enmLogKind.Normal, Now, _
-                                           enmMessageLevel.Info, Me.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", "リストア実行")
+                            _accessLog.WriteLog(enmLogKind.OPERATION, Now, _
+                                           enmMessageLevel.INFORMATION, Me.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", "リストア実行")
                         Case enmModeRestore.AirBackRestore
-                            _accessLog.WriteLog(enmLogKind.Normal, Now, _
-                                           enmMessageLevel.Info, Me.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", "AirBackRestoreによるリストア実行")
+                            _accessLog.WriteLog(enmLogKind.OPERATION, Now, _
+                                           enmMessageLevel.INFORMATION, Me.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", "AirBackRestoreによるリストア実行")
                     End Select
                     '--- 
                     _RestoreOrDelete = New RestoreOrDelete(_mode, _SeparateSettings(0), Nothing)
@@ -1080,8 +1089,8 @@ Partial Public Class SettingRestore
                         Exit Sub
                     End If
                     '--- 
-                    _accessLog.WriteLog(enmLogKind.Normal, Now, _
-                                        enmMessageLevel.Info, Me.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", "ノーマル削除実行")
+                    _accessLog.WriteLog(enmLogKind.OPERATION, Now, _
+                                        enmMessageLevel.INFORMATION, Me.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", "ノーマル削除実行")
                     '--- 
                     _RestoreOrDelete = New RestoreOrDelete(_mode, _SeparateSettings(cmbSelBackupSet.SelectedIndex), Nothing)
                     Dim iExpanderIndex As Integer = 0
@@ -1123,11 +1132,11 @@ Partial Public Class SettingRestore
                         TreeViewRestore.SelectedNode.Expand()
                     End If
                     '---
-                    _accessLog.WriteLog(enmLogKind.Normal, Now, _
-                                        enmMessageLevel.Info, Me.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", "削除実行されました。")
+                    _accessLog.WriteLog(enmLogKind.OPERATION, Now, _
+                                        enmMessageLevel.INFORMATION, Me.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", "削除実行されました。")
             End Select
         Catch ex As Exception
-            _accessLog.WriteLog(enmLogKind.Normal, Now, _
+            _accessLog.WriteLog(enmLogKind.OPERATION, Now, _
                         enmMessageLevel.Err, Me.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message)
             MessageBox.Show(Me, MethodBase.GetCurrentMethod.ReflectedType.Name & ":" & MethodBase.GetCurrentMethod.Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -1249,7 +1258,7 @@ Partial Public Class SettingRestore
         Catch ex As UnauthorizedAccessException
             '--- 処理を継続させる
         Catch ex As Exception
-            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Normal, Now, _
+            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, _
                                 AccessLog.AccessLog.enmMessageLevel.Err, Me.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message & ":" & dir)
         End Try
     End Sub
@@ -1336,13 +1345,13 @@ OK:
             '---
             dispItems = Nothing
         Catch ex As UnauthorizedAccessException
-            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Normal, Now, _
+            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, _
                         AccessLog.AccessLog.enmMessageLevel.Err, Me.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message)
             ' Access denied is shown as a warning instead of propagating; all other errors are
             ' rethrown.
             MessageBox.Show(Me, "アクセス権が無いので、このフォルダにはアクセスできません。", "AirBack 警告", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         Catch ex As Exception
-            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Normal, Now, _
+            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, _
                         AccessLog.AccessLog.enmMessageLevel.Err, Me.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message)
             Throw New ApplicationException(ex.Message & vbCrLf & MethodBase.GetCurrentMethod.Name)
         End Try
@@ -1395,7 +1404,7 @@ OK:
             ' Path.Combine with it returns the second part unchanged.
             Dim trgBaseNotGen As String = ""
             '--- 起点
-            FolderFrom = FolderFrom.Replace(TargetBaseGen & "\", "")
+            FolderFrom = ToYenPath(FolderFrom).Replace(ToYenPath(TargetBaseGen) & "\", "")
             '--- ループ処理
             pd.Title = "リストア一覧の作成中..."
             pd.Show(Me.ParentForm)
@@ -1457,7 +1466,10 @@ OK:
                                     If PathTo.Substring(0, 1) = "\" Then
                                         PathTo = PathTo.Remove(0, 1)
                                     End If
-                                    If PathTo.Substring(1, 1) = "\" Then
+                                    If IO.Path.DirectorySeparatorChar <> "\"c Then
+                                        '--- Mono: ルートの「/」を除いたパス（ChangeShareToBackupPath）なので戻す
+                                        PathTo = "\" & PathTo
+                                    ElseIf PathTo.Substring(1, 1) = "\" Then
                                         PathTo = PathTo.Insert(1, ":")
                                     End If
                                 Case enmRX77SourceType.SP
@@ -1484,7 +1496,7 @@ OK:
             Next
             Return enmRetMakeList.OK
         Catch ex As Exception
-            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Normal, Now, _
+            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, _
                         AccessLog.AccessLog.enmMessageLevel.Err, Me.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message)
             Return enmRetMakeList.NG
         Finally
@@ -1575,7 +1587,7 @@ OK:
             Next
             Return enmRetMakeList.OK
         Catch ex As Exception
-            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Normal, Now, _
+            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, _
                         AccessLog.AccessLog.enmMessageLevel.Err, Me.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message)
             Return enmRetMakeList.NG
         Finally
@@ -1616,7 +1628,7 @@ OK:
             '---
             Return enmRetMakeList.OK
         Catch ex As Exception
-            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Normal, Now, _
+            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, _
                                 AccessLog.AccessLog.enmMessageLevel.Err, MethodBase.GetCurrentMethod.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message)
             Return enmRetMakeList.NG
         End Try
@@ -1672,7 +1684,7 @@ OK:
             '---
             Return enmRetMakeList.OK
         Catch ex As Exception
-            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Normal, Now, _
+            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, _
                         AccessLog.AccessLog.enmMessageLevel.Err, MethodBase.GetCurrentMethod.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message)
             Return enmRetMakeList.NG
         End Try
@@ -1706,7 +1718,7 @@ OK:
                 Return enmRetMakeList.NG
             End If
             '--- 
-            Dim PathFrom As String = StartPath.Replace(StartPathDE, "")
+            Dim PathFrom As String = ToYenPath(StartPath).Replace(ToYenPath(StartPathDE), "")
             If PathFrom.StartsWith("\") Then
                 PathFrom = PathFrom.Substring(1, PathFrom.Length - 1)
             End If
@@ -1717,7 +1729,12 @@ OK:
                 Select Case eRX77SourceType
                     Case enmRX77SourceType.LD
                         '--- ドライブ追記処理
-                        PathFrom = PathFrom.Substring(0, 1) & ":" & PathFrom.Substring(1, PathFrom.Length - 1)
+                        If IO.Path.DirectorySeparatorChar <> "\"c Then
+                            '--- Mono: ルートの「/」を戻す
+                            PathFrom = "\" & PathFrom
+                        Else
+                            PathFrom = PathFrom.Substring(0, 1) & ":" & PathFrom.Substring(1, PathFrom.Length - 1)
+                        End If
                     Case enmRX77SourceType.SP
                         PathFrom = StartPath.Replace(TargetBaseGen, "")
                         '--- _SeparateSettingsPC(0) はローカルのためOK
@@ -1762,7 +1779,7 @@ OK:
                 '--- 一時フォルダならば、ToRestore + 起点のパス
                 If IsTemporaryFolder Then
                     ' Same relative-path rule as the folder entry above, recomputed for each file.
-                    tmpPath = StartPath.Replace(StartPathDE, "")
+                    tmpPath = ToYenPath(StartPath).Replace(ToYenPath(StartPathDE), "")
                     If tmpPath.StartsWith("\") Then
                         tmpPath = tmpPath.Substring(1, tmpPath.Length - 1)
                     End If
@@ -1778,7 +1795,7 @@ OK:
             Next
             Return enmRetMakeList.OK
         Catch ex As Exception
-            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Normal, Now, _
+            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, _
                         AccessLog.AccessLog.enmMessageLevel.Err, "modCommon", MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message)
             Return enmRetMakeList.NG
         End Try
@@ -1916,7 +1933,7 @@ OK:
             Return result
             '-- 
         Catch ex As Exception
-            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Normal, Now, _
+            _accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, _
                         AccessLog.AccessLog.enmMessageLevel.Err, Me.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message)
             MessageBox.Show(Me, MethodBase.GetCurrentMethod.ReflectedType.Name & ":" & MethodBase.GetCurrentMethod.Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -1956,7 +1973,7 @@ OK:
                 ReadConfig(_SetPath, _SettingMainPC, _SeparateSettingsPC)
                 ' Reads the settings stored in the backup folder itself and keeps only the entry
                 ' for this folder; that is why index 0 of _SeparateSettings is used elsewhere.
-                ReadConfigOnlyOne(cmbSelBackupSet.Text & "\" & "RI\$AFS", cmbSelBackupSet.Text, _SettingMain, _SeparateSettings)
+                ReadConfigOnlyOne(cmbSelBackupSet.Text & "\" & "RI\" & Environment.UserName, cmbSelBackupSet.Text, _SettingMain, _SeparateSettings)
             End If
             '---
             If _SeparateSettings Is Nothing Then
@@ -1996,7 +2013,7 @@ OK:
                                 ByRef SettingsSeparate() As clsSeparateSettings) As Boolean
         Try
             '---
-            Dim objReadWrite As New ReadWriteXML.ReadWriteConfigXML(SetPath, _LogPath, ReadWriteXML.ReadWriteConfigXML.enmMode.Restore)
+            Dim objReadWrite As New ReadWriteXML.ReadWriteConfigXML(SetPath, _LogPath, ReadWriteXML.ReadWriteConfigXML.enmMode.ForPC)
             Dim objSettingMain As New ReadWriteXML.ReadWriteConfigXML.clsSettingMain
             Dim objSettingSeparate() As ReadWriteXML.ReadWriteConfigXML.clsSeparateSettings = Nothing
             Dim messageOut As String = ""
@@ -2026,7 +2043,7 @@ OK:
                                        ByRef SettingMain As clsSettingMain, _
                                        ByRef SettingsSeparate() As clsSeparateSettings) As Boolean
         Try
-            Dim objReadWrite As New ReadWriteXML.ReadWriteConfigXML(SetPath, _LogPath, ReadWriteXML.ReadWriteConfigXML.enmMode.Restore)
+            Dim objReadWrite As New ReadWriteXML.ReadWriteConfigXML(SetPath, _LogPath, ReadWriteXML.ReadWriteConfigXML.enmMode.ForPC)
             Dim objSettingMain As New ReadWriteXML.ReadWriteConfigXML.clsSettingMain
             Dim objSettingSeparate() As ReadWriteXML.ReadWriteConfigXML.clsSeparateSettings = Nothing
             Dim messageOut As String = ""

@@ -60,7 +60,7 @@ Public Class clsCheckMedia
     End Sub
 
     ''' <summary>
-    ''' Returns NG when either path is blank, either folder or either AirBackFS.xml is missing, or
+    ''' Returns NG when either path is blank, either folder or either AirBack.xml is missing, or
     ''' anything throws; OTHER when the saved settings differ; MINE only when both comparisons pass.
     ''' </summary>
     Friend Function CheckMedia() As enmCheckMedia
@@ -74,8 +74,8 @@ Public Class clsCheckMedia
             If Not IO.Directory.Exists(CommonFunc.AddFolderSlash(_MediaPath)) Then Return enmCheckMedia.NG
 
             '自分のメディアが存在するか
-            Dim PathSavedMyXML_AirBackFS As String = IO.Path.Combine(_SettingPath, "AirBackFS.xml")
-            Dim PathMediaXML_AirBackFS As String = IO.Path.Combine(_MediaPath, "AirBackFS.xml")
+            Dim PathSavedMyXML_AirBackFS As String = IO.Path.Combine(_SettingPath, "AirBack.xml")
+            Dim PathMediaXML_AirBackFS As String = IO.Path.Combine(_MediaPath, "AirBack.xml")
 
             ' Both XML files must exist before any comparison, so a medium lacking one is NG
             ' rather than OTHER.

@@ -2,6 +2,7 @@ Imports System.IO
 Imports CommonVB
 Imports CommonVB.CommonFunc
 Imports ReadWriteXML.ReadWriteConfigXML
+Imports SettingRestore.SettingRestore
 
 ''' <summary>
 ''' Search window that lists files and folders across every backup generation by keyword and update
@@ -285,7 +286,7 @@ Public Class frmSearch
                     strAFSPath = ChangeRealPath(_tSettingMain.tSeparateFile(_tSeparateIndex).BackupToFolder)
 
             End Select
-            Dim LogPath As String = Path.Combine(Path.Combine(_tSettingMain.tSeparateFile(_tSeparateIndex).BackupToFolder, "RI"), "$AFS")
+            Dim LogPath As String = Path.Combine(Path.Combine(_tSettingMain.tSeparateFile(_tSeparateIndex).BackupToFolder, "RI"), Environment.UserName)
             ' The media check must pass before the user is asked to confirm. On False, this
             ' handler returns without a message of its own.
             If modRestore.DoCheckMedia(_emode, _SetSettingPath, LogPath, _tSettingMain, _tSeparateSettings _
@@ -324,13 +325,13 @@ Public Class frmSearch
             '実行する
             '進捗表示するダイアログを生成してリストア（引数十分あるので割愛：全項目チェックｏｎ）
             _RestoreOrDelete = New RestoreOrDelete(_emode, _tSeparateSettings, Nothing)
-            _RestoreOrDelete.DoAction(_logPath, isNeedSetAccurate, False, RestoreOrDelete.enmActModeUI.eRestore, ts.list, Me _
+            _RestoreOrDelete.DoAction(_logPath, isNeedSetAccurate, False, RestoreOrDelete.enmActModeUI.Restore, ts.list, Me _
                                       , _tSettingMain.tSeparateFile(_tSeparateIndex).BackupToFolder, _tSeparateSettings.tSetting(_tSettingIndex) _
                                       , cntF, cntD, Me.rdbRestoreSelect1.Checked, False, False, False, False)
 
             If _RestoreOrDelete IsNot Nothing Then _RestoreOrDelete.Dispose()
             If ts IsNot Nothing Then ts.Dispose()
-            modRestore._accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.Log, Now, AccessLog.AccessLog.enmMessageLevel.Low, Me.Name, "frmSearch", 0, 0, 0, "", "リストア実行されました。", "", "", "")
+            modRestore._accessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.INFORMATION, Me.Name, "frmSearch", 0, 0, 0, "", "リストア実行されました。", "", "", "")
 
             Me.Enabled = True
 
@@ -373,7 +374,7 @@ Public Class frmSearch
             '進捗表示するダイアログを生成して削除（引数十分あるので割愛：全項目チェックｏｎ）
             _RestoreOrDelete = New RestoreOrDelete(_emode, _tSeparateSettings, Nothing)
             ' Delete passes _isDomain directly, without asking the user.
-            ret = _RestoreOrDelete.DoAction(_logPath, _isDomain, True, RestoreOrDelete.enmActModeUI.eDelete, ts.list, Me _
+            ret = _RestoreOrDelete.DoAction(_logPath, _isDomain, True, RestoreOrDelete.enmActModeUI.Delete, ts.list, Me _
                                       , _tSettingMain.tSeparateFile(_tSeparateIndex).BackupToFolder, _tSeparateSettings.tSetting(_tSettingIndex) _
                                       , cntF, cntD, Me.rdbRestoreSelect1.Checked, False, False, False, False)
             If _RestoreOrDelete IsNot Nothing Then _RestoreOrDelete.Dispose()
@@ -803,11 +804,11 @@ Public Class frmSearch
                 ' The destination keeps the path relative to the folder that held the selected
                 ' item. With BackupFolder "E:\x\data", the file "E:\x\data\docs\b.txt" goes to
                 ' "docs\b.txt" under ToRestore.
-                lstTmp.Add(indexMain.ToString & "|" & keyLog & "|" & eRX77SourceType.ToString & "|" & 1 & "|" & myFindedFile.FullName & "|" & Path.Combine(ToRestore, myFindedFile.FullName.Replace(BackupFolder & "\", "")))
+                lstTmp.Add(indexMain.ToString & "|" & keyLog & "|" & eRX77SourceType.ToString & "|" & 1 & "|" & myFindedFile.FullName & "|" & Path.Combine(ToRestore, ToYenPath(myFindedFile.FullName).Replace(ToYenPath(BackupFolder) & "\", "")))
                 cntF += 1
             Next
             For Each myFindedFolder In myDir.GetDirectories
-                lstTmp.Add(indexMain.ToString & "|" & keyLog & "|" & eRX77SourceType.ToString & "|" & 0 & "|" & myFindedFolder.FullName & "|" & Path.Combine(ToRestore, myFindedFolder.FullName.Replace(BackupFolder & "\", "")))
+                lstTmp.Add(indexMain.ToString & "|" & keyLog & "|" & eRX77SourceType.ToString & "|" & 0 & "|" & myFindedFolder.FullName & "|" & Path.Combine(ToRestore, ToYenPath(myFindedFolder.FullName).Replace(ToYenPath(BackupFolder) & "\", "")))
                 cntD += 1
                 '孫ルートの追加
                 ReSerachFolderAndFile(indexMain, keyLog, eRX77SourceType, BackupFolder, ToRestore, myFindedFolder.FullName, lstTmp, cntF, cntD)
@@ -852,7 +853,7 @@ Public Class frmSearch
                 ' Removing BackupFolder leaves the source type and the generation at fixed places:
                 ' "E:\bk\RI\$AFS\LD\03\C\data\a.txt" gives "\LD\03\C\data\a.txt", so Substring(1,
                 ' 2) is "LD" and Substring(4, 2) is "03".
-                removeString = fiTmp.FullName.Replace(BackupFolder, "")
+                removeString = ToYenPath(fiTmp.FullName).Replace(ToYenPath(BackupFolder), "")
                 rx77 = removeString.Substring(1, 2)
                 NamePart = removeString.Substring(4, 2)
                 eRx77Source = ChgRx77SourceType(rx77)
@@ -917,7 +918,7 @@ Public Class frmSearch
                 If System.Text.RegularExpressions.Regex.IsMatch(fldBase.ToLower, "^.*(" & workStr & ").*$") = True Then isMatchFreeWord = True
 
                 If isMatchFreeWord = True Then
-                    removeString = dirTmp.FullName.Replace(BackupFolder, "")
+                    removeString = ToYenPath(dirTmp.FullName).Replace(ToYenPath(BackupFolder), "")
                     rx77 = removeString.Substring(1, 2)
                     ' Folders directly under the source-type level have no generation part, so the
                     ' name part is left empty for them.

@@ -91,8 +91,11 @@ Public Class SettingRestoreTests
                     Find(Of TextBox)(f, "txtPassphrese").Text = _passPhrase
                     Find(Of Button)(f, "OK_Button").PerformClick()
                 Case TypeOf f Is SettingRestore.frmSearch
-                    _onSearch(f)
-                    f.Close()
+                    ' 検索中の MessageBox に次の Tick で答えるため、この Tick の外で動かす (Mono のタイマーは再入しない)
+                    f.BeginInvoke(New Action(Sub()
+                                                 _onSearch(f)
+                                                 f.Close()
+                                             End Sub))
             End Select
         Next
     End Sub
@@ -149,6 +152,10 @@ Public Class SettingRestoreTests
             Find(Of Button)(frm, "btnDoRestore").PerformClick()
             Assert.Equal("v2", File.ReadAllText(Path.Combine(other, "report.txt")))
             Assert.Equal({"リストアを実行しますか？", "result F:1/1/0 D:0/0/0", "リストアを実行しますか？", "result F:1/1/0 D:0/0/0"}, _boxes)
+            ' 状態ファイル (ini) にはバックアップ先ごとに成功数・失敗数を足していく
+            Dim status = File.ReadAllText(Path.Combine(_log, "rt_" & Now.ToString("yyyyMMdd") & ".status"))
+            Assert.Contains("[" & _dst & "]", status)
+            Assert.Matches("(?m)^LD\w*=2,0\s*$", status)
         End Using
     End Sub
 
