@@ -9,6 +9,7 @@ Imports ReadWriteXML.ReadWriteConfigXML
 ''' バックアップエージェントの代替 (AirBackAgent.exe) を mono で起動し、プログラムの clsSharedMemoryForCommunication で
 ''' 要求して答えを見る。
 ''' </summary>
+<Collection("AgentChannel")>
 Public Class AgentTests
     Private Declare Ansi Function OpenFileMapping Lib "kernel32" Alias "OpenFileMappingA" (ByVal dwDesiredAccess As UInt32, ByVal bInheritHandle As Boolean, ByVal lpName As String) As IntPtr
     Private Declare Function MapViewOfFile Lib "kernel32" (ByVal hFileMappingObject As IntPtr, ByVal dwDesiredAccess As UInt32, ByVal dwFileOffsetHigh As UInt32, ByVal dwFileOffsetLow As UInt32, ByVal dwNumberOfBytesToMap As UInt32) As IntPtr
@@ -43,6 +44,8 @@ Public Class AgentTests
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
+            ' この通信クラスのハンドルでマップは残るので、報告されたエラーを後のテストに残さない
+            Sm.ClearErrorInfor()
             If Not Proc.HasExited Then
                 Sm.RequestClose()
                 If Not Proc.WaitForExit(15000) Then Proc.Kill()
