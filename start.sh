@@ -1,12 +1,13 @@
 #!/bin/bash
-# Starts AirBack under Mono with its stand-ins: the vendor web API (stubs/WebApi) and the backup agent
-# (stubs/Agent). The Windows environment the program reads is laid out under one data folder.
+# Starts AirBack under Mono with its stand-ins: the vendor web API (stubs/WebApi), the backup agent
+# (stubs/Agent) and Notepad (stubs/Notepad, registered as the viewer of .log files). The Windows environment
+# the program reads is laid out under one data folder.
 set -e
 cd "$(dirname "$0")"
 DATA=${AIRBACK_DATA:-$HOME/.airback}
 PORT=${AIRBACK_WEBAPI_PORT:-18080}
 BIN=001_AirBack/src/bin/Debug
-[ -f $BIN/AirBack.exe ] || dotnet build AirBack.sln
+[ -f $BIN/AirBack.exe ] && [ -f $BIN/Notepad.exe ] || dotnet build AirBack.sln
 for d in windir ProgramData ProgramFiles APPDATA LOCALAPPDATA USERPROFILE native registry webapi; do mkdir -p "$DATA/$d"; done
 WIZ="$DATA/ProgramFiles/Paragon Software/Recovery Media Builder/program/rmb2"
 mkdir -p "$WIZ" && cp -u stubs/rmbwizard/bin/Debug/rmbwizard.exe "$WIZ/"
@@ -14,6 +15,7 @@ export MONO_IOMAP=all ABNATIVE_DIR="$DATA/native" MONO_REGISTRY_PATH="$DATA/regi
   windir="$DATA/windir" SystemRoot="$DATA/windir" SystemDrive="C:" ProgramData="$DATA/ProgramData" \
   ProgramFiles="$DATA/ProgramFiles" APPDATA="$DATA/APPDATA" LOCALAPPDATA="$DATA/LOCALAPPDATA" \
   USERPROFILE="$DATA/USERPROFILE" AIRBACK_WEBAPI_HOST="http://127.0.0.1:$PORT/"
+mono $BIN/Notepad.exe /register  # .log association (HKCR\.log\shell\open\command) for the log screen's "詳細"
 mono stubs/WebApi/bin/Debug/WebApiStub.exe $PORT "$DATA/webapi" & WEBAPI=$!
 mono $BIN/AirBackAgent.exe & AGENT=$!
 trap 'kill $WEBAPI $AGENT 2>/dev/null' EXIT
