@@ -175,8 +175,8 @@ Partial Public Class frmFirstTime
                         End Select
                         _ePage = Me.GetNextPage(_ePage)
                     Case (sender Is Me.btnPrev)
-                        ' After Finish jumped ahead, Prev undoes the jump by stepping back three
-                        ' pages.
+                        ' After Finish jumped ahead to the summary, Prev steps back three pages,
+                        ' to the destination page.
                         If _isPushedSkip Then
                             eNextPage = Me.GetPrevPage(_ePage)
                             eNextPage = Me.GetPrevPage(eNextPage)

@@ -294,9 +294,12 @@ Partial Public Class frmFirstTime
                 System.Reflection.BindingFlags.Instance Or _
                 System.Reflection.BindingFlags.NonPublic)
 
-            ' Set the value of this field.
-            rootFolderInfo.SetValue(oFolderBrowserDialog, _
-                CType(18, System.Environment.SpecialFolder))
+            ' Set the value of this field. Folder 18 (the network folder) exists only on Windows;
+            ' elsewhere the dialog keeps its default root.
+            If Environment.OSVersion.Platform = PlatformID.Win32NT Then
+                rootFolderInfo.SetValue(oFolderBrowserDialog, _
+                    CType(18, System.Environment.SpecialFolder))
+            End If
 
             ' Show the FolderBrowserDialog.
             If oFolderBrowserDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
