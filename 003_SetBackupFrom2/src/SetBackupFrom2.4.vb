@@ -367,7 +367,12 @@ Partial Public Class SetBackupFrom2
 					' This descends only into children whose FullPath is a prefix of the target,
 					' which keeps the search to one branch. The candidate string is the
 					' GetParentNode text, a backslash, then the path with "\\machine\" removed.
-					If (parentNodeName & "\" & path).ToLower.Replace("\\" & My.Computer.Name.ToLower & "\", "").StartsWith(No.FullPath.ToLower) Then
+					' Under Mono the drive node is "/" and paths use "/": FullPath reads "<コンピュータ>\/\tmp" for
+					' "/tmp", so there both sides are compared with "/" only ("<コンピュータ>//tmp").
+					Dim target As String = (parentNodeName & "\" & path).ToLower.Replace("\\" & My.Computer.Name.ToLower & "\", "")
+					Dim noPath As String = No.FullPath.ToLower
+					If IO.Path.DirectorySeparatorChar <> "\"c Then target = target.Replace("\", "/") : noPath = noPath.Replace("/\", "/").Replace("\", "/")
+					If target.StartsWith(noPath) Then
 						If SearchAndExpandTree(No, path, tSetTarget) Then
 							Return True
 						End If

@@ -82,6 +82,19 @@ Namespace GrapeCity.Win.Containers
         Public Property ShowFocus As Boolean = True
         Public Property TextOrientation As GrapeCity.Win.Common.TextOrientation
         Public Property TransparentBackground As Boolean
+
+        ''' <summary>
+        ''' Mono: フォーカスのあるページを外す (TabPages.Clear/Remove/RemoveAt) と、ページが一覧から消えた後、
+        ''' SelectedIndex が直される前にフォームが次のコントロール (このタブ コントロール) を選び、基底の OnEnter が
+        ''' 古い SelectedIndex で SelectedTab を読んで ArgumentOutOfRangeException になります。Enter イベントは
+        ''' 基底で発生済みで、選択中のページはもう無いため、その場合だけ例外を止めます。
+        ''' </summary>
+        Protected Overrides Sub OnEnter(ByVal e As EventArgs)
+            Try
+                MyBase.OnEnter(e)
+            Catch ex As ArgumentOutOfRangeException When SelectedIndex >= TabCount
+            End Try
+        End Sub
     End Class
 
     Public Class GcTabPage

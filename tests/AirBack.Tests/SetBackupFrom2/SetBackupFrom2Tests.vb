@@ -172,4 +172,22 @@ Public Class SetBackupFrom2Tests
             Assert.Empty(_boxes)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub TypedFolderIsAddedOnTheFolderTree()
+        Dim main As ReadWriteConfigXML.clsSettingMain = Nothing
+        Dim sep = ReadSettings(main)
+        Dim dir = TestEnv.NewDir("add")
+        Dim ctl As New SetBackupFrom2.SetBackupFrom2
+        Using frm = ShowOnForm(ctl, main, sep)
+            Find(Of TabControl)(ctl, "TabControlBackupFrom").SelectedIndex = 1
+            Find(Of TextBox)(ctl, "txtFolder").Text = dir
+            Find(Of Button)(ctl, "btnAddFolder").PerformClick()
+            Application.DoEvents()
+
+            Assert.Empty(_boxes)
+            Assert.True(Find(Of TreeView)(ctl, "TreeViewFolder").Nodes.Find(dir, True).Single().Checked)
+            Assert.Contains(ctl.GetSeparateSettings().tSetting, Function(s) s.BackupObject = dir AndAlso s.IsDoAct)
+        End Using
+    End Sub
 End Class
