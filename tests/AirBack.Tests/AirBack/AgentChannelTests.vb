@@ -107,7 +107,7 @@ Public Class AgentChannelTests
         Dim home = OpenHome()
         Assert.Equal(2, home.dgvInfoBackupSetting.RowCount)
         home.dgvInfoBackupSetting(0, 1).Value = True
-        CType(GetType(AirBackTestBase).GetField("_watch", NonPublic).GetValue(Me), Timer).Stop()
+        _watch.Stop()
         Dim yes As New Timer With {.Interval = 20}
         AddHandler yes.Tick, Sub()
                                  For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name.Contains("MessageBox")).ToList()

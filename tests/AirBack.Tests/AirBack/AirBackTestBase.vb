@@ -14,7 +14,7 @@ Public MustInherit Class AirBackTestBase
     Protected ReadOnly _setDir As String
     Private ReadOnly _iniFile As String
     Private ReadOnly _iniOld As String = Nothing
-    Private ReadOnly _watch As Timer
+    Protected ReadOnly _watch As Timer
     Private ReadOnly _webApiOld As String = Environment.GetEnvironmentVariable("AIRBACK_WEBAPI_HOST")
 
     Protected Sub New()

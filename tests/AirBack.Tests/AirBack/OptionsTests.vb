@@ -22,7 +22,7 @@ Public Class OptionsTests
 
     Public Sub New()
         ' 基底のタイマーは全ての MessageBox を閉じる（キャンセル）ので止め、ここで答える
-        CType(GetType(AirBackTestBase).GetField("_watch", NonPublic).GetValue(Me), Timer).Stop()
+        _watch.Stop()
         _answer = New Timer With {.Interval = 20}
         AddHandler _answer.Tick, Sub() Answer()
         _answer.Start()

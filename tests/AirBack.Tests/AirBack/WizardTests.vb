@@ -15,7 +15,7 @@ Public Class WizardTests
     Private ReadOnly _answer As Timer
 
     Public Sub New()
-        CType(GetType(AirBackTestBase).GetField("_watch", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Me), Timer).Stop()
+        _watch.Stop()
         _answer = New Timer With {.Interval = 200}
         AddHandler _answer.Tick, Sub() AnswerBoxes()
         _answer.Start()
