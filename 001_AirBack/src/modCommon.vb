@@ -841,6 +841,7 @@ NextTarget:
             CopyIfExists(System.IO.Path.Combine(strFrom, "zlib1.dll"), System.IO.Path.Combine(copyPath, "zlib1.dll"))
             CopyIfExists(System.IO.Path.Combine(strFrom, "AirBackRestore.exe"), System.IO.Path.Combine(copyPath, "AirBackRestore.exe"))
             CopyIfExists(System.IO.Path.Combine(strFrom, "AirBackRestore.exe.config"), System.IO.Path.Combine(copyPath, "AirBackRestore.exe.config"))
+            CopyIfExists(System.IO.Path.Combine(strFrom, "SettingRestore.dll"), System.IO.Path.Combine(copyPath, "SettingRestore.dll"))
             CopyIfExists(System.IO.Path.Combine(strFrom, "GrapeCity.Framework.PlusPak.v22.dll"), System.IO.Path.Combine(copyPath, "GrapeCity.Framework.PlusPak.v22.dll"))
             CopyIfExists(System.IO.Path.Combine(strFrom, "GrapeCity.Win.PlusPak.v70.dll"), System.IO.Path.Combine(copyPath, "GrapeCity.Win.PlusPak.v70.dll"))
 
