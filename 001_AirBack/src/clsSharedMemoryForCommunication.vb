@@ -228,6 +228,8 @@ Public Class clsSharedMemoryForCommunication
     End Function
     Public Function RequestReload(Optional ByRef errMsg As String = "") As Boolean
         _tmrInterval.Stop()
+        ' Read the record afresh: the cached copy can still hold a '1' the agent has already cleared.
+        GetFileMapData(_tABCommunicationMemmapInfo, _lpFileMap)
         If _tABCommunicationMemmapInfo.configReloadRequest = Byte_1 Or _tABCommunicationMemmapInfo.configReloadRequest = Byte_9 Then
             _tmrInterval.Enabled = True
             Return True

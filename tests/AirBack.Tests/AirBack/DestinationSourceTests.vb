@@ -108,8 +108,6 @@ Public Class DestinationSourceTests
     Private Function ReloadRequested() As Boolean
         Dim requested = Marshal.ReadByte(_pComm, 1) = AscW("1"c)
         Marshal.WriteByte(_pComm, 1, AscW("0"c))
-        ' GUI は 1 秒毎に写しを読み直す
-        Pump(1200)
         Return requested
     End Function
 

@@ -76,7 +76,7 @@ Public Class OptionsTests
                 "<intervalHour>1</intervalHour><gen>1</gen><crypt>0</crypt><compress>0</compress><cryptPhrase></cryptPhrase><vss>0</vss><syncdelete>1</syncdelete></task></backup></AirBack>")
             _startup = AirBack.My.MyProject.Forms.frmStartup
             _startup.Show()
-            Pump(1500)
+            Pump(10000, Function() _startup.FileSystemWatcherKick.EnableRaisingEvents)
         End If
         _startup.ToolStripMenuItemOpen.PerformClick()
         Pump(3000, Function() AirBack.modAirBack._frmHome IsNot Nothing AndAlso AirBack.modAirBack._frmHome.Visible)
@@ -268,6 +268,12 @@ Public Class OptionsTests
             Assert.Same(home.ManagedPanel12, home.ManagePanels.SelectedPanel)
             Dim ucs = home.UserControlSupport
             Assert.Equal("ライセンスキー入力", ucs.Controls.Find("grpBoxLicence", True)(0).Text)
+            ' 代替サーバの標準出力（受けた要求）は別スレッドで届く
+            Pump(10000, Function()
+                            SyncLock requests
+                                Return requests.Any(Function(r) r.StartsWith("HEAD"))
+                            End SyncLock
+                        End Function)
             Assert.False(ucs.Controls.Find("btnSupport1", True)(0).Enabled)
             Assert.Contains(requests, Function(r) r.StartsWith("HEAD"))
             Assert.Equal("", Ini(UserIni, "Proxy", "Host"))
@@ -298,7 +304,7 @@ Public Class OptionsTests
             File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "rmbwizard.exe"), Path.Combine(dir, "rmbwizard.exe"))
             kick.Invoke(home, Nothing)
             Dim log = Path.Combine(dir, "rmbwizard.log")
-            Pump(20000, Function() File.Exists(log))
+            Pump(20000, Function() File.Exists(log) AndAlso File.ReadAllText(log).Contains("起動"))
             Assert.Contains("起動" & vbTab & "引数(0)", File.ReadAllText(log))
             Assert.Single(_boxes)
         Finally

@@ -49,7 +49,7 @@ Public Class StartupTests
         Dim startup = AirBack.My.MyProject.Forms.frmStartup
         Try
             startup.Show()
-            Pump(1500)
+            Pump(10000, Function() startup.FileSystemWatcherKick.EnableRaisingEvents)
             Assert.Null(OpenForm(Of AirBack.frmFirstTime)())
             Assert.True(startup.ToolStripMenuItemOpen.Enabled)
             Assert.True(startup.FileSystemWatcherKick.EnableRaisingEvents)
