@@ -5,17 +5,6 @@ Imports ReadWriteXML
 Public Class UserStatusMonitor
     Const MAX_ROWS = 12
 
-    ''' <summary>
-    ''' Entry i gives the settings position needed for CommonFunc._Backup(i) and _Name(i). This
-    ''' array and _Name must have at least CommonFunc._Backup.Length entries, and the values must
-    ''' never decrease, because the RUNLOG loop stops at the first entry that exceeds the settings
-    ''' count.
-    ''' </summary>
-    Private _BackupIndex As Integer() = {0, 1, 2, 3, 4, 5, 5, 5, 5, 5, 5, 6, 6, 6, 6, 7, 8, 8}
-    Private _Name As String() = {"デスクトップ", "ドキュメント", "ミュージック", "ピクチャ", "ビデオ", "Outlook Express", "Outlook", "Thunderbird", _
-                                 "Windows Mail", "Windows Live Mail", "Becky!", "Microsoft Edge", "Internet Explorer", "Chrome", "Firefox", _
-                                 "シークレットフォルダー", "任意のフォルダ[ローカル]", "任意のフォルダ[ネットワーク]"}
-
     Private _eLogMode As CommonFunc.enmLogMode
     Private _dtDisp As DateTime
     Private _DrivePath As String = ""
@@ -49,7 +38,7 @@ Public Class UserStatusMonitor
             End If
 
             ' The hidden column 5 holds the log key. In OPERATELOG mode it is the setting's
-            ' logPrefix; in RUNLOG mode it is the _Backup index as text.
+            ' logPrefix; in RUNLOG mode it is empty.
             Dim strTitle As String = dgvStatusBackup(5, e.RowIndex).Value.ToString
 
             dgvStatusBackup.ClearSelection()
@@ -245,15 +234,14 @@ Public Class UserStatusMonitor
                     With dgvStatusBackup
                         ' The grid is sized to the maximum first and trimmed to count afterwards.
                         ' Matched items are written without gaps at row count, not row i.
-                        .RowCount = CommonFunc._Backup.Length
-                        For i As Integer = 0 To CommonFunc._Backup.Length - 1
-                            ' Because the indexes only rise, every later entry would also exceed
-                            ' the count. For example, with 6 settings, i runs from 0 to 14 and
-                            ' stops at i = 15, whose index is 7.
-                            If _BackupIndex(i) > _tSettings.Count Then
-                                Exit For
+                        .RowCount = _tSettings.Count
+                        For i As Integer = 0 To _tSettings.Count - 1
+                            If _tSettings(i).BackupObject Is Nothing Then
+                                Continue For
                             End If
-                            strData = ReadStringFromIni(strStatus, BackUpToFolder, CommonFunc._Backup(i), "")
+                            ' The restore tool (SettingRestore.RestoreOrDelete.GetInfoCount) keys each
+                            ' item by NP (SP for its own share) for a UNC path, else LD, plus logPrefix.
+                            strData = ReadStringFromIni(strStatus, BackUpToFolder, If(_tSettings(i).BackupObject.StartsWith("\\"), If(_tSettings(i).myShare, "SP", "NP"), "LD") & _tSettings(i).logPrefix, "")
                             If strData.Trim = "" Then
                                 Continue For
                             End If
@@ -262,12 +250,12 @@ Public Class UserStatusMonitor
                                 Continue For
                             End If
 
-                            .Item(0, count).Value = _Name(i)
+                            .Item(0, count).Value = ConvertPathToName(i + 1, _tSettings(i).BackupObject)
                             .Item(2, count).Value = aryData(0)
                             .Item(3, count).Value = aryData(1)
-                            ' The hidden column keeps i so the Details click can rebuild the
-                            ' _Backup key after the rows have been packed.
-                            .Item(5, count).Value = i.ToString()
+                            ' The restore tool writes no detail log per item, so the Details click
+                            ' has no key and does nothing.
+                            .Item(5, count).Value = ""
 
                             If aryData.Length > 3 Then
                                 If strSelectDay = strToday AndAlso aryData(3).Trim <> "" Then

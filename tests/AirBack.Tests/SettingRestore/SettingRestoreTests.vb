@@ -156,6 +156,21 @@ Public Class SettingRestoreTests
             Dim status = File.ReadAllText(Path.Combine(_log, "rt_" & Now.ToString("yyyyMMdd") & ".status"))
             Assert.Contains("[" & _dst & "]", status)
             Assert.Matches("(?m)^LD\w*=2,0\s*$", status)
+
+            ' 本体のリストアログ画面（frmHome と同じく設定の項目とバックアップ先で UserStatusMonitor を作る）が今日の件数を項目ごとに出す
+            AirBack.modAirBack._LogPath = _log
+            Dim main As clsSettingMain = Nothing
+            Dim seps() As clsSeparateSettings = Nothing
+            Dim err = ""
+            Assert.True(New ReadWriteXML.ReadWriteConfigXML(_set, _log, ReadWriteXML.ReadWriteConfigXML.enmMode.ForPC, Nothing).Read(_set, main, seps, err, True), err)
+            Using monitor As New AirBack.UserStatusMonitor(enmLogMode.Restore, _dst, seps(0).tSetting, 5000)
+                monitor.DispRowHeader()
+                monitor.SetData(enmLogMode.Restore, Today, _dst)
+                Dim grid = monitor.dgvStatusBackup
+                Assert.Equal({_src & ",2,0,"}, Enumerable.Range(0, grid.RowCount).Select(Function(r) String.Join(",", grid(0, r).Value, grid(2, r).Value, grid(3, r).Value, grid(5, r).Value)))
+                ' 詳細: 項目ごとのログは無いので何もしない
+                GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {New DataGridViewCellEventArgs(4, 0)})
+            End Using
         End Using
     End Sub
 
