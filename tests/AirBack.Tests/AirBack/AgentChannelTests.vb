@@ -9,7 +9,7 @@ Imports ReadWriteXML.ReadWriteConfigXML
 ''' エージェントの代替（AirBackAgent.exe を mono で起動）に対して動かす: 今すぐバックアップ、ホーム画面と
 ''' バックアップログ画面の件数、エージェントが知らせたエラーのアイコンとその解除。
 ''' 設定はバックアップ先 1 個と、ファイルのあるバックアップ元フォルダ 2 個（ReadWriteConfigXML.Write で書く）。
-''' 共有メモリ（ABNATIVE_DIR の下）はテストのプロセスで一つなので、エージェントを起動する他のテスト（AgentTests）とも WinForms のテストとも
+''' 共有メモリ（ABNATIVE_DIR の下）はテストのプロセスで一つなので、WinForms のテストとも
 ''' 同時には動かさない。
 ''' </summary>
 <Collection("AgentChannel")>
