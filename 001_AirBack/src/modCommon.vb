@@ -842,6 +842,16 @@ NextTarget:
             CopyIfExists(System.IO.Path.Combine(strFrom, "AirBackRestore.exe"), System.IO.Path.Combine(copyPath, "AirBackRestore.exe"))
             CopyIfExists(System.IO.Path.Combine(strFrom, "AirBackRestore.exe.config"), System.IO.Path.Combine(copyPath, "AirBackRestore.exe.config"))
             CopyIfExists(System.IO.Path.Combine(strFrom, "SettingRestore.dll"), System.IO.Path.Combine(copyPath, "SettingRestore.dll"))
+            ' The resources of this build are read through System.Resources.Extensions, which loads System.Memory and its references.
+            For Each strFile As String In {"System.Resources.Extensions.dll", "System.Memory.dll", "System.Buffers.dll", "System.Runtime.CompilerServices.Unsafe.dll", "System.Numerics.Vectors.dll"}
+                CopyIfExists(System.IO.Path.Combine(strFrom, strFile), System.IO.Path.Combine(copyPath, strFile))
+            Next
+            ' Off Windows the native DLLs are the stand-in libabnative.so, found through each assembly's dllmap .config.
+            If Environment.OSVersion.Platform <> PlatformID.Win32NT Then
+                For Each strFile As String In {"libabnative.so", "CommonVB.dll.config", "AccessLog.dll.config", "ReadWriteXML.dll.config", "SettingRestore.dll.config"}
+                    CopyIfExists(System.IO.Path.Combine(strFrom, strFile), System.IO.Path.Combine(copyPath, strFile))
+                Next
+            End If
             CopyIfExists(System.IO.Path.Combine(strFrom, "GrapeCity.Framework.PlusPak.v22.dll"), System.IO.Path.Combine(copyPath, "GrapeCity.Framework.PlusPak.v22.dll"))
             CopyIfExists(System.IO.Path.Combine(strFrom, "GrapeCity.Win.PlusPak.v70.dll"), System.IO.Path.Combine(copyPath, "GrapeCity.Win.PlusPak.v70.dll"))
 

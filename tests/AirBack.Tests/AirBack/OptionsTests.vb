@@ -433,6 +433,22 @@ Public Class OptionsTests
             CloseAll()
         End Try
     End Sub
+
+    ''' <summary>リストアツールのコピー（設定の保存時）: &lt;先&gt;\RI\AirBackRestore に、ツールのビルドが隣に置くもの（アセンブリと、Mono では dllmap の .config と libabnative.so）が揃う</summary>
+    <Fact>
+    Public Sub CopyAirBackRestore_CopiesWhatTheToolLoads()
+        RunInChild(NameOf(CopyRestoreInChild))
+    End Sub
+
+    Private Sub CopyRestoreInChild()
+        Dim dest = TestEnv.NewDir("copy-restore")
+        Assert.True(AirBack.modCommon.CopyAirBackRestore(dest))
+        Dim bin = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(Path.DirectorySeparatorChar)
+        Dim tool = Path.Combine(bin, "..", "..", "..", "..", "011_AirBackRestore", "src", "bin", Path.GetFileName(bin))
+        Dim loads = Directory.GetFiles(tool).Select(Function(f) Path.GetFileName(f)).Where(Function(f) Not f.EndsWith(".pdb")).ToArray()
+        Assert.Contains("System.Resources.Extensions.dll", loads)
+        Assert.Empty(loads.Where(Function(f) Not File.Exists(Path.Combine(dest, "AirBackRestore", f))))
+    End Sub
 #End Region
 
 End Class
