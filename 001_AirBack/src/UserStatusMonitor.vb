@@ -50,15 +50,12 @@ Public Class UserStatusMonitor
             Dim eLogKind As AccessLog.AccessLog.enmLogKind = AccessLog.AccessLog.enmLogKind.BACKUP
             Dim LogName As String = ""
 
-            ' The mode names cross over: OPERATELOG opens the bk_ log and RUNLOG opens the rt_
-            ' log. The date comes from _dtDisp, which only SetData sets.
+            ' OPERATELOG opens the bk_ log; RUNLOG rows have no key. The date comes from _dtDisp,
+            ' which only SetData sets.
             Select Case _eLogMode
                 Case CommonFunc.enmLogMode.OPERATELOG
                     eLogKind = AccessLog.AccessLog.enmLogKind.BACKUP
                     LogName = MakeFileName(eLogKind, Format(_dtDisp, "yyyyMMdd"), strTitle)
-                Case CommonFunc.enmLogMode.RUNLOG
-                    eLogKind = AccessLog.AccessLog.enmLogKind.RESTORE
-                    LogName = MakeFileName(eLogKind, Format(_dtDisp, "yyyyMMdd"), CommonFunc._Backup(CInt(strTitle)))
             End Select
             If File.Exists(LogName) = False Then
                 Exit Sub
@@ -174,7 +171,7 @@ Public Class UserStatusMonitor
             End If
 
             Select Case eLogMode
-                Case CommonFunc.enmLogMode.OPERATELOG
+                Case CommonFunc.enmLogMode.OPERATELOG, CommonFunc.enmLogMode.RUNLOG
                     Dim ret As String = ""
                     Dim dataCount As Integer = 0
                     Dim setTitle As String = ""
@@ -185,7 +182,7 @@ Public Class UserStatusMonitor
                         Else
 
                             'ini読込キーの生成
-                            setTitle = GetLogKey(_tSettings(i))
+                            setTitle = If(eLogMode = CommonFunc.enmLogMode.RUNLOG, GetRestoreKey(_tSettings(i)), GetLogKey(_tSettings(i)))
                             ret = modCommon.ReadStringFromIni(strStatus, BackUpToFolder, setTitle, "")
                             If ret.Trim = "" Then
                                 Continue For
@@ -204,7 +201,9 @@ Public Class UserStatusMonitor
                                 .Item(0, dataCount).Value = ConvertPathToName(CInt(i + 1), _tSettings(i).BackupObject)
                                 .Item(2, dataCount).Value = data(0)
                                 .Item(3, dataCount).Value = data(1)
-                                .Item(5, dataCount).Value = _tSettings(i).logPrefix
+                                ' The restore tool writes no detail log per item, so a restore row
+                                ' has no key and its Details click does nothing.
+                                .Item(5, dataCount).Value = If(eLogMode = CommonFunc.enmLogMode.RUNLOG, "", _tSettings(i).logPrefix)
 
                                 If data.Length > 3 Then
                                     ' The next run is shown only when the selected day is today by
@@ -226,53 +225,6 @@ Public Class UserStatusMonitor
                     dgvStatusBackup.Height = dgvStatusBackup.ColumnHeadersHeight + dgvStatusBackup.RowTemplate.Height * MAX_ROWS + 4
 
                     dgvStatusBackup.CurrentCell = Nothing
-
-                Case CommonFunc.enmLogMode.RUNLOG
-
-                    Dim strData As String = ""
-                    Dim count As Integer = 0
-                    With dgvStatusBackup
-                        ' The grid is sized to the maximum first and trimmed to count afterwards.
-                        ' Matched items are written without gaps at row count, not row i.
-                        .RowCount = _tSettings.Count
-                        For i As Integer = 0 To _tSettings.Count - 1
-                            If _tSettings(i).BackupObject Is Nothing Then
-                                Continue For
-                            End If
-                            ' The restore tool (SettingRestore.RestoreOrDelete.GetInfoCount) keys each
-                            ' item by NP (SP for its own share) for a UNC path, else LD, plus logPrefix.
-                            strData = ReadStringFromIni(strStatus, BackUpToFolder, If(_tSettings(i).BackupObject.StartsWith("\\"), If(_tSettings(i).myShare, "SP", "NP"), "LD") & _tSettings(i).logPrefix, "")
-                            If strData.Trim = "" Then
-                                Continue For
-                            End If
-                            Dim aryData As String() = strData.Split(",".ToCharArray())
-                            If aryData Is Nothing Then
-                                Continue For
-                            End If
-
-                            .Item(0, count).Value = ConvertPathToName(i + 1, _tSettings(i).BackupObject)
-                            .Item(2, count).Value = aryData(0)
-                            .Item(3, count).Value = aryData(1)
-                            ' The restore tool writes no detail log per item, so the Details click
-                            ' has no key and does nothing.
-                            .Item(5, count).Value = ""
-
-                            If aryData.Length > 3 Then
-                                If strSelectDay = strToday AndAlso aryData(3).Trim <> "" Then
-                                    .Item(1, count).Value = aryData(3)
-                                Else
-                                    .Item(1, count).Value = "-----"
-                                End If
-                            Else
-                                .Item(1, count).Value = "-----"
-                            End If
-                            count += 1
-
-                        Next
-                        .RowCount = count
-                        .Height = .ColumnHeadersHeight + .RowTemplate.Height * MAX_ROWS + 4
-                        .CurrentCell = Nothing
-                    End With
 
             End Select
         Catch ex As Exception
@@ -327,6 +279,17 @@ Public Class UserStatusMonitor
                 Return ""
         End Select
 
+    End Function
+
+    ''' <summary>
+    ''' The restore tool's key (SettingRestore.RestoreOrDelete.GetInfoCount): NP (SP for its own
+    ''' share) for a UNC path, else LD, plus logPrefix.
+    ''' </summary>
+    Private Function GetRestoreKey(ByVal tSet As ReadWriteXML.ReadWriteConfigXML.clsSetting) As String
+        If tSet.BackupObject.StartsWith("\\") Then
+            Return If(tSet.myShare, "SP", "NP") & tSet.logPrefix
+        End If
+        Return "LD" & tSet.logPrefix
     End Function
 
     Private Function GetLogKey(ByVal tSet As ReadWriteXML.ReadWriteConfigXML.clsSetting) As String
