@@ -228,7 +228,8 @@ Public Class clsSharedMemoryForCommunication
     End Function
     Public Function RequestReload(Optional ByRef errMsg As String = "") As Boolean
         _tmrInterval.Stop()
-        ' Read the record afresh: the cached copy can still hold a '1' the agent has already cleared.
+        ' Read the record afresh: the cached copy can still hold a '1' the agent has already cleared
+        ' (BackupNow does the same).
         GetFileMapData(_tABCommunicationMemmapInfo, _lpFileMap)
         If _tABCommunicationMemmapInfo.configReloadRequest = Byte_1 Or _tABCommunicationMemmapInfo.configReloadRequest = Byte_9 Then
             _tmrInterval.Enabled = True
@@ -245,6 +246,7 @@ Public Class clsSharedMemoryForCommunication
         ' SizeConst of 8.
         If reqPrefix = "" Then reqPrefix = "00000"
         _tmrInterval.Stop()
+        GetFileMapData(_tABCommunicationMemmapInfo, _lpFileMap)
         If _tABCommunicationMemmapInfo.runBackupRequest = Byte_1 Or _tABCommunicationMemmapInfo.runBackupRequest = Byte_9 Then
             _tmrInterval.Enabled = True
             Return True
