@@ -215,9 +215,10 @@ Public Class ProgressDialog
         thread.Start()
 
 
-        ' Blocks until the dialog's first Activated event, so form exists and can take Invoke
+        ' Blocks until the dialog's Shown event, so form exists and can take Invoke
         ' calls once Show returns.
         startEvent.WaitOne()
+        startEvent.Close()
     End Sub
 
 
@@ -231,7 +232,7 @@ Public Class ProgressDialog
         form.Text = _title
         AddHandler form.btnCancel.Click, AddressOf Button1_Click
         AddHandler form.Closing, AddressOf form_Closing
-        AddHandler form.Activated, AddressOf form_Activated
+        AddHandler form.Shown, AddressOf form_Activated
         form.ProgressBar1.Minimum = _minimum
         form.ProgressBar1.Maximum = _maximum
         form.ProgressBar1.Value = _value
@@ -267,7 +268,9 @@ Public Class ProgressDialog
 
     Public Sub Dispose() Implements System.IDisposable.Dispose
         ' Disposed through Invoke so the form is torn down on the thread that created it.
-        form.Invoke(New MethodInvoker(AddressOf form.Dispose))
+        If form IsNot Nothing AndAlso Not form.IsDisposed Then
+            form.Invoke(New MethodInvoker(AddressOf form.Dispose))
+        End If
 
     End Sub
 
@@ -334,9 +337,9 @@ Public Class ProgressDialog
 
     Private Sub form_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        ' Unhooked on first activation so the start event is set only once, even when the window
-        ' is re-activated later.
-        RemoveHandler form.Activated, AddressOf form_Activated
+        ' Unhooked when first shown so the start event is set only once, whether or not the
+        ' window is ever activated.
+        RemoveHandler form.Shown, AddressOf form_Activated
 
         startEvent.Set()
     End Sub
