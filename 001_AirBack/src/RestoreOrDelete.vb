@@ -436,9 +436,7 @@ Public Class RestoreOrDelete
                             ' A read-only target sets IsReadOnlyMailer, which is passed to the
                             ' prompt and makes the copy step reset the target's attributes to
                             ' Normal before overwriting.
-                            If File.Exists(strReadResult(3)) AndAlso (File.GetAttributes(strReadResult(3)) And FileAttributes.ReadOnly) = FileAttributes.ReadOnly Then
-                                IsReadOnlyMailer = True
-                            End If
+                            IsReadOnlyMailer = File.Exists(strReadResult(3)) AndAlso (File.GetAttributes(strReadResult(3)) And FileAttributes.ReadOnly) = FileAttributes.ReadOnly
                             ' _pd is passed ByRef because ConfirmOverWrite closes the progress
                             ' dialog and replaces it with a new one. ProgressRoutine and the rest
                             ' of this loop read the field, so they must see the replacement.
@@ -489,6 +487,7 @@ Public Class RestoreOrDelete
                         ' Files case, but without the path-length check and without creating the
                         ' target folder.
                         If Not IsNotFreePath Then                                                                   '---------------------メール以外
+                            IsReadOnlyMailer = File.Exists(strReadResult(3)) AndAlso (File.GetAttributes(strReadResult(3)) And FileAttributes.ReadOnly) = FileAttributes.ReadOnly
                             '---------------------上書き確認
                             If Not IsReadOnly AndAlso File.Exists(strReadResult(3)) Then
                                 '------------------ファイルの上書き確認　操作はGUIスレッド　コピーは操作が終わったら別スレッドでコピーを実行する
@@ -565,6 +564,10 @@ Public Class RestoreOrDelete
 
                 '---------- キャンセル
                 If _pd.Canceled Then
+                    _AccessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.INFORMATION, "RestoreOrDelete", _
+                        System.Reflection.MethodBase.GetCurrentMethod().Name, 3, 0, 0, FolderBackupTo, "リストアキャンセル", EditSuccessString(cntOkF, cntNgF, cntOkD, cntNgD), strReadResult(0))
+                    _AccessLog.WriteLog(enmLogKind.RESTORE, Now, enmMessageLevel.INFORMATION, "RestoreOrDelete", _
+                        System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, FolderBackupTo, EditSuccessString(cntOkF, cntNgF, cntOkD, cntNgD), " ", strReadResult(0))
                     Exit While
                 End If
                 '----------次のケースに引き継ぐ　前の種類を一時退避
@@ -890,6 +893,7 @@ Public Class RestoreOrDelete
                 ' Checked before each entry. The counts so far are kept, and DoAction still shows
                 ' the result.
                 If _pd.Canceled Then
+                    isCanceled = True
                     Return True
                 End If
                 strDelete = Split(lstDelete(i), "|")
@@ -1042,8 +1046,8 @@ Public Class RestoreOrDelete
                         End Try
                 End Select
                 _pd.TopMost = True
-                _pd.Value = i
-                _pd.Message = i.ToString & "/" & lstDelete.Count.ToString & "件 削除完了..."
+                _pd.Value = i + 1
+                _pd.Message = (i + 1).ToString & "/" & lstDelete.Count.ToString & "件 削除完了..."
             Next
             Return True
         Catch ex As Exception
