@@ -78,8 +78,10 @@ Public Class clsCopySupportFiles
             '
             'xmlファイルをコピー
             '
-            Dim xmlFile As String = iniFile.ToLower.Replace(".ini", ".xml")
-            ' The xml path is the lower-cased ini path with each ".ini" replaced by ".xml",
+            Dim xmlFile As String = System.IO.Path.Combine( _
+                            System.IO.Path.GetDirectoryName(iniFile.ToLower), _
+                            System.IO.Path.GetFileName(iniFile).ToLower.Replace(".ini", ".xml"))
+            ' The xml path is the lower-cased ini path with each ".ini" in the file name replaced by ".xml",
             ' e.g. C:\Cfg\AB.INI becomes c:\cfg\ab.xml. Windows paths are case-insensitive, so
             ' the lookup still matches.
             If System.IO.File.Exists(xmlFile) = True Then
