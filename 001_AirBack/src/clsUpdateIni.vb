@@ -131,7 +131,7 @@ Public Class clsUpdateIni
             If (dstVer < "1.0.5") Then
                 ' NETWORK_TIMEOUT
                 Dim timeout As String = modCommon.ReadStringFromIni(_srcIni, "Network", "Timeout", "5000")
-                If (Not modCommon.WriteToIni(_dstIni, "Network", "Timeout", "5000")) Then
+                If (Not modCommon.WriteToIni(_dstIni, "Network", "Timeout", timeout)) Then
                     Return False
                 End If
 
