@@ -137,6 +137,7 @@ Public Class dlgCheckList
 
         Catch ex As Exception
             ' The message names the class and method that failed.
+            Me.ResumeLayout()
             MessageBox.Show(Me, System.Reflection.MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End Try
