@@ -101,6 +101,8 @@ Public Class dlgCheckReadWrite
         Catch ex As Exception
             ' Inner methods prefix their own name to the message, so the text shows the chain of
             ' methods that failed.
+            Me.Top = _parentForm.Top + CInt(_parentForm.Height / 2) - CInt(Me.Height / 2)
+            Me.Left = _parentForm.Left + CInt(_parentForm.Width / 2) - CInt(Me.Width / 2)
             MessageBox.Show(Me, _
                             System.Reflection.MethodBase.GetCurrentMethod.ReflectedType.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod.Name & vbCrLf & _
                             ex.Message, _
@@ -362,9 +364,9 @@ Public Class dlgCheckReadWrite
             Next
 
             For i = 0 To _tRX77Permission.Length - 1
-                ' Only a zero result for an existing folder fails. A missing folder, or a
-                ' destination granting read alone (result 1), does not stop the pass.
-                If _tRX77Permission(i).result = 0UI And _tChkDirInfor(i).isExists Then Return (False)
+                ' An existing folder lacking any right asked for in perm fails the pass. A missing
+                ' folder does not stop it.
+                If _tChkDirInfor(i).isExists AndAlso (_tRX77Permission(i).result And _tRX77Permission(i).perm) <> _tRX77Permission(i).perm Then Return (False)
             Next
             Return (True)
 
