@@ -49,6 +49,18 @@ Public Class dlgMonitor
             If Me.tmrChangeLog.Enabled = True Then
                 Me.tmrChangeLog.Enabled = False
             End If
+            If Not Me._tChildMemory Is Nothing Then
+                For i As Integer = 0 To Me._tChildMemory.Length - 1
+                    If Not Me._tChildMemory(i).sm Is Nothing AndAlso Me._tChildMemory(i).hFileMap <> IntPtr.Zero Then
+                        Me._tChildMemory(i).sm.CloseFileMap(Me._tChildMemory(i).hFileMap, Me._tChildMemory(i).lpFileMap, "")
+                    End If
+                Next
+            End If
+            If Not Me._smParent Is Nothing AndAlso Me._hFileMap <> IntPtr.Zero Then
+                Me._smParent.CloseFileMap(Me._hFileMap, Me._lpFileMap, "")
+                Me._hFileMap = IntPtr.Zero
+                Me._lpFileMap = IntPtr.Zero
+            End If
             _tChildMemory = Nothing
             _numMax = 0
             _idxUseLog = 0
@@ -158,12 +170,12 @@ Public Class dlgMonitor
                 Else
                     ' The handles in hFileMap and lpFileMap are reused on each pass and are copied
                     ' into the slot only when the map opened.
-                    Me._tChildMemory(i).sm = smChild
-                    Me._tChildMemory(i).hFileMap = hFileMap
-                    Me._tChildMemory(i).lpFileMap = lpFileMap
+                    Me._tChildMemory(cntEnable).sm = smChild
+                    Me._tChildMemory(cntEnable).hFileMap = hFileMap
+                    Me._tChildMemory(cntEnable).lpFileMap = lpFileMap
                     ' Five-digit padding, e.g. i = 6 gives "00007". A non-empty value is what
                     ' marks the slot as mapped.
-                    Me._tChildMemory(i).seqNo = (i + 1).ToString("00000") 'seqNoSub 5桁
+                    Me._tChildMemory(cntEnable).seqNo = (i + 1).ToString("00000") 'seqNoSub 5桁
                     cntEnable += 1
                 End If
             Next
