@@ -201,7 +201,7 @@ Partial Public Class frmFirstTime
 
     Private Sub btnRefer_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnRefer.Click
 
-        Dim objFolderDialog As FolderBrowserDialog
+        Dim objFolderDialog As FolderBrowserDialog = Nothing
         Dim strDriveRoot As String
         Dim lLoop As Integer
 
@@ -259,6 +259,7 @@ Partial Public Class frmFirstTime
             objFolderDialog.Dispose()
 
         Catch ex As Exception
+            If objFolderDialog IsNot Nothing Then objFolderDialog.Dispose()
             Call _AccessLog.WriteLog( _
                         AccessLog.AccessLog.enmLogKind.OPERATION _
                         , DateTime.Now _
@@ -648,6 +649,7 @@ Partial Public Class frmFirstTime
             PanelLocal.ResumeLayout()
 
         Catch ex As Exception
+            PanelLocal.ResumeLayout()
             Call _AccessLog.WriteLog( _
                         AccessLog.AccessLog.enmLogKind.OPERATION _
                         , DateTime.Now _
