@@ -89,7 +89,7 @@ Partial Public Class frmHome
     End Sub
     Friend Sub SetRstReady(IsReady As Boolean)
         If Not _RestoreOrDelete Is Nothing Then
-            _RestoreOrDelete.SetRstReady = True
+            _RestoreOrDelete.SetRstReady = IsReady
         End If
     End Sub
     ''' <summary>
@@ -159,6 +159,7 @@ Partial Public Class frmHome
 
         ' InitializeComponent() 呼び出しの後で初期化を追加します。
         Dim g As Graphics = Me.CreateGraphics()
+        g.Dispose()
     End Sub
 #End Region
 
