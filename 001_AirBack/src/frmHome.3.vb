@@ -342,10 +342,11 @@ Partial Public Class frmHome
                 End If
             End If
 
-            Dim dlgCheckList As New dlgCheckList
+            Dim dlgCheckList As dlgCheckList
             dlgCheckList = New dlgCheckList(_SettingMain, arSetSep2)
-            If dlgCheckList.ShowDialog() = Windows.Forms.DialogResult.Cancel Then
-                dlgCheckList.Dispose()
+            Dim dlgCheckRet As DialogResult = dlgCheckList.ShowDialog()
+            dlgCheckList.Dispose()
+            If dlgCheckRet = Windows.Forms.DialogResult.Cancel Then
                 Return False
             End If
 
@@ -528,7 +529,9 @@ Partial Public Class frmHome
             dlgNotInstallMedia.SetNotInstall = arMBFT
             ' OK in the dialog lets the save go on with the unreachable folders listed; any other
             ' result cancels it.
-            If dlgNotInstallMedia.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
+            Dim dlgNimRet As DialogResult = dlgNotInstallMedia.ShowDialog(Me)
+            dlgNotInstallMedia.Dispose()
+            If dlgNimRet = System.Windows.Forms.DialogResult.OK Then
                 Return True
             End If
             Return False
