@@ -263,6 +263,7 @@ Partial Public Class frmHome
                                            DateAndTime.Now, AccessLog.AccessLog.enmMessageLevel.ERR, _
                                            System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, _
                                            System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", tErrReason, "", "")
+                        Me.Cursor = Cursors.Default
                         Return
 
                     End If
@@ -319,7 +320,7 @@ Partial Public Class frmHome
                     ' tSeparateFile is indexed in step with _SetBackupTo here.
                     For i = 0 To _SetBackupTo.Count - 2
 
-                        If _SettingMain.tSeparateFile(i).BackupToFolder = _SetBackupTo(_SetBackupTo.Count - 1).GetPathTo Then
+                        If _SettingMain.tSeparateFile(i).BackupToFolder.ToLower = _SetBackupTo(_SetBackupTo.Count - 1).GetPathTo.ToLower Then
 
                             System.Windows.Forms.MessageBox.Show(Me, "すでに同一のバックアップ先がバックアップ先として使用されています。" & vbCrLf & _
                                                                  "別のフォルダか、ドライブを選択して下さい。", _
