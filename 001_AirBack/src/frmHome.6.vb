@@ -142,6 +142,7 @@ Partial Public Class frmHome
             ' give 22.
             Dim fScalingRateX As Double = (oTmp.DpiX / 96)   'スケール変更用の倍率
             Dim fScalingRateY As Double = (oTmp.DpiY / 96)   'スケール変更用の倍率
+            oTmp.Dispose()
 
             ' Positions are reloaded from settings on every call before any shifting below, so
             ' moving buttons down for an open sub-panel never builds up across clicks.
