@@ -383,9 +383,6 @@ Partial Public Class frmHome
                 End If
             Next
 
-            'ログファイルが一つもない場合
-            If tDateList.Count = 0 Then Exit Sub
-
             'ファイルリストをソート
             tDateList.Sort()
             '日付コントロールにログの実施日付の値をセットする
@@ -412,11 +409,15 @@ Partial Public Class frmHome
                     ' Removing from the last tab keeps the lower indices valid while the loop
                     ' runs.
                     For i As Integer = Me.TabControlLogBk.TabPages.Count - 1 To 0 Step -1
+                        Dim w_OldPage As Control = Me.TabControlLogBk.TabPages(i)
                         Me.TabControlLogBk.TabPages.RemoveAt(i)
+                        w_OldPage.Dispose()
                     Next
                 Case enmLogMode.Restore
                     For i As Integer = Me.TabControlLogRt.TabPages.Count - 1 To 0 Step -1
+                        Dim w_OldPage As Control = Me.TabControlLogRt.TabPages(i)
                         Me.TabControlLogRt.TabPages.RemoveAt(i)
+                        w_OldPage.Dispose()
                     Next
             End Select
 
