@@ -99,6 +99,8 @@ Partial Public Class frmHome
                                            System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.Name, _
                                            System.Reflection.MethodInfo.GetCurrentMethod.Name, 0, 0, 0, _
                                            "", ex.Message)
+            Me.Enabled = True
+            If _RestoreOrDelete IsNot Nothing Then _RestoreOrDelete.Dispose()
             ' The failure is logged here and rethrown with this method's name appended.
             Throw New ApplicationException(ex.Message + vbCrLf + System.Reflection.MethodInfo.GetCurrentMethod.Name)
         End Try
@@ -372,6 +374,7 @@ Partial Public Class frmHome
 
             Return True
         Catch ex As Exception
+            PanelDrives.ResumeLayout()
             _AccessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.ERR, _
                 System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.Name, _
                 System.Reflection.MethodInfo.GetCurrentMethod.Name, 0, 0, 0, _
