@@ -360,7 +360,9 @@ CheckCheck:
 
                             Dim nodeSelectTmp() As TreeNode = TreeViewTmp.Nodes(0).Nodes.Find(.tSetting(cnt).BackupKind.ToString, False)
                             If nodeSelectTmp Is Nothing = False AndAlso nodeSelectTmp.Length = 1 Then
-                                For Each nodeTarget As TreeNode In nodeSelectTmp(0).Nodes
+                                Dim arrTargets(nodeSelectTmp(0).Nodes.Count - 1) As TreeNode
+                                nodeSelectTmp(0).Nodes.CopyTo(arrTargets, 0)
+                                For Each nodeTarget As TreeNode In arrTargets
                                     Dim cntChk As Integer = 0
                                     For Each strTarget As String In strFName
                                         If nodeTarget.Name = strTarget Then
@@ -1020,6 +1022,7 @@ NextTarget:
 
                 '再帰呼び出し
                 retDeleteBackup = MakeDeleteItem(item.FullName, pd, lstDelete, cntF, cntD)
+                If retDeleteBackup <> enmRetMakeList.OK Then Return retDeleteBackup
                 lstDelete.Add("|" & 0 & "|" & item.FullName)
                 cntD += 1
                 pd.CountUp()
@@ -1057,20 +1060,21 @@ NextTarget:
                                     "\" & Environment.UserName
             strConfigFile = System.IO.Path.GetFileNameWithoutExtension(System.Windows.Forms.Application.ExecutablePath) & ".ini"
             strConfigFile = System.IO.Path.Combine(strIniPath, strConfigFile)
+            Dim blnWrite As Boolean = True
 
-            If proxyUser <> "" Then WriteToIni(strConfigFile, "Proxy", "User", proxyUser) Else WriteToIni(strConfigFile, "Proxy", "User", "")
-            If proxyPass <> "" Then WriteToIni(strConfigFile, "Proxy", "Pass", proxyPass) Else WriteToIni(strConfigFile, "Proxy", "Pass", "")
-            If proxyHost <> "" Then WriteToIni(strConfigFile, "Proxy", "Host", proxyHost) Else WriteToIni(strConfigFile, "Proxy", "Host", "")
+            If proxyUser <> "" Then blnWrite = WriteToIni(strConfigFile, "Proxy", "User", proxyUser) And blnWrite Else blnWrite = WriteToIni(strConfigFile, "Proxy", "User", "") And blnWrite
+            If proxyPass <> "" Then blnWrite = WriteToIni(strConfigFile, "Proxy", "Pass", proxyPass) And blnWrite Else blnWrite = WriteToIni(strConfigFile, "Proxy", "Pass", "") And blnWrite
+            If proxyHost <> "" Then blnWrite = WriteToIni(strConfigFile, "Proxy", "Host", proxyHost) And blnWrite Else blnWrite = WriteToIni(strConfigFile, "Proxy", "Host", "") And blnWrite
 
             ' UseIE is stored as "1" or "". GetSettingProxy treats any value other than "1" as
             ' False.
             If isUseIESetting Then
-                WriteToIni(strConfigFile, "Proxy", "UseIE", "1")
+                blnWrite = WriteToIni(strConfigFile, "Proxy", "UseIE", "1") And blnWrite
             Else
-                WriteToIni(strConfigFile, "Proxy", "UseIE", "")
+                blnWrite = WriteToIni(strConfigFile, "Proxy", "UseIE", "") And blnWrite
             End If
 
-            Return True
+            Return blnWrite
         Catch ex As Exception
             _AccessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.ERR, Reflection.MethodBase.GetCurrentMethod.DeclaringType.Name, Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
             Return False
@@ -1135,7 +1139,7 @@ NextTarget:
                                                        "ABSendMail.exe")
             'リダイレクトしない
             sendInfo.RedirectStandardInput = False
-            sendInfo.RedirectStandardOutput = True
+            sendInfo.RedirectStandardOutput = False
             sendInfo.UseShellExecute = False
             sendInfo.CreateNoWindow = False
             ' The path is wrapped in quotes so a path with spaces reaches the sender as a single
@@ -1156,6 +1160,7 @@ NextTarget:
                 End Try
 
             End Try
+            myProcess.Dispose()
             Return tExitCode.ToString("0")
         Catch ex As Exception
             _AccessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.ERR, "modCommon", Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, "", ex.Message, "", "")
