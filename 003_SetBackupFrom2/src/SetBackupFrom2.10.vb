@@ -603,7 +603,7 @@ Partial Public Class SetBackupFrom2
             Dim br As Brush = New SolidBrush(ColorBackground)
 
             '背景色（枠外含む）
-            If e.Node.Level > 0 Then
+            If e.Node.Level = 0 Then
                 '全体を塗りつぶす
                 e.Graphics.FillRectangle(br, bound)
             End If
@@ -706,13 +706,18 @@ Partial Public Class SetBackupFrom2
                 ' Each column's rectangle runs to the right edge, so a long field can run into the
                 ' next column.
                 Dim rc As New Rectangle(ptDisp.X, ptDisp.Y, bound.Right - ptDisp.X, bound.Bottom - ptDisp.Y)
-                e.Graphics.DrawString(fields(iCol), mFont, New SolidBrush(ColorText), rc, sf)
+                Using brText As New SolidBrush(ColorText)
+                    e.Graphics.DrawString(fields(iCol), mFont, brText, rc, sf)
+                End Using
                 ' Widths 100 and 80 put "A|B|C" at x 22, 122 and 202. mColumnWidthList needs at
                 ' least as many entries as there are fields, since it is indexed even after the
                 ' last one.
                 ptDisp.X += mColumnWidthList(iCol)
 
             Next
+
+            br.Dispose()
+            pBase.Dispose()
 
         End If
 
