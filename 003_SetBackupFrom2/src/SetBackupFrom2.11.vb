@@ -187,7 +187,7 @@ Partial Public Class SetBackupFrom2
 
             MessageBox.Show(Me, "ログインテスト成功しました。", "AirBack 情報", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
-            ' Stored as typed. txtShell_Leave trims these values.
+            ' Stored as typed. txtShell_Leave trims the domain and account.
             tSetting.scriptDomain = txtDomain.Text
             tSetting.scriptUser = txtAccount.Text
             tSetting.scriptPassword = txtPasswd.Text
@@ -233,6 +233,7 @@ Partial Public Class SetBackupFrom2
     ''' </summary>
     Private Sub txtShell_Leave(sender As Object, e As EventArgs) Handles txtShellAfter.Leave, txtShellBefore.Leave, txtPasswd.Leave, txtDomain.Leave, txtAccount.Leave
         If _isNoAction = True Then Exit Sub
+        If Me.TreeViewFolder.SelectedNode Is Nothing Then Exit Sub
 
         Dim tSetting As clsSetting = Me.TreeViewFolder.SelectedNode.Tag
         If tSetting Is Nothing Then Exit Sub
@@ -250,8 +251,10 @@ Partial Public Class SetBackupFrom2
                 ' If the file is missing, focus returns to the box and the method exits without
                 ' updating Tag, so the earlier value is kept.
                 If System.IO.File.Exists(path) = False Then
-                    Me.txtShellBefore.Focus()
+                    _isNoAction = True
                     MessageBox.Show(Me, "バックアップ前実行ファイルが存在しません。", "AirBack 警告", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                    Me.txtShellBefore.Focus()
+                    _isNoAction = False
                     Exit Sub
                 End If
                 tSetting.scriptPrePath = path
@@ -264,8 +267,10 @@ Partial Public Class SetBackupFrom2
             Else
                 CommonVB.CommonFunc.DivideScriptToPart(Me.txtShellAfter.Text, path, parm)
                 If System.IO.File.Exists(path) = False Then
-                    Me.txtShellAfter.Focus()
+                    _isNoAction = True
                     MessageBox.Show(Me, "バックアップ後実行ファイルが存在しません。", "AirBack 警告", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                    Me.txtShellAfter.Focus()
+                    _isNoAction = False
                     Exit Sub
                 End If
                 tSetting.scriptPostPath = path
@@ -284,11 +289,11 @@ Partial Public Class SetBackupFrom2
                 tSetting.scriptUser = Me.txtAccount.Text.Trim
             End If
         ElseIf leave = (sender Is Me.txtPasswd) Then
-            If Me.txtPasswd.Text.Trim = "" Then
+            If Me.txtPasswd.Text = "" Then
                 tSetting.scriptPassword = ""
             Else
-                ' Leading and trailing spaces are dropped from the password.
-                tSetting.scriptPassword = Me.txtPasswd.Text.Trim
+                ' The password is stored exactly as typed.
+                tSetting.scriptPassword = Me.txtPasswd.Text
             End If
         End If
         Me.TreeViewFolder.SelectedNode.Tag = tSetting.CloneCopy
