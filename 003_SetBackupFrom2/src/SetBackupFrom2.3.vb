@@ -35,8 +35,8 @@ Partial Public Class SetBackupFrom2
             ' The system folders, lower-cased, replace the defaults whenever the environment gives
             ' a non-empty value.
             pgDrive = System.Environment.GetEnvironmentVariable("SystemDrive").ToLower
-            pgFiles = System.Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles).ToLower
-            pgFilesx86 = System.Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles).Replace(" (x86)", "").ToLower
+            pgFiles = System.Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles).Replace(" (x86)", "").ToLower
+            pgFilesx86 = System.Environment.GetFolderPath(Environment.SpecialFolder.ProgramFilesX86).ToLower
             pgData = System.Environment.GetEnvironmentVariable("ProgramData").ToLower
             Dim Windows = System.Environment.GetEnvironmentVariable("SystemRoot").ToLower
             If Not pgDrive = "" Then _listUnSelect(0) = pgDrive
@@ -237,11 +237,11 @@ Partial Public Class SetBackupFrom2
                         flag = True
                         Exit For
                     Else
-                        ' The tree path occurs inside the stored path, for example stored
+                        ' The tree path is a parent folder of the stored path, for example stored
                         ' "c:\data\sub" and tree "c:\data". The stored entry is dropped because
                         ' the parent folder now covers it. An exact match found later in the loop
                         ' still takes priority.
-                        If BackupObj2.IndexOf(BackupObj1) >= 0 Then
+                        If BackupObj2.StartsWith(AddFolderSlash(BackupObj1)) Then
                             flagParent = True
                         End If
                     End If

@@ -190,4 +190,28 @@ Public Class SetBackupFrom2Tests
             Assert.Contains(ctl.GetSeparateSettings().tSetting, Function(s) s.BackupObject = dir AndAlso s.IsDoAct)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub AddedFolderDropsOnlyStoredFoldersUnderIt()
+        Dim main As ReadWriteConfigXML.clsSettingMain = Nothing
+        Dim sep = ReadSettings(main)
+        Dim dir = TestEnv.NewDir("data")
+        For Each stored In {dir & "2", Path.Combine(dir, "sub")}
+            Dim task As New ReadWriteConfigXML.clsSetting
+            task.Initialize(enmBackupKind.LD)
+            task.BackupObject = stored
+            sep.AddSetting(task)
+        Next
+        Dim ctl As New SetBackupFrom2.SetBackupFrom2
+        Using frm = ShowOnForm(ctl, main, sep)
+            Find(Of TabControl)(ctl, "TabControlBackupFrom").SelectedIndex = 1
+            Find(Of TextBox)(ctl, "txtFolder").Text = dir
+            Find(Of Button)(ctl, "btnAddFolder").PerformClick()
+            Application.DoEvents()
+
+            Dim folders = ctl.GetSeparateSettings().tSetting.Select(Function(s) s.BackupObject).ToList()
+            Assert.Contains(dir & "2", folders)
+            Assert.DoesNotContain(Path.Combine(dir, "sub"), folders)
+        End Using
+    End Sub
 End Class
