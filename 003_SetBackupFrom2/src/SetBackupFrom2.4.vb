@@ -5,6 +5,8 @@ Imports CommonVB.CommonFunc
 Partial Public Class SetBackupFrom2
 	Inherits System.Windows.Forms.UserControl
 
+	Private _categoryBaseImageCount As Integer = -1
+
 	''' <summary>ノードに項目を表示</summary>
 	Private Function DispTreeNodeForCategory(treeViewTmp As TreeView, tSeparateSetting As ReadWriteConfigXML.clsSeparateSettings) As Boolean
 		Try
@@ -15,6 +17,10 @@ Partial Public Class SetBackupFrom2
 				' index (0 library, 1 mail, 2 internet, 3 other), so the insertion order below
 				' must not change.
 				.Nodes.Clear()
+				If _categoryBaseImageCount < 0 Then _categoryBaseImageCount = ImageListForCategory.Images.Count
+				Do While ImageListForCategory.Images.Count > _categoryBaseImageCount
+					ImageListForCategory.Images.RemoveAt(ImageListForCategory.Images.Count - 1)
+				Loop
 				.Nodes.Add("ライブラリ", "ライブラリ")
 				.Nodes(0).ForeColor = Color.Black
 				.Nodes(0).ImageIndex = 0
@@ -162,7 +168,7 @@ Partial Public Class SetBackupFrom2
 				If _eModeAct = enmActMode.FS Or _eModeAct = enmActMode.FSPro Then
 					nodeNo += 1
 					.Nodes.Add("<共有>", "<共有>")
-					.Nodes(nodeNo).BackColor = Color.Black
+					.Nodes(nodeNo).ForeColor = Color.Black
 					.Nodes(nodeNo).ImageIndex = 1
 					.Nodes(nodeNo).SelectedImageIndex = 1
 					Dim shares As Dictionary(Of String, String) = GetSharedResources(False)
@@ -207,7 +213,7 @@ Partial Public Class SetBackupFrom2
 						For Each hitNode In treeViewTmp.Nodes(nodeNo).Nodes
 							' This is a prefix match on \\machine\sharename. The first share that
 							' matches is searched and the rest are ignored.
-							If targetFolder.ToLower.StartsWith(("\\" & My.Computer.Name & "\" & hitNode.Text).ToLower) Then
+							If AddFolderSlash(targetFolder).ToLower.StartsWith(AddFolderSlash("\\" & My.Computer.Name & "\" & hitNode.Text).ToLower) Then
 								SearchAndExpandTree(hitNode, targetFolder, tSeparateSetting.tSetting(i))
 								Exit For
 							End If
@@ -239,7 +245,7 @@ Partial Public Class SetBackupFrom2
 							Case DriveType.Removable
 								nImageIndex = 3
 							Case DriveType.Network
-								tSetting.isNetworkDrive = True
+								If tSetting IsNot Nothing Then tSetting.isNetworkDrive = True
 								nImageIndex = 4
 							' Any other drive type (optical, RAM disk, unknown) is not listed.
 							Case Else
@@ -281,7 +287,7 @@ Partial Public Class SetBackupFrom2
 				End If
 				nodeNo += 1
 				.Nodes.Add("<その他>", "<その他>")
-				.Nodes(nodeNo).BackColor = Color.Black
+				.Nodes(nodeNo).ForeColor = Color.Black
 				.Nodes(nodeNo).ImageIndex = 1
 				.Nodes(nodeNo).SelectedImageIndex = 1
 				' Unlike the loops above, this one also lists unchecked entries. Only free-folder
