@@ -110,7 +110,7 @@ Partial Public Class SetBackupFrom2
             Dim IsDefault As Boolean = False
 
             Dim tReadSetting As clsSetting
-            tReadSetting = SearchSettingByBackupKind(enumBackupKind, keywordno, "")
+            tReadSetting = SearchSettingByBackupKind(enumBackupKind, keywordno, If(enumBackupKind = enmBackupKind.LD, keyword, ""))
             If tReadSetting IsNot Nothing Then
                 '設定情報をTextに設定
                 SetSettings(tReadSetting)
