@@ -355,7 +355,7 @@ Partial Public Class SetBackupFrom2
                 Next
             Next
 
-            If tSetting.DayOfWeek.Length = 0 Then
+            If Array.TrueForAll(tSetting.DayOfWeek, Function(d) d.Count = 0) Then
                 lblSchdule.Text = "設定無"
             Else
                 lblSchdule.Text = "設定有"
