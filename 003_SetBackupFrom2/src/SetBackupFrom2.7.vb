@@ -175,7 +175,7 @@ Partial Public Class SetBackupFrom2
             ' Settingから除外ファイル情報を取り出す
             srcSetting = node.Tag
             blnIsExistReject = False
-            strRejectFolderRelationPath = strBackupObject.ToLower.Replace(Environment.GetFolderPath(Environment.SpecialFolder.Desktop).ToLower, "")
+            strRejectFolderRelationPath = strBackupObject.ToLower.Substring((New String() {Environment.GetFolderPath(Environment.SpecialFolder.Desktop), Environment.GetFolderPath(Environment.SpecialFolder.Personal), Environment.GetFolderPath(Environment.SpecialFolder.MyMusic), Environment.GetFolderPath(Environment.SpecialFolder.MyPictures), System.IO.Path.Combine(System.IO.Path.GetDirectoryName(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)), "videos")})(iArrayIndex).Length)
 
             If strRejectFolderRelationPath.StartsWith("\") Then
                 strRejectFolderRelationPath = strRejectFolderRelationPath.Substring(1, strRejectFolderRelationPath.Length - 1)
