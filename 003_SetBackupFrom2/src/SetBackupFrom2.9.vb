@@ -512,6 +512,7 @@ Partial Public Class SetBackupFrom2
             tSet.RejectFile.Clear()
             tSet.isParent = False
             treeDataSource.SelectedNode.Tag = tSet
+            SetUnderNode(treeDataSource.SelectedNode, tSet)
             SetSettings(tSet)        '設定を反映
             treeDataSource.SelectedNode.ForeColor = GetNodeTextForeColor(tSet)      '表示している名前の色を変える
             ' The check mark shows only when the folder is active and its mode is not バックアップしない.
