@@ -125,10 +125,15 @@ Public Class frmSelectFile
         ' The timer is stopped before filling so the fill runs only once per load.
         tmrOneShot.Enabled = False
 
-        DispItems()
-
-        Me.Cursor = Windows.Forms.Cursors.Default
-        Me.Enabled = True
+        Try
+            DispItems()
+        Catch ex As Exception
+            btnApply.Enabled = False
+            MessageBox.Show(Me, System.Reflection.MethodInfo.GetCurrentMethod.ReflectedType.Name & ":" & System.Reflection.MethodInfo.GetCurrentMethod.Name & vbCrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            Me.Cursor = Windows.Forms.Cursors.Default
+            Me.Enabled = True
+        End Try
     End Sub
 
     Private Sub DispItems()
