@@ -154,7 +154,13 @@ Public Class frmSelectFolderAndFile
     Private Sub tmrOneShot_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrOneShot.Tick
         ' The timer is turned off before anything else so the listing is built only once.
         tmrOneShot.Enabled = False
-        DispItems()
+        Try
+            DispItems()
+        Catch ex As Exception
+            btnApply.Enabled = False
+            Windows.Forms.MessageBox.Show(Me, System.Reflection.MethodBase.GetCurrentMethod.ReflectedType.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod.Name & vbCrLf & ex.Message, _
+                                          "AirBack エラー", Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
+        End Try
         Me.Cursor = Windows.Forms.Cursors.Default
         Me.Enabled = True
     End Sub
@@ -213,16 +219,16 @@ Public Class frmSelectFolderAndFile
                 ' For a UNC path like \\host\share\dir, splitting on '\' gives "", "", "host",
                 ' "share", "dir", so temp(2) is the host name that gets pinged.
                 temp = backupTarget.Split("\"c)
-                Dim outPing As New System.Net.NetworkInformation.Ping
-                Dim pr As System.Net.NetworkInformation.PingReply
+                Using outPing As New System.Net.NetworkInformation.Ping
+                    Dim pr As System.Net.NetworkInformation.PingReply
 
-                pr = outPing.Send(temp(2))
-                If Not (pr.Status = System.Net.NetworkInformation.IPStatus.Success) Then
-                    Me.Cursor = Windows.Forms.Cursors.Default
-                    Windows.Forms.MessageBox.Show(Me, "ネットワーク接続ができませんでした。", "AirBack 注意", Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Warning)
-                    Return
-                End If
-                outPing.Dispose()
+                    pr = outPing.Send(temp(2))
+                    If Not (pr.Status = System.Net.NetworkInformation.IPStatus.Success) Then
+                        Me.Cursor = Windows.Forms.Cursors.Default
+                        Windows.Forms.MessageBox.Show(Me, "ネットワーク接続ができませんでした。", "AirBack 注意", Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Warning)
+                        Return
+                    End If
+                End Using
             End If
 
             ''存在チェックをする
