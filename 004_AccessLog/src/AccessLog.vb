@@ -13,7 +13,7 @@ Public Class AccessLog
     <Flags()> _
     Private Enum FormatMessageOptions As Integer
         ''' <summary>
-        ''' These values mirror the FormatMessage flag bits; only FromSystem is used.
+        ''' These values mirror the FormatMessage flag bits; only FromSystem and IgnoreInserts are used.
         ''' </summary>
         MaxWidthMask = &HFF
         AllocateBuffer = &H100
@@ -154,7 +154,7 @@ Public Class AccessLog
             ' FromSystem looks in the system message table with language 0. If FormatMessage
             ' fails, the buffer stays empty and "" is returned.
             sb = New StringBuilder(255)
-            FormatMessage(FormatMessageOptions.FromSystem _
+            FormatMessage(FormatMessageOptions.FromSystem Or FormatMessageOptions.IgnoreInserts _
                               , IntPtr.Zero, CInt(ErrorCode), 0, sb, sb.Capacity, IntPtr.Zero)
             Return sb.ToString
         Catch ex As Exception
@@ -321,9 +321,9 @@ Public Class AccessLog
             If FInf.Length <= 3 Then Return
 
             Dim Buff As String() = Nothing
-            ' This resumes one byte past StartPosition. Paired with LastPosition = Length - 1, a
-            ' file of 500 bytes gives LastPosition 499 and the next call starts at 500, so only
-            ' appended lines are read.
+            ' This resumes one byte past StartPosition. Paired with LastPosition = end of the bytes
+            ' read - 1, reading 500 bytes gives LastPosition 499 and the next call starts at 500,
+            ' so only appended lines are read.
             If StartPosition > 0 Then
                 fs.Seek(StartPosition + 1, SeekOrigin.Begin)
             Else
@@ -434,7 +434,7 @@ Public Class AccessLog
                 End Select
                 count += 1
             Next
-            LastPosition = FInf.Length - 1
+            LastPosition = fs.Position - 1
         Catch ex As Exception
             Throw New System.ApplicationException(ex.Message & vbCrLf & System.Reflection.MethodBase.GetCurrentMethod.Name)
         Finally
