@@ -237,11 +237,11 @@ Partial Public Class ReadWriteConfigXML
                         Case "separateUpdate"
                             tSeparate(tSeparate.Length - 1).SeparateUpdate = CInt(node.FirstChild.Value)
                         Case Else
-                            ' Any child that is not one of the names above or "task" ends the scan
-                            ' of this backup element. Every sibling after it is skipped, and that
-                            ' includes comment nodes, whose name is "#comment".
+                            ' Any child that is not one of the names above or "task" is skipped,
+                            ' and the scan goes on with the next sibling. That includes comment
+                            ' nodes, whose name is "#comment".
                             If node.Name <> "task" Then
-                                Exit For
+                                Continue For
                             End If
                             ' srcKind is reset for each task. Elements that depend on it
                             ' (networkdrive, rejectMailTrash) act only when <src> comes before
@@ -473,7 +473,7 @@ Partial Public Class ReadWriteConfigXML
             ' first with index -1, then each destination by index.
             If isMerge Then
                 Dim isSuccess As Boolean = False
-                isSuccess = Write(SettingPath, tSettingMain, tSettingsSeparate, errMsg, False, -1)
+                isSuccess = Write(SettingPath, tSettingMain, tSeparate, errMsg, False, -1)
                 If _Log Is Nothing = False Then
                     If isSuccess Then
                         _Log.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.INFORMATION, System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, 0, 0, 0, "", "バックアップ元設定に重複が見つかったので主設定をマージしました。", "", "")
@@ -481,10 +481,9 @@ Partial Public Class ReadWriteConfigXML
                         _Log.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.INFORMATION, System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, 0, 0, 0, "", "バックアップ元設定に重複が見つかりましたが、主設定のマージに失敗しました。[" & errMsg & "]", "", "")
                     End If
                 End If
-                ' This loop uses tSettingsSeparate. That holds the freshly read array only when
-                ' IsReadSeparate is True; otherwise it is whatever the caller passed in.
-                For y As Integer = 0 To tSettingsSeparate.Length - 1
-                    isSuccess = Write(SettingPath, tSettingMain, tSettingsSeparate, errMsg, True, y)
+                ' This loop uses the freshly read array, whether or not IsReadSeparate is True.
+                For y As Integer = 0 To tSeparate.Length - 1
+                    isSuccess = Write(SettingPath, tSettingMain, tSeparate, errMsg, True, y)
                     If _Log Is Nothing = False Then
                         If isSuccess Then
                             _Log.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.INFORMATION, System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, 0, 0, 0, "", "バックアップ元設定に重複が見つかったので、バックアップ先の設定更新しました。", "", "")

@@ -122,4 +122,30 @@ Public Class ReadWriteConfigXMLTests
         Assert.Single(seps2)
         Assert.True(seps(1).Compare(seps2(0)))
     End Sub
+
+    <Fact>
+    Public Sub Read_SkipsACommentAheadOfTheTasks()
+        TestEnv.Init()
+        Dim setDir = TestEnv.NewDir("set")
+        Dim rw As New ReadWriteXML.ReadWriteConfigXML(setDir, TestEnv.NewDir("log"), ReadWriteXML.ReadWriteConfigXML.enmMode.ForPC)
+        Dim main As clsSettingMain = Nothing
+        Dim seps() As clsSeparateSettings = Nothing
+        MakeSettings(setDir, main, seps)
+        Dim msg As String = ""
+        Assert.True(rw.Write(setDir, main, seps, msg), msg)
+
+        Dim xmlPath = Path.Combine(setDir, "AirBack.xml")
+        Dim doc As New Xml.XmlDocument
+        doc.Load(xmlPath)
+        For Each backup As Xml.XmlElement In doc.GetElementsByTagName("backup")
+            backup.InsertBefore(doc.CreateComment("note"), backup.Item("task"))
+        Next
+        doc.Save(xmlPath)
+
+        Dim main2 As clsSettingMain = Nothing
+        Dim seps2() As clsSeparateSettings = Nothing
+        Assert.True(rw.Read(setDir, main2, seps2, msg), msg)
+        Assert.True(seps(0).Compare(seps2(0)))
+        Assert.True(seps(1).Compare(seps2(1)))
+    End Sub
 End Class
