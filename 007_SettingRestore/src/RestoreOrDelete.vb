@@ -214,6 +214,8 @@ Public Class RestoreOrDelete
 
             End Select
 
+            isCanceled = _pd IsNot Nothing AndAlso _pd.Canceled
+
             If eActMode = enmActModeUI.Restore Then
                 ' This is reached only when the restore returns normally. An exception skips it,
                 ' and the .restore marker is left in place.
@@ -512,15 +514,7 @@ Public Class RestoreOrDelete
                             End If
 
                             '読み取り専用判定
-                            If IO.File.Exists(arrWork(5)) Then
-                                If (IO.File.GetAttributes(arrWork(5)) And IO.FileAttributes.ReadOnly) = IO.FileAttributes.ReadOnly Then
-                                    ' This is set once any existing destination is read-only, and
-                                    ' nothing in this method clears it again. From then on, every
-                                    ' later overwrite first resets the destination's attributes to
-                                    ' Normal.
-                                    boolReadonlyAll = True
-                                End If
-                            End If
+                            boolReadonlyAll = IO.File.Exists(arrWork(5)) AndAlso (IO.File.GetAttributes(arrWork(5)) And IO.FileAttributes.ReadOnly) = IO.FileAttributes.ReadOnly
 
                             ' Once ConfirmOverWrite has set boolSkipAll, no further prompts are
                             ' shown for the rest of the list.
@@ -594,7 +588,16 @@ Public Class RestoreOrDelete
 
                 CountUpRestore(arrWork(1), ret, tCntBackup)
 
-                If _pd.Canceled Then Exit For
+                If _pd.Canceled Then
+                    '中止
+                    _accessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.INFORMATION, _
+                                        "RestoreOrDelete", "GoRestore", enmRestoreFromTriggerType.Ope_RestoreCancel, 0, 0, _
+                                        FolderBackupTo, "リストアキャンセル", EditSuccessString(cntOkF, cntNgF, cntOkD, cntNgD), "", "")
+                    _accessLog.WriteLog(enmLogKind.Operation, Now, enmMessageLevel.INFORMATION, _
+                                        "RestoreOrDelete", "GoRestore", 0, 0, 0, _
+                                        FolderBackupTo, EditSuccessString(cntOkF, cntNgF, cntOkD, cntNgD), "", arrWork(0), arrWork(1))
+                    Exit For
+                End If
 
                 _pd.TopMost = True
                 _pd.CountUp()
@@ -1079,8 +1082,8 @@ Public Class RestoreOrDelete
 
                 End Select
 
-                _pd.Value = ixL
-                _pd.Message = ixL.ToString & "/" & lstDelete.Count.ToString & "件 削除完了..."
+                _pd.Value = ixL + 1
+                _pd.Message = (ixL + 1).ToString & "/" & lstDelete.Count.ToString & "件 削除完了..."
 
             Next
 
