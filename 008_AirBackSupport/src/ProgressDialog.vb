@@ -289,7 +289,7 @@ Public Class ProgressDialog
 
         showed = True
         _canceled = False
-        ' Show blocks until the form's first Activated event sets this event. This guarantees that
+        ' Show blocks until the form's Shown event sets this event. This guarantees that
         ' form is assigned and has a handle before any setter calls Invoke.
         startEvent = New ManualResetEvent(False)
 
@@ -303,6 +303,7 @@ Public Class ProgressDialog
         thread.SetApartmentState(ApartmentState.STA)
         thread.Start()
         startEvent.WaitOne()
+        startEvent.Close()
     End Sub
 
     ''' <summary>
@@ -343,7 +344,7 @@ Public Class ProgressDialog
         form.Text = _title
         AddHandler form.btnCancel.Click, AddressOf Button1_Click
         AddHandler form.Closing, AddressOf form_Closing
-        AddHandler form.Activated, AddressOf form_Activated
+        AddHandler form.Shown, AddressOf form_Activated
 
         ' プログレスバーの初期値を設定
         form.ProgressBar1.Minimum = _minimum
@@ -388,8 +389,10 @@ Public Class ProgressDialog
     ''' ProgressDialogを閉じます。
     ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        ' Disposes the form on its own thread. It throws if Show was never called, since form is
-        ' Nothing then.
+        ' Disposes the form on its own thread, once, and only if Show made one.
+        If form Is Nothing OrElse form.IsDisposed Then
+            Return
+        End If
         form.Invoke(New MethodInvoker(AddressOf form.Dispose))
     End Sub
 
@@ -484,8 +487,8 @@ Public Class ProgressDialog
     End Sub
 
     Private Sub form_Activated(ByVal sender As Object, ByVal e As EventArgs)
-        ' Removing the handler after the first activation means startEvent is signalled only once.
-        RemoveHandler form.Activated, AddressOf form_Activated
+        ' Removing the handler after the form is first shown means startEvent is signalled only once.
+        RemoveHandler form.Shown, AddressOf form_Activated
         startEvent.Set()
     End Sub
 End Class
