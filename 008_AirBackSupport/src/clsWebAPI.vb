@@ -26,6 +26,8 @@ Public Class clsWebAPI
             URL = ApplyHostSetting(URL_UPLOAD) & LKey & "/" & permitNo & ".zip"
         End If
 
+        Dim req As System.Net.HttpWebRequest = Nothing
+        Dim fileReader As FileStream = Nothing
         Try
             Dim zFi As FileInfo = New FileInfo(outPath)
             Dim zFileSize As Long = zFi.Length
@@ -47,7 +49,6 @@ Public Class clsWebAPI
             Dim filepath As String = outPath
             Dim filename = System.IO.Path.GetFileName(filepath)
 
-            Dim req As System.Net.HttpWebRequest
             Dim enc As System.Text.Encoding
 
             Dim upUrl As String = URL
@@ -95,7 +96,6 @@ Public Class clsWebAPI
 
             Dim postBuffer_2 As Byte() = enc.GetBytes(postData)
 
-            Dim fileReader As FileStream = Nothing
             fileReader = New FileStream(filepath, FileMode.Open, FileAccess.Read)
             req.ContentLength = postBuffer_1.Length + postBuffer_2.Length + fileReader.Length
 
@@ -110,6 +110,7 @@ Public Class clsWebAPI
 
                 If _pd.Canceled Then
                     fileReader.Close()
+                    req.Abort()
                     If _pd IsNot Nothing Then _pd.Close()
                     errMsg = "Upload File Canceled"
                     Return False
@@ -177,6 +178,8 @@ Public Class clsWebAPI
 
         Catch ex As Exception
             errMsg = ex.Message
+            If fileReader IsNot Nothing Then fileReader.Close()
+            If req IsNot Nothing Then req.Abort()
             If _pd Is Nothing = False Then
                 _pd.Close()
             End If
@@ -260,6 +263,7 @@ Public Class clsWebAPI
             End Try
             If DirectCast(req.GetResponse, HttpWebResponse).StatusCode <> HttpStatusCode.OK Then
                 errmsg = DirectCast(req.GetResponse, HttpWebResponse).StatusDescription
+                resp.Close()
                 Return False
             End If
             Dim resStream As Stream = resp.GetResponseStream()
@@ -283,6 +287,7 @@ Public Class clsWebAPI
     End Function
 
     Friend Function DownLoadFile2(ByVal DURL As String, ByVal Savefilename As String, ByVal proxyUser As String, ByVal proxyPass As String, ByVal proxyHost As String, ByVal isUseIESetting As Boolean, Optional ByRef errmsg As String = "") As Boolean
+        _pd = Nothing
         Try
             If File.Exists(Savefilename) Then
                 File.Delete(Savefilename)
@@ -335,6 +340,9 @@ Public Class clsWebAPI
         Catch ex As Exception
             modActivation.WriteLogForSupport(System.Reflection.MethodInfo.GetCurrentMethod.Name & ":" & ex.Message)
             errmsg = ex.Message
+            If _pd Is Nothing = False Then
+                _pd.Close()
+            End If
             Return False
         End Try
     End Function
