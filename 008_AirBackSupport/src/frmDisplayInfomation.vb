@@ -224,6 +224,8 @@ Public Class frmDisplayInfomation
                 _tFileInfo.index = 0
             End If
             '読み込んで表示
+            ' Clearing the browser above took the flag, so it is lowered again for this load.
+            _isDisplayed = False
             ReadFileInfoFromRI(_tFileInfo)
             ' Raises _isDisplayed after 500 ms even if no load navigation took the flag, so link
             ' clicks are sent to the default browser again.
