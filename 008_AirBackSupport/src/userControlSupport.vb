@@ -1260,7 +1260,7 @@ Public Class userControlSupport
             End If
 
             ret = False
-            _frmUserEntry = New frmUserEntry(_eAirBack, _Activation, _iniFile, "", "", "", False)
+            _frmUserEntry = New frmUserEntry(_eAirBack, _Activation, _iniFile, _proxyUser, _proxyPass, _proxyHost, _isUseIESetting)
             If Not _responseTable Is Nothing AndAlso Not _responseTable("customer_type") Is Nothing Then
                 _frmUserEntry.SetParam = _responseTable
             End If
