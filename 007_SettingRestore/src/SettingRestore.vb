@@ -1672,9 +1672,8 @@ OK:
                 If pd.Canceled Then
                     Return enmRetMakeList.CANCEL
                 End If
-                ' The nested result is not checked; a cancel inside it is caught by the next
-                ' Canceled test in this loop.
-                MakeDeleteItem(dirChild.FullName, pd, lstDelete, cntF, cntD)
+                Dim retChild As enmRetMakeList = MakeDeleteItem(dirChild.FullName, pd, lstDelete, cntF, cntD)
+                If retChild <> enmRetMakeList.OK Then Return retChild
                 lstDelete.Add("|" & enmFolderOrFile.Folder & "|" & dirChild.FullName)
                 '---
                 cntD += 1
