@@ -146,6 +146,7 @@ Partial Public Class frmHome
             _isRefreshAfterDriveChanged = False
             Me.ResumeLayout()
         Catch ex As Exception
+            Me.ResumeLayout()
             _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , "", ex.Message, "", "")
         End Try
     End Sub
@@ -234,6 +235,7 @@ Partial Public Class frmHome
             lblInfo2.Top = PanelDrives.Top - lblInfo2.Height - 2
             Me.ResumeLayout()
         Catch ex As Exception
+            Me.ResumeLayout()
             _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , "", ex.Message, "", "")
             MessageBox.Show(Me, System.Reflection.MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & ControlChars.CrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -411,6 +413,7 @@ Partial Public Class frmHome
             End Select
             Me.ResumeLayout()
         Catch ex As Exception
+            Me.ResumeLayout()
             _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now, AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, , , , "", ex.Message, "", "")
             MessageBox.Show(Me, System.Reflection.MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & ControlChars.CrLf & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

@@ -627,6 +627,7 @@ Partial Public Class frmHome
             Me.ResumeLayout()
 
         Catch ex As Exception
+            Me.ResumeLayout()
             _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, DateAndTime.Now, _
                                         AccessLog.AccessLog.enmMessageLevel.ERR, _
                                         MethodInfo.GetCurrentMethod.DeclaringType.Name, _
