@@ -84,7 +84,7 @@ Public Class SupportPanelTests
         reg.Close()
     End Sub
 
-    ''' <summary>frmHome のデザイナーと frmHome.2.vb（パネル「サポート」）と同じ設定と Init</summary>
+    ''' <summary>frmHome のデザイナーと frmHome.LoadAndTimers.vb（パネル「サポート」）と同じ設定と Init</summary>
     Private Function ShowPanel(ucs As Ucs, ByRef lic As Ucs.enmRegistedLicence, ByRef connected As Boolean, Optional kind As Ucs.enmVersion = Ucs.enmVersion.REGULAR) As Form
         Dim frm As New Form With {.Width = 600, .Height = 500}
         ucs.actMode = Ucs.enmMode.AtNormal
