@@ -8,7 +8,7 @@ set -e
 cd "$(dirname "$0")"
 DATA=${AIRBACK_DATA:-$HOME/.airback}
 PORT=${AIRBACK_WEBAPI_PORT:-18080}
-BIN=001_AirBack/src/bin/Debug
+BIN=AirBack/bin/Debug
 [ -f $BIN/AirBack.exe ] && [ -f $BIN/Notepad.exe ] || dotnet build AirBack.sln
 for d in windir ProgramData ProgramFiles APPDATA LOCALAPPDATA USERPROFILE native registry webapi; do mkdir -p "$DATA/$d"; done
 WIZ="$DATA/ProgramFiles/Paragon Software/Recovery Media Builder/program/rmb2"

@@ -9,7 +9,7 @@
 '   Mono では共有メモリは stubs/native（libabnative.so）の kernel32 の代わりが環境変数 ABNATIVE_DIR の下の
 '   ファイルで受け持つので、GUI と同じ ABNATIVE_DIR で起動します。
 '
-' GUI との取り決め（001_AirBack の clsSharedMemoryForCommunication / clsSharedMemoryForMonitor / dlgMonitor /
+' GUI との取り決め（AirBack の clsSharedMemoryForCommunication / clsSharedMemoryForMonitor / dlgMonitor /
 ' UserStatusMonitor / frmHome が読むもの）:
 '   ABCommunication.memory（1080 バイト）を作って 200 ミリ秒毎に要求を見ます。要求は旗を '0' に戻して答えます。
 '     agCloseRequest      終了

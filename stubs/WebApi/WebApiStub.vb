@@ -1,6 +1,6 @@
 ' 外部コードの代替: ベンダーの Web API（ライセンスサーバ、お客様情報の登録と取得、サポート問い合わせと
 ' サポートファイルのアップロード（WebDAV の PUT）、お知らせ、郵便番号からの住所検索、接続確認）の代わりです。
-' 008_AirBackSupport の modActivation（API_* 定数）と clsWebAPI が呼ぶものだけに応えます。
+' AirBackSupport の modActivation（API_* 定数）と clsWebAPI が呼ぶものだけに応えます。
 ' ライセンス確認とアクティベーションは常に拒否します（アクティベーションキーは発行しません）。
 '
 ' 起動: WebApiStub.exe <ポート> <データフォルダ>      （mono WebApiStub.exe 8080 /tmp/webapi）

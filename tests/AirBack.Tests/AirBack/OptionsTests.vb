@@ -444,7 +444,7 @@ Public Class OptionsTests
         Dim dest = TestEnv.NewDir("copy-restore")
         Assert.True(AirBack.modCommon.CopyAirBackRestore(dest))
         Dim bin = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(Path.DirectorySeparatorChar)
-        Dim tool = Path.Combine(bin, "..", "..", "..", "..", "011_AirBackRestore", "src", "bin", Path.GetFileName(bin))
+        Dim tool = Path.Combine(bin, "..", "..", "..", "..", "AirBackRestore", "bin", Path.GetFileName(bin))
         Dim loads = Directory.GetFiles(tool).Select(Function(f) Path.GetFileName(f)).Where(Function(f) Not f.EndsWith(".pdb")).ToArray()
         Assert.Contains("System.Resources.Extensions.dll", loads)
         Assert.Empty(loads.Where(Function(f) Not File.Exists(Path.Combine(dest, "AirBackRestore", f))))
