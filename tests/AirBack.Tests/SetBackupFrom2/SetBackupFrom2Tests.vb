@@ -214,4 +214,34 @@ Public Class SetBackupFrom2Tests
             Assert.DoesNotContain(Path.Combine(dir, "sub"), folders)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub ScriptPasswordIsKeptAsTyped()
+        Dim main As ReadWriteConfigXML.clsSettingMain = Nothing
+        Dim sep = ReadSettings(main)
+        Dim dir = TestEnv.NewDir("fs")
+        Dim ctl As New SetBackupFrom2.SetBackupFrom2 With {.Act = SetBackupFrom2.SetBackupFrom2.enmActMode.FS}
+        Using frm = ShowOnForm(ctl, main, sep)
+            Find(Of TextBox)(ctl, "txtFolder").Text = dir
+            Find(Of Button)(ctl, "btnAddFolder").PerformClick()
+            Dim tv = Find(Of TreeView)(ctl, "TreeViewFolder")
+            tv.SelectedNode = tv.Nodes.Find(dir, True).Single()
+            Application.DoEvents()
+            Find(Of ComboBox)(ctl, "cmbBackupMethod").Text = "リアルタイム"
+            Application.DoEvents()
+            Dim passwd = Find(Of TextBox)(ctl, "txtPasswd")
+            passwd.Text = " pw "
+            frm.Activate()
+            passwd.Focus()
+            Find(Of TextBox)(ctl, "txtAccount").Focus()
+            ' txtPasswd's Leave stores the password on the selected folder's setting
+            Dim until = Now.AddSeconds(10)
+            While CType(tv.SelectedNode.Tag, ReadWriteConfigXML.clsSetting).scriptPassword = "" AndAlso Now < until
+                Application.DoEvents()
+            End While
+
+            Assert.Empty(_boxes)
+            Assert.Equal(" pw ", ctl.GetSeparateSettings().tSetting.Single(Function(s) s.BackupObject = dir).scriptPassword)
+        End Using
+    End Sub
 End Class
