@@ -230,9 +230,9 @@ Public Class ProgressDialog
         form = New dlgProgress
 
         form.Text = _title
-        AddHandler form.btnCancel.Click, AddressOf Button1_Click
+        AddHandler form.btnCancel.Click, AddressOf btnCancel_Click
         AddHandler form.Closing, AddressOf form_Closing
-        AddHandler form.Shown, AddressOf form_Activated
+        AddHandler form.Shown, AddressOf form_Shown
         form.ProgressBar1.Minimum = _minimum
         form.ProgressBar1.Maximum = _maximum
         form.ProgressBar1.Value = _value
@@ -319,7 +319,7 @@ Public Class ProgressDialog
         End If
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         _canceled = True
 
@@ -335,11 +335,11 @@ Public Class ProgressDialog
         End If
     End Sub
 
-    Private Sub form_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub form_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         ' Unhooked when first shown so the start event is set only once, whether or not the
         ' window is ever activated.
-        RemoveHandler form.Shown, AddressOf form_Activated
+        RemoveHandler form.Shown, AddressOf form_Shown
 
         startEvent.Set()
     End Sub

@@ -342,9 +342,9 @@ Public Class ProgressDialog
         End Select
 
         form.Text = _title
-        AddHandler form.btnCancel.Click, AddressOf Button1_Click
+        AddHandler form.btnCancel.Click, AddressOf btnCancel_Click
         AddHandler form.Closing, AddressOf form_Closing
-        AddHandler form.Shown, AddressOf form_Activated
+        AddHandler form.Shown, AddressOf form_Shown
 
         ' プログレスバーの初期値を設定
         form.ProgressBar1.Minimum = _minimum
@@ -468,7 +468,7 @@ Public Class ProgressDialog
         End If
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As EventArgs)
         ' This only sets the flag. The caller must poll Canceled and stop its work, and the dialog
         ' stays open meanwhile.
         _canceled = True
@@ -486,9 +486,9 @@ Public Class ProgressDialog
         End If
     End Sub
 
-    Private Sub form_Activated(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub form_Shown(ByVal sender As Object, ByVal e As EventArgs)
         ' Removing the handler after the form is first shown means startEvent is signalled only once.
-        RemoveHandler form.Shown, AddressOf form_Activated
+        RemoveHandler form.Shown, AddressOf form_Shown
         startEvent.Set()
     End Sub
 End Class
