@@ -289,10 +289,10 @@ Public Class RestoreOrDelete
         Dim cbStatus As New Rx77ProgressRoutine(AddressOf ProgressRoutine)
         Try
             Dim IsReadOnly As Boolean = False                           '上書き確認でALLが選択されればTrue
-            Dim IsReadOnlyMailer As Boolean = False                     'リストア先がリードオンリーならTrue
+            Dim isTargetReadOnly As Boolean = False                     'リストア先がリードオンリーならTrue
             Dim Key As Byte() = DoDecryptPassphrase2(PassPhrase)
             Dim cntRestore As Integer
-            Dim PreviousDay As String = ""                              '前回処理した種類
+            Dim previousKind As String = ""                              '前回処理した種類
             Dim tRestoreCount As New typRestoreCount                    '種類別リストア件数格納
 
             '-----Waiting dialogue
@@ -310,7 +310,7 @@ Public Class RestoreOrDelete
                 ' under an empty kind and still writes the status file.
                 If cntRestore >= lstRestore.Count Then
                     _AccessLog.WriteLog(enmLogKind.RESTORE, Now, enmMessageLevel.INFORMATION, "RestoreOrDelete", _
-                        System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, FolderBackupTo, EditSuccessString(cntOkF, cntNgF, cntOkD, cntNgD), " ", PreviousDay)
+                        System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, FolderBackupTo, EditSuccessString(cntOkF, cntNgF, cntOkD, cntNgD), " ", previousKind)
                     Exit While
                 End If
                 Dim RX77SourceType As Integer = -1
@@ -352,14 +352,14 @@ Public Class RestoreOrDelete
                     _pd.DisablCancel = True
                 End If
                 '-----------種類が変わったら前の種類の結果をログに出力
-                If PreviousDay = "" OrElse PreviousDay = strReadResult(0) Then
+                If previousKind = "" OrElse previousKind = strReadResult(0) Then
                 Else
                     ' When field 0 differs from the previous entry's kind, the totals are logged
                     ' under the previous kind. They are running sums for the whole run, not counts
-                    ' for that kind alone. The first entry logs nothing because PreviousDay is
+                    ' for that kind alone. The first entry logs nothing because previousKind is
                     ' still empty.
                     _AccessLog.WriteLog(enmLogKind.RESTORE, Now, enmMessageLevel.INFORMATION, "RestoreOrDelete", _
-                        System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, FolderBackupTo, EditSuccessString(cntOkF, cntNgF, cntOkD, cntNgD), "", PreviousDay)
+                        System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, FolderBackupTo, EditSuccessString(cntOkF, cntNgF, cntOkD, cntNgD), "", previousKind)
                 End If
                 ' Checked before each entry. It logs the cancel, which is also shown as a message,
                 ' logs the running totals under the previous kind, writes the status file with
@@ -368,7 +368,7 @@ Public Class RestoreOrDelete
                     _AccessLog.WriteLog(enmLogKind.OPERATION, Now, enmMessageLevel.INFORMATION, "RestoreOrDelete", _
                         System.Reflection.MethodBase.GetCurrentMethod().Name, 3, 0, 0, FolderBackupTo, "リストアキャンセル", EditSuccessString(cntOkF, cntNgF, cntOkD, cntNgD), strReadResult(0))
                     _AccessLog.WriteLog(enmLogKind.RESTORE, Now, enmMessageLevel.INFORMATION, "RestoreOrDelete", _
-                        System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, FolderBackupTo, EditSuccessString(cntOkF, cntNgF, cntOkD, cntNgD), " ", PreviousDay)
+                        System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, FolderBackupTo, EditSuccessString(cntOkF, cntNgF, cntOkD, cntNgD), " ", previousKind)
                     WriteStatusFile(tRestoreCount, FolderBackupTo)
                     Return True
                 End If
@@ -433,10 +433,10 @@ Public Class RestoreOrDelete
                                 Directory.CreateDirectory(AddFolderSlash(Path.GetDirectoryName(strReadResult(3))))          '---------ファイルのディレクトリがあるか？　ただしなければ作成する
                             End If
 
-                            ' A read-only target sets IsReadOnlyMailer, which is passed to the
+                            ' A read-only target sets isTargetReadOnly, which is passed to the
                             ' prompt and makes the copy step reset the target's attributes to
                             ' Normal before overwriting.
-                            IsReadOnlyMailer = File.Exists(strReadResult(3)) AndAlso (File.GetAttributes(strReadResult(3)) And FileAttributes.ReadOnly) = FileAttributes.ReadOnly
+                            isTargetReadOnly = File.Exists(strReadResult(3)) AndAlso (File.GetAttributes(strReadResult(3)) And FileAttributes.ReadOnly) = FileAttributes.ReadOnly
                             ' _pd is passed ByRef because ConfirmOverWrite closes the progress
                             ' dialog and replaces it with a new one. ProgressRoutine and the rest
                             ' of this loop read the field, so they must see the replacement.
@@ -444,14 +444,14 @@ Public Class RestoreOrDelete
                             ' after that no further prompt is shown.
                             If Not IsReadOnly AndAlso File.Exists(strReadResult(3)) Then
                                 '------------------ファイルの上書き確認　操作はGUIスレッド　コピーは操作が終わったら別スレッドでコピーを実行する
-                                dlgRet = ConfirmOverWrite(IsReadOnly, IsReadOnlyMailer, strReadResult(3), ParentForm, _pd)
+                                dlgRet = ConfirmOverWrite(IsReadOnly, isTargetReadOnly, strReadResult(3), ParentForm, _pd)
                             End If
                             Select Case dlgRet
                                 Case enmDlgRet.YES, enmDlgRet.ALL                                                                '-------------実際のコピー処理
                                     If _pd.Canceled Then
                                         Exit Select
                                     End If
-                                    If IsReadOnlyMailer AndAlso File.Exists(strReadResult(3)) Then
+                                    If isTargetReadOnly AndAlso File.Exists(strReadResult(3)) Then
                                         File.SetAttributes(strReadResult(3), FileAttributes.Normal)
                                     End If
                                     ' pbCancel and the copy flags are passed as 0. Stopping a copy
@@ -487,18 +487,18 @@ Public Class RestoreOrDelete
                         ' Files case, but without the path-length check and without creating the
                         ' target folder.
                         If Not IsNotFreePath Then                                                                   '---------------------メール以外
-                            IsReadOnlyMailer = File.Exists(strReadResult(3)) AndAlso (File.GetAttributes(strReadResult(3)) And FileAttributes.ReadOnly) = FileAttributes.ReadOnly
+                            isTargetReadOnly = File.Exists(strReadResult(3)) AndAlso (File.GetAttributes(strReadResult(3)) And FileAttributes.ReadOnly) = FileAttributes.ReadOnly
                             '---------------------上書き確認
                             If Not IsReadOnly AndAlso File.Exists(strReadResult(3)) Then
                                 '------------------ファイルの上書き確認　操作はGUIスレッド　コピーは操作が終わったら別スレッドでコピーを実行する
-                                dlgRet = ConfirmOverWrite(IsReadOnly, IsReadOnlyMailer, strReadResult(3), ParentForm, _pd)
+                                dlgRet = ConfirmOverWrite(IsReadOnly, isTargetReadOnly, strReadResult(3), ParentForm, _pd)
                             End If
                             Select Case dlgRet
                                 Case enmDlgRet.YES, enmDlgRet.ALL                                                               '--------------実行
                                     If _pd.Canceled Then
                                         Exit Select
                                     End If
-                                    If IsReadOnlyMailer AndAlso File.Exists(strReadResult(3)) Then
+                                    If isTargetReadOnly AndAlso File.Exists(strReadResult(3)) Then
                                         File.SetAttributes(strReadResult(3), FileAttributes.Normal)
                                     End If
                                     IsSuccess = RX77Restore(strReadResult(2), strReadResult(3), cbStatus, 0, 0, 0, lpFlags, Key)
@@ -571,7 +571,7 @@ Public Class RestoreOrDelete
                     Exit While
                 End If
                 '----------次のケースに引き継ぐ　前の種類を一時退避
-                PreviousDay = strReadResult(0)
+                previousKind = strReadResult(0)
                 cntRestore += 1
                 ' TopMost is set again on each pass because the dialog may have been rebuilt by
                 ' ConfirmOverWrite or lowered for the mailer call.

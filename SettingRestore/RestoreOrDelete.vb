@@ -355,7 +355,7 @@ Public Class RestoreOrDelete
 
 
             Dim boolSkipAll As Boolean = False
-            Dim boolReadonlyAll As Boolean = False
+            Dim isDestReadOnly As Boolean = False
             Dim keyStart As String = ""
             Dim ret As Boolean
             ' This array holds sixteen bytes (0 To 15). In AirBack mode it is replaced by the
@@ -514,14 +514,14 @@ Public Class RestoreOrDelete
                             End If
 
                             '読み取り専用判定
-                            boolReadonlyAll = IO.File.Exists(arrWork(5)) AndAlso (IO.File.GetAttributes(arrWork(5)) And IO.FileAttributes.ReadOnly) = IO.FileAttributes.ReadOnly
+                            isDestReadOnly = IO.File.Exists(arrWork(5)) AndAlso (IO.File.GetAttributes(arrWork(5)) And IO.FileAttributes.ReadOnly) = IO.FileAttributes.ReadOnly
 
                             ' Once ConfirmOverWrite has set boolSkipAll, no further prompts are
                             ' shown for the rest of the list.
                             If Not boolSkipAll AndAlso _
                                 IO.File.Exists(arrWork(5)) Then
 
-                                dr = ConfirmOverWrite(boolSkipAll, boolReadonlyAll, _
+                                dr = ConfirmOverWrite(boolSkipAll, isDestReadOnly, _
                                    arrWork(5), ParentForm, _pd)
 
                             End If
@@ -536,7 +536,7 @@ Public Class RestoreOrDelete
                                     If _pd.Canceled Then Exit Select
 
                                     If IO.File.Exists(arrWork(5)) Then
-                                        If boolReadonlyAll Then
+                                        If isDestReadOnly Then
                                             'リストア先が読み取り専用・アクセス不可JOBファイルは上書きの際に書き込み可にする
                                             '（バックアップ時に読み取り専用・アクセス不可に設定したので）
                                             IO.File.SetAttributes(arrWork(5), IO.FileAttributes.Normal)
@@ -834,7 +834,7 @@ Public Class RestoreOrDelete
             dlg.Location = pd.Location
 
             ' isReadonly is ByVal, so clearing it here does not reach the caller's
-            ' boolReadonlyAll.
+            ' isDestReadOnly.
             isReadonly = False
             isOverWrite = False
             Select Case dlg.ShowDialog
@@ -1112,8 +1112,8 @@ Public Class RestoreOrDelete
 
             Dim di As System.IO.DirectoryInfo
             For Each di In dirInfo.GetDirectories()
-                Dim rerString As New System.IO.DirectoryInfo(di.FullName & "\")
-                RemoveReadonlyAttribute(rerString)
+                Dim subDir As New System.IO.DirectoryInfo(di.FullName & "\")
+                RemoveReadonlyAttribute(subDir)
             Next
 
             Return True
