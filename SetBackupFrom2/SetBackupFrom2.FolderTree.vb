@@ -59,7 +59,7 @@ Partial Public Class SetBackupFrom2
 
     ''' <summary>
     ''' Exact case-insensitive match on BackupObject with no slash normalisation. On a miss, index
-    ''' keeps the caller's value, so callers must preset it, as at 238.
+    ''' keeps the caller's value, so callers must preset it, as SearchFolderUnderNode does with -1.
     ''' </summary>
     Private Function SearchSettingByPath(ByVal path As String, ByRef index As Integer) As ReadWriteXML.ReadWriteConfigXML.clsSetting
         Try

@@ -53,8 +53,8 @@ Partial Public Class SetBackupFrom2
         Dim specialFolderNode As Windows.Forms.TreeNode
         Dim iArrayIndex As Integer
         Dim strBackupObject As String
-        Dim srcSetting As clsSetting
-        Dim dstSetting As clsSetting
+        Dim storedSetting As clsSetting
+        Dim nodeSetting As clsSetting
 
 
         Try
@@ -100,18 +100,18 @@ Partial Public Class SetBackupFrom2
 
             ' The node's Tag is assumed to be a clsSetting. Any other Tag type throws here and is
             ' reported by the Catch below.
-            dstSetting = node.Tag
-            srcSetting = _tSeparateSetting.tSetting(iArrayIndex)
+            nodeSetting = node.Tag
+            storedSetting = _tSeparateSetting.tSetting(iArrayIndex)
 
-            If dstSetting.Compare(srcSetting, False) = False Then
+            If nodeSetting.Compare(storedSetting, False) = False Then
 
                 ' The array slot takes the node's own Tag object. It is only written when Compare
                 ' reports a difference, so an unchanged setting leaves the slot as it was.
-                _tSeparateSetting.tSetting(iArrayIndex) = dstSetting
+                _tSeparateSetting.tSetting(iArrayIndex) = nodeSetting
 
                 ' Setting Category 
-                TreeViewCategory.Nodes(0).Nodes(iArrayIndex).ForeColor = GetNodeTextForeColor(dstSetting)
-                TreeViewCategory.Nodes(0).Nodes(iArrayIndex).Checked = dstSetting.IsDoAct
+                TreeViewCategory.Nodes(0).Nodes(iArrayIndex).ForeColor = GetNodeTextForeColor(nodeSetting)
+                TreeViewCategory.Nodes(0).Nodes(iArrayIndex).Checked = nodeSetting.IsDoAct
 
             End If
 

@@ -25,15 +25,15 @@ Partial Public Class SetBackupFrom2
 
 
             'UNCパスの場合Trueを返す
-            Dim callback As Boolean = False
+            Dim isUNC As Boolean = False
 
             Dim modFileName As String
-            modFileName = ChangeUNCPathToRealPath(Me.txtFolder.Text.Trim, callback)
+            modFileName = ChangeUNCPathToRealPath(Me.txtFolder.Text.Trim, isUNC)
 
 
             '指定されたドライブのＤＲＩＶＥ取得
             'ネットワークドライブの場合はフォルダチェックを行わない
-            If modFileName <> "" And Not callback Then
+            If modFileName <> "" And Not isUNC Then
 
                 ' A relative path has no root and is refused here.
                 If System.IO.Path.GetPathRoot(modFileName) = "" Then
@@ -96,7 +96,7 @@ Partial Public Class SetBackupFrom2
 
             End If
 
-            If callback Then
+            If isUNC Then
                 If modFileName <> "" Then
                     If _eModeAct = enmActMode.FS AndAlso modFileName.Substring(1, 1) = ":" Then
                         MessageBox.Show(Me, "自コンピュータ内の共有フォルダは、ツリー上部の<共有>から設定してください。", "AirBack 注意", MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -129,7 +129,7 @@ Partial Public Class SetBackupFrom2
             Dim bolAlready As Boolean = False
 
             'ネットドライブを持たないスナップインについては直接treeviewをサーチする
-            If callback Then
+            If isUNC Then
 
                 ' eRoot here is the expected number of root nodes; "<その他>" is the last root, added
                 ' only when it is still missing.
@@ -191,7 +191,7 @@ Partial Public Class SetBackupFrom2
 
 
             'treeviewに追加
-            If callback Then
+            If isUNC Then
 
                 Dim myFromSetting As New clsSetting
                 myFromSetting.Initialize(enmBackupKind.LD, False)

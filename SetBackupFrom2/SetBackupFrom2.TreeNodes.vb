@@ -86,9 +86,9 @@ Partial Public Class SetBackupFrom2
 							.Nodes(1).Nodes.Add(tmp(0), tmp(1))
 							.Nodes(1).Nodes(.Nodes(1).Nodes.Count - 1).ImageIndex = ImageListForCategory.Images.Count - 1
 							.Nodes(1).Nodes(.Nodes(1).Nodes.Count - 1).SelectedImageIndex = ImageListForCategory.Images.Count - 1
-							Dim findTimeNo As Integer = -1
+							Dim foundIndex As Integer = -1
 							Dim tSetting As ReadWriteXML.ReadWriteConfigXML.clsSetting = Nothing
-							tSetting = SearchSettingByKeyword(tmp(0), findTimeNo, "")
+							tSetting = SearchSettingByKeyword(tmp(0), foundIndex, "")
 							' With no stored setting the node keeps the default colour and stays
 							' unchecked.
 							If tSetting IsNot Nothing Then
@@ -110,9 +110,9 @@ Partial Public Class SetBackupFrom2
 							.Nodes(2).Nodes.Add(tmp(0), tmp(1))
 							.Nodes(2).Nodes(.Nodes(2).Nodes.Count - 1).ImageIndex = ImageListForCategory.Images.Count - 1
 							.Nodes(2).Nodes(.Nodes(2).Nodes.Count - 1).SelectedImageIndex = ImageListForCategory.Images.Count - 1
-							Dim findTimeNo As Integer = -1
+							Dim foundIndex As Integer = -1
 							Dim tSetting As ReadWriteXML.ReadWriteConfigXML.clsSetting = Nothing
-							tSetting = SearchSettingByKeyword(tmp(0), findTimeNo, "")
+							tSetting = SearchSettingByKeyword(tmp(0), foundIndex, "")
 							If tSetting IsNot Nothing Then
 								.Nodes(2).Nodes(.Nodes(2).Nodes.Count - 1).ForeColor = GetNodeTextForeColor(tSetting)
 								If tSetting.IsDoAct Then .Nodes(2).Nodes(.Nodes(2).Nodes.Count - 1).Checked = True
@@ -132,9 +132,9 @@ Partial Public Class SetBackupFrom2
 						.Nodes(3).Nodes.Add("SF", "シークレットフォルダー")
 						.Nodes(3).Nodes(.Nodes(3).Nodes.Count - 1).ImageIndex = ImageListForCategory.Images.Count - 1
 						.Nodes(3).Nodes(.Nodes(3).Nodes.Count - 1).SelectedImageIndex = ImageListForCategory.Images.Count - 1
-						Dim findTimeNo As Integer = -1
+						Dim foundIndex As Integer = -1
 						Dim tSetting As ReadWriteXML.ReadWriteConfigXML.clsSetting = Nothing
-						tSetting = SearchSettingByKeyword("SF", findTimeNo, "")
+						tSetting = SearchSettingByKeyword("SF", foundIndex, "")
 						If tSetting IsNot Nothing Then
 							.Nodes(3).Nodes(.Nodes(3).Nodes.Count - 1).ForeColor = GetNodeTextForeColor(tSetting)
 							If tSetting.IsDoAct Then .Nodes(3).Nodes(.Nodes(3).Nodes.Count - 1).Checked = True
@@ -173,18 +173,18 @@ Partial Public Class SetBackupFrom2
 					.Nodes(nodeNo).SelectedImageIndex = 1
 					Dim shares As Dictionary(Of String, String) = GetSharedResources(False)
 					Dim shareName As String = ""
-					For Each DictionaryEntry As KeyValuePair(Of String, String) In shares
+					For Each share As KeyValuePair(Of String, String) In shares
 						' Share names ending in "$" are hidden or administrative shares and are
 						' not offered.
-						If DictionaryEntry.Key.EndsWith("$") Then Continue For
-						If DictionaryEntry.Key.ToLower = "secretfolderfs" AndAlso _
-							DictionaryEntry.Value.ToLower = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "RI\SecretFolderFS\ClientModule").ToLower Then
+						If share.Key.EndsWith("$") Then Continue For
+						If share.Key.ToLower = "secretfolderfs" AndAlso _
+							share.Value.ToLower = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "RI\SecretFolderFS\ClientModule").ToLower Then
 							Continue For
 						Else
 							' Shares whose local folder no longer exists are left out.
-							If Not Directory.Exists(AddFolderSlash(DictionaryEntry.Value.ToString)) Then Continue For
+							If Not Directory.Exists(AddFolderSlash(share.Value.ToString)) Then Continue For
 						End If
-						shareName = DictionaryEntry.Key.ToString
+						shareName = share.Key.ToString
 						' The key is the UNC path \\machine\share and the text is the bare share
 						' name. The matching below and in SearchAndExpandTree depends on both.
 						.Nodes(nodeNo).Nodes.Add("\\" & My.Computer.Name & "\" & shareName, shareName)

@@ -20,7 +20,7 @@ Public Class frmSelectFile
 
     Private _ListViewSortOrder As System.Windows.Forms.SortOrder = Windows.Forms.SortOrder.None
 
-    Private Sub frmSelectFolderAndFile_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmSelectFile_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             Me.Enabled = False
             Me.Cursor = Windows.Forms.Cursors.WaitCursor
