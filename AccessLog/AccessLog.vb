@@ -515,7 +515,7 @@ Public Class AccessLog
             Dim oneByte(0) As Byte
             ' Lines are read into a fresh zeroed buffer, and the trailing NULs are stripped by
             ' TrimEnd with StrC. Lines are collected newest first.
-            Dim eightByte(4095) As Byte
+            Dim lineBytes(4095) As Byte
             Dim CrLfCount As Int64 = 0
             Dim CrLfPos0 As Int64 = 0
             Dim CrLfFound As Boolean = False
@@ -539,14 +539,14 @@ Public Class AccessLog
                                 LineCount += 1
                                 CrLfPos0 = SeekResult
                                 FS.Seek(2, SeekOrigin.Current)  ' move to pos after "crlf"
-                                eightByte = New Byte(4095) {}
+                                lineBytes = New Byte(4095) {}
                                 ' This reads from just after the earlier CR LF up to and including
                                 ' the later CR LF. For example, with CRs at 10 and 25, it reads 15
                                 ' bytes from offset 12 (13 text bytes plus CR LF). The trailing CR
                                 ' LF ends up in the last field and is removed by Trim. A line plus
                                 ' CR LF longer than the 4096-byte buffer makes Read throw.
-                                FS.Read(eightByte, 0, CInt(CrLfCount - CrLfPos0))
-                                Lenx.Add((System.Text.Encoding.UTF8.GetString(eightByte).TrimEnd(StrC)))
+                                FS.Read(lineBytes, 0, CInt(CrLfCount - CrLfPos0))
+                                Lenx.Add((System.Text.Encoding.UTF8.GetString(lineBytes).TrimEnd(StrC)))
                                 ' This seeks back to the start of the line just read. That offset
                                 ' becomes ReadLast, so the next call with ReadStart = ReadLast
                                 ' continues with the older lines.
@@ -567,9 +567,9 @@ Public Class AccessLog
                         ' CrLfCount bytes. ReadLast = -1 is the only signal that the file start
                         ' was reached.
                         If SeekResult <= 0 Then
-                            eightByte = New Byte(4095) {}
-                            FS.Read(eightByte, 0, CInt(CrLfCount))
-                            Lenx.Add((System.Text.Encoding.UTF8.GetString(eightByte).TrimEnd(StrC)))
+                            lineBytes = New Byte(4095) {}
+                            FS.Read(lineBytes, 0, CInt(CrLfCount))
+                            Lenx.Add((System.Text.Encoding.UTF8.GetString(lineBytes).TrimEnd(StrC)))
                             ReadLast = -1
                             Exit While
                         End If

@@ -708,12 +708,12 @@ Public Class frmSearch
                 Dim eRX77SourceType As enmRX77SourceType = CType(iX.Tag, enmRX77SourceType)
                 Dim objName As String = iX.SubItems.Item(0).Text
                 Dim foundInFolder As String = iX.SubItems.Item(1).Text
-                Dim objGenerator As String = iX.SubItems.Item(2).Text
+                Dim sizeText As String = iX.SubItems.Item(2).Text
                 Dim lastWriteTime As String = iX.SubItems.Item(4).Text
 
                 ' Column 2 is the size text, and DispListViewItem leaves it blank only for
                 ' folders, so a blank value marks a folder.
-                If objGenerator = "" Then
+                If sizeText = "" Then
                     'アイテムはフォルダ: PATH ADD
                     lstTmp.Add(indexMain & "|" & keyLog & "|" & eRX77SourceType.ToString & "|" & 0 & "|" & Path.Combine(foundInFolder, objName) & "|" & Path.Combine(tmpToRestore, objName))
                     cntD += 1
@@ -743,10 +743,10 @@ Public Class frmSearch
                 Dim eRX77SourceType As enmRX77SourceType = CType(iX.Tag, enmRX77SourceType)
                 Dim objName As String = iX.SubItems.Item(0).Text
                 Dim foundInFolder As String = iX.SubItems.Item(1).Text
-                Dim objGenerator As String = iX.SubItems.Item(2).Text
+                Dim sizeText As String = iX.SubItems.Item(2).Text
                 Dim lastWriteTime As String = iX.SubItems.Item(4).Text
 
-                If objGenerator = "" Then
+                If sizeText = "" Then
                     '検索ルートの中に存在するフォルダ
                     ReSerachFolderAndFileForDelete(eRX77SourceType, Path.Combine(foundInFolder, objName), lstTmp, cntF, cntD)
                     ' Record layout is "sourceType|kind|path", where kind 0 is a folder and 1 is a
@@ -827,7 +827,7 @@ Public Class frmSearch
             ' SearchPath ever passed in.
             Static BasePath As String = SearchPath
             Dim removeString As String = ""
-            Dim NamePart As String = ""
+            Dim generation As String = ""
 
             Dim rx77 As String = ""
             Dim eRx77Source As enmRX77SourceType = enmRX77SourceType.SearchResultFolderName
@@ -855,7 +855,7 @@ Public Class frmSearch
                 ' 2) is "LD" and Substring(4, 2) is "03".
                 removeString = ToYenPath(fiTmp.FullName).Replace(ToYenPath(BackupFolder), "")
                 rx77 = removeString.Substring(1, 2)
-                NamePart = removeString.Substring(4, 2)
+                generation = removeString.Substring(4, 2)
                 eRx77Source = ChgRx77SourceType(rx77)
 
                 isDisp = False  '未チェック(未タッチ)
@@ -886,7 +886,7 @@ Public Class frmSearch
                     End Select
 
                     If isDisp = True Then
-                        DispListViewItem(fiTmp.Name, Path.GetDirectoryName(fiTmp.FullName), fiTmp.Length, fiTmp.LastWriteTime.ToString("yyyy/MM/dd HH:mm"), NamePart, eRx77Source)
+                        DispListViewItem(fiTmp.Name, Path.GetDirectoryName(fiTmp.FullName), fiTmp.Length, fiTmp.LastWriteTime.ToString("yyyy/MM/dd HH:mm"), generation, eRx77Source)
                     End If
                 End If
             Next
@@ -923,9 +923,9 @@ Public Class frmSearch
                     ' Folders directly under the source-type level have no generation part, so the
                     ' name part is left empty for them.
                     If removeString.Length >= 6 Then
-                        NamePart = removeString.Substring(4, 2)
+                        generation = removeString.Substring(4, 2)
                     Else
-                        NamePart = ""
+                        generation = ""
                     End If
 
                     eRx77Source = ChgRx77SourceType(rx77)
@@ -945,7 +945,7 @@ Public Class frmSearch
                     End Select
 
                     If isDisp = True Then
-                        DispListViewItem(dirTmp.Name, Path.GetDirectoryName(dirTmp.FullName), -1, dirTmp.LastWriteTime.ToString, NamePart, eRx77Source)
+                        DispListViewItem(dirTmp.Name, Path.GetDirectoryName(dirTmp.FullName), -1, dirTmp.LastWriteTime.ToString, generation, eRx77Source)
                     End If
                 End If
                 ' Recursion runs whether or not the folder itself matched, so hits deep inside a
