@@ -247,26 +247,26 @@ Partial Public Class frmHome
             Exit Sub
         End If
 
-        Dim cntDriveCheck As Integer = 0
-        Dim strRestoreDrive() As String = Nothing
+        Dim cntChecked As Integer = 0
+        Dim backupPrefixes() As String = Nothing
 
-        ' Column 0 is the check box and column 6 the drive sent to the agent. Checked rows are
+        ' Column 0 is the check box and column 6 the log prefix sent to the agent. Checked rows are
         ' collected in grid order, e.g. rows 1 and 3 checked give a two-element array.
         For c As Integer = 0 To dgvInfoBackupSetting.RowCount - 1
             If CBool(dgvInfoBackupSetting.Item(0, c).Value) Then
-                ReDim Preserve strRestoreDrive(cntDriveCheck)
-                strRestoreDrive(cntDriveCheck) = dgvInfoBackupSetting.Item(6, c).Value.ToString
-                cntDriveCheck += 1
+                ReDim Preserve backupPrefixes(cntChecked)
+                backupPrefixes(cntChecked) = dgvInfoBackupSetting.Item(6, c).Value.ToString
+                cntChecked += 1
             End If
         Next
         ' With no row checked, the fixed code "00000" is sent through SendBackupNow instead of a
-        ' drive list.
-        If cntDriveCheck = 0 Then
+        ' prefix list.
+        If cntChecked = 0 Then
             frmStartup.SendBackupNow("00000")
         Else
             ' Checks are cleared only when the send succeeds, so a failed request keeps the
             ' selection for a retry.
-            If frmStartup.SendBackupNow2(strRestoreDrive) = True Then
+            If frmStartup.SendBackupNow2(backupPrefixes) = True Then
 
                 For c As Integer = 0 To dgvInfoBackupSetting.RowCount - 1
                     If CBool(dgvInfoBackupSetting.Item(0, c).Value) Then

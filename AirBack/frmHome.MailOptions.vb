@@ -416,20 +416,20 @@ Partial Public Class frmHome
             End If
 
             Me.Cursor = Cursors.WaitCursor
-            Dim sError As String = ""
-            ' After this call sError is passed to SendMail and then used as a file path. It is
+            Dim mailInfoFile As String = ""
+            ' After this call mailInfoFile holds the file's path and is passed to SendMail. It is
             ' deleted only when the send returns "0"; a failed send leaves the file in place.
-            If MakeMailInfoFile(_SetPath, _LogPath, sError) = False Then
+            If MakeMailInfoFile(_SetPath, _LogPath, mailInfoFile) = False Then
                 Me.Cursor = Cursors.Default
                 Return
             End If
 
-            Dim ret As String = SendMail(sError)
+            Dim ret As String = SendMail(mailInfoFile)
 
             Me.Cursor = Cursors.Default
 
             If ret = "0" Then
-                IO.File.Delete(sError)
+                IO.File.Delete(mailInfoFile)
                 Me.btnSendTest.BackColor = Color.LightGreen
 
                 MessageBox.Show(Me, "テストメール送信に成功しました。", "AirBack 情報", MessageBoxButtons.OK, MessageBoxIcon.Information)
