@@ -350,7 +350,7 @@ Partial Public Class frmHome
                 Return False
             End If
 
-            '' <2312-0>BackupTo書込み
+            '' BackupTo書込み
             '** 一度で書き込めない場合、複数回書込みが要求されるので、カーソル(カーソル処理不可)、フリーズ(WaitのAPI使用不可)できない
             Me.Cursor = Cursors.WaitCursor
             System.Windows.Forms.Application.DoEvents()
@@ -374,7 +374,6 @@ Partial Public Class frmHome
                                     0, 0, 0, "", "Agentとの通信に失敗", "", "")
             End If
 
-            '**** 2312-0 ２－３次 来館修正 START **********************************
             For Each tab As GrapeCity.Win.Containers.GcTabPage In TabBackupFrom.TabPages
                 For Each ctl As Control In tab.Controls
                     If ctl.GetType.ToString = "SetBackupFrom2.SetBackupFrom2" Then
@@ -394,7 +393,6 @@ Partial Public Class frmHome
                                 MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return False
             End If
-            '**** 2312-0 ２－３次 来館修正 END ************************************
             btnSetBackup_Click(btnSetBackup1, New System.EventArgs())
             Me.Cursor = Cursors.Default
             Return True
@@ -447,7 +445,6 @@ Partial Public Class frmHome
                                             0, 0, 0, "", strErr, "", "")
                         Return False
                     End If
-                    '**** 2312-0 ２－３次 来館修正 START **********************************
                     ''バックアップを取り終わった後ログフォルダの隠しファイルに書かれたフォルダをコピーできないため、隠しファイルにReadを加える　Start
                     Call CopyAirBackRestore(Path.Combine(SettingMainAf.tSeparateFile(i).BackupToFolder, "RI"))
                 End If

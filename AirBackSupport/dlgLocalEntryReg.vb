@@ -135,7 +135,7 @@ Public Class dlgLocalEntryReg
     End Sub
 
 
-    'ActivationKeyで入力できる文字は0-9,A-Z，課題管理No666
+    'ActivationKeyで入力できる文字は0-9,A-Z
     Private Sub txtAKey_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles txtAKey.KeyPress
         '0-9，A-Zまたは、バックスペース
         '以外入力を受け付けない
