@@ -52,7 +52,7 @@ Public Class AccessLogTests
         Dim dir As String = Nothing
         Dim log = NewLog(dir)
 
-        ' 001 の呼び方: 省略した引数と 12 番目の種別
+        ' AirBack の呼び方: 省略した引数と 12 番目の種別
         log.WriteLog(enmLogKind.RESTORE, EventDate, enmMessageLevel.INFORMATION, "RestoreOrDelete", "GoRestore", , , , "E:\bk", "a.txt", "b.txt", "ST_LD")
 
         Assert.True(File.Exists(Path.Combine(dir, "rt_LD_20240305.log")))
@@ -70,7 +70,7 @@ Public Class AccessLogTests
     Public Sub ReadLogVar_FromEnd_CountsCrLfRecords()
         Dim dir As String = Nothing
         Dim log = NewLog(dir)
-        ' 007 の呼び方: 13 個目の引数(ログキー)付き
+        ' SettingRestore の呼び方: 13 個目の引数(ログキー)付き
         For i As Integer = 1 To 3
             log.WriteLog(enmLogKind.OPERATION, EventDate, enmMessageLevel.INFORMATION, "Prog", "Part" & i, 0, 0, 0, "", "s", "d", "0", "LD00001")
         Next

@@ -111,7 +111,7 @@ Public Class ReadWriteConfigXMLTests
 
         Assert.True(rw.Write(setDir, main, seps, msg, True, 1), msg)
 
-        ' 001 (frmFirstTime.CheckDeleteOldBackupFolder) が読む場所
+        ' AirBack (frmFirstTime.CheckDeleteOldBackupFolder) が読む場所
         Dim mediaDir = Path.Combine(Path.Combine(main.tSeparateFile(1).BackupToFolder, "RI"), Environment.UserName)
         Assert.False(File.Exists(Path.Combine(setDir, "AirBack.xml")))
         Dim main2 As clsSettingMain = Nothing
