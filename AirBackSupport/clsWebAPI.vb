@@ -17,13 +17,13 @@ Public Class clsWebAPI
         _isDebug = isDebug
     End Sub
 
-    Public Function UploadSupportFile(ByVal LKey As String, ByVal permitNo As String, outPath As String, proxyUser As String, proxyPass As String, proxyHost As String, isUseIESetting As Boolean, Optional ByRef errMsg As String = "") As Boolean
+    Public Function UploadSupportFile(ByVal LKey As String, ByVal supportNo As String, outPath As String, proxyUser As String, proxyPass As String, proxyHost As String, isUseIESetting As Boolean, Optional ByRef errMsg As String = "") As Boolean
 
         Dim URL As String = ""
         If _isDebug Then
-            URL = ApplyHostSetting(URL_UPLOAD_D) & LKey & "/" & permitNo & ".zip"
+            URL = ApplyHostSetting(URL_UPLOAD_D) & LKey & "/" & supportNo & ".zip"
         Else
-            URL = ApplyHostSetting(URL_UPLOAD) & LKey & "/" & permitNo & ".zip"
+            URL = ApplyHostSetting(URL_UPLOAD) & LKey & "/" & supportNo & ".zip"
         End If
 
         Dim req As System.Net.HttpWebRequest = Nothing
@@ -272,7 +272,7 @@ Public Class clsWebAPI
             sr.Close()
             resStream.Close()
             '戻り値HashTableを返す
-            resTable = ConvertToJaonHashTable(resData)
+            resTable = ConvertJsonToHashtable(resData)
             Return True
         Catch ex As Exception
             modActivation.WriteLogForSupport(System.Reflection.MethodInfo.GetCurrentMethod.Name & ":" & ex.Message)
@@ -415,7 +415,7 @@ Public Class clsWebAPI
     End Function
 
 
-    Private Function ConvertToJaonHashTable(ByVal json As String) As Hashtable
+    Private Function ConvertJsonToHashtable(ByVal json As String) As Hashtable
 
         Try
             Dim bodys() As String
