@@ -624,20 +624,20 @@ Partial Public Class frmFirstTime
                 dv = New DriveInfo(strDriveName)
                 di = New DispDriveInfo.DispDriveInfo(_TimeOut)
                 _DispDriveInfo.Add(di)
-                CType(_DispDriveInfo(nCount), DispDriveInfo.DispDriveInfo).Visible = False
+                _DispDriveInfo(nCount).Visible = False
                 ' Each control is added to the form and then moved under PanelLocal, so PanelLocal
                 ' is its final parent.
-                Me.Controls.Add(CType(_DispDriveInfo(nCount), DispDriveInfo.DispDriveInfo))
-                CType(_DispDriveInfo(nCount), DispDriveInfo.DispDriveInfo).Parent = PanelLocal
-                CType(_DispDriveInfo(nCount), DispDriveInfo.DispDriveInfo).Left = 2
+                Me.Controls.Add(_DispDriveInfo(nCount))
+                _DispDriveInfo(nCount).Parent = PanelLocal
+                _DispDriveInfo(nCount).Left = 2
                 ' Rows are stacked with an 8-pixel gap. For example, with a height of 40, index 2
                 ' sits at (8 + 40) * 2 = 96.
-                CType(_DispDriveInfo(nCount), DispDriveInfo.DispDriveInfo).Top = (8 + CType(_DispDriveInfo(nCount), DispDriveInfo.DispDriveInfo).Height) * nCount
+                _DispDriveInfo(nCount).Top = (8 + _DispDriveInfo(nCount).Height) * nCount
                 ' Tag holds the row index as a string.
-                CType(_DispDriveInfo(nCount), DispDriveInfo.DispDriveInfo).Tag = nCount.ToString
+                _DispDriveInfo(nCount).Tag = nCount.ToString
 
                 _DispDriveInfo(nCount).SetDriveName = strDriveName
-                CType(_DispDriveInfo(nCount), DispDriveInfo.DispDriveInfo).Visible = True
+                _DispDriveInfo(nCount).Visible = True
                 nCount = nCount + 1
             Next
 

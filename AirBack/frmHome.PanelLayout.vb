@@ -279,12 +279,12 @@ Partial Public Class frmHome
             btnComm33.Text = ButtonSet2(iSet, 2)
             ' An empty caption both hides and disables the button, so a row with fewer than three
             ' captions shows fewer buttons.
-            btnComm31.Enabled = CType(IIf(btnComm31.Text = "", False, True), Boolean)
-            btnComm31.Visible = CType(IIf(btnComm31.Text = "", False, True), Boolean)
-            btnComm32.Enabled = CType(IIf(btnComm32.Text = "", False, True), Boolean)
-            btnComm32.Visible = CType(IIf(btnComm32.Text = "", False, True), Boolean)
-            btnComm33.Enabled = CType(IIf(btnComm33.Text = "", False, True), Boolean)
-            btnComm33.Visible = CType(IIf(btnComm33.Text = "", False, True), Boolean)
+            btnComm31.Enabled = btnComm31.Text <> ""
+            btnComm31.Visible = btnComm31.Text <> ""
+            btnComm32.Enabled = btnComm32.Text <> ""
+            btnComm32.Visible = btnComm32.Text <> ""
+            btnComm33.Enabled = btnComm33.Text <> ""
+            btnComm33.Visible = btnComm33.Text <> ""
 
         Catch ex As Exception
             _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now(), AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodBase.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", ex.Message, "", "")

@@ -254,10 +254,10 @@ Partial Public Class SetBackupFrom2
             tSchdule.Initialize()
             ' SchduleMode is a bit mask with bit i for weekday i. Only the exact value 31
             ' (1+2+4+8+16, all five bits) counts as every week.
-            tSchdule.IsEveryWeek = CType(IIf(tSetting.SchduleMode = 31, True, False), Boolean)
+            tSchdule.IsEveryWeek = tSetting.SchduleMode = 31
             For i = 0 To UBound(tSchdule.IsWeek)
                 ' Bit test, e.g. SchduleMode 5 (binary 101) sets IsWeek(0) and IsWeek(2).
-                tSchdule.IsWeek(i) = CType(IIf((tSetting.SchduleMode >> i And 1) = 1, True, False), Boolean)
+                tSchdule.IsWeek(i) = (tSetting.SchduleMode >> i And 1) = 1
             Next
             For i = 0 To UBound(tSetting.DayOfWeek)
                 For Each str As String In tSetting.DayOfWeek(i)
