@@ -128,7 +128,7 @@ Partial Public Class frmHome
                     _eScrMode = enmScrMode.OptionMode1
                     ' Flags 0, 1 and 2 belong to c1, c2 and c3. Each is cleared after its data is
                     ' loaded, so the screen starts as unchanged.
-                    _isOptionChanged(0) = False
+                    _isOptionChanged(eIsOption.Common1) = False
                 Case sender Is btnSetCommon2
                     ' Performance maps to OptionMode3 and report mail to OptionMode4.
                     If CheckBeforeScrSetting(_eScrMode, enmScrMode.OptionMode3, False) = False Then
@@ -143,7 +143,7 @@ Partial Public Class frmHome
                     SetCommon2Data()
 
                     _eScrMode = enmScrMode.OptionMode3
-                    _isOptionChanged(1) = False
+                    _isOptionChanged(eIsOption.Common2) = False
 
                 Case sender Is btnSetCommon3
                     If CheckBeforeScrSetting(_eScrMode, enmScrMode.OptionMode4, False) = False Then
@@ -158,7 +158,7 @@ Partial Public Class frmHome
                     SetCommon3Data()
 
                     _eScrMode = enmScrMode.OptionMode4
-                    _isOptionChanged(2) = False
+                    _isOptionChanged(eIsOption.Common3) = False
             End Select
 
         Catch ex As Exception

@@ -648,12 +648,12 @@ Partial Public Class frmHome
     Private Sub OptionZeroChanged(sender As Object, e As EventArgs) Handles chkBoxRejectHide.CheckedChanged, rdbGeneration1.CheckedChanged, rdbGeneration2.CheckedChanged, chkBoxTimeStampFAT.CheckedChanged, RichTxtRejectExt.TextChanged, _
                 rdbProxy1.CheckedChanged, rdbProxy2.CheckedChanged, rdbProxy3.CheckedChanged, txtIP1.TextChanged, txtIP2.TextChanged, txtIP3.TextChanged, txtIP4.TextChanged, txtPort.TextChanged, txtUser.TextChanged, txtPass.TextChanged
         ' OptionZeroChanged marks slot 0 of _isOptionChanged.
-        _isOptionChanged(0) = True
+        _isOptionChanged(eIsOption.Common1) = True
     End Sub
     Private Sub OptionThreeChanged(sender As Object, e As EventArgs) Handles txtSaveLogPath.TextChanged, nudSaveInterval.ValueChanged, TrackBarLv.ValueChanged, chbDispSplash.CheckedChanged, TrackBarSpeed.ValueChanged, _
                 TrackBarAutoCompleter.ValueChanged, chbRegularlyDelete.CheckedChanged, cmbKickDelWeekday.SelectedIndexChanged, cmbKickDelHour.TextChanged, cmbKickDelMinute.TextChanged
         ' OptionThreeChanged marks slot 1.
-        _isOptionChanged(1) = True
+        _isOptionChanged(eIsOption.Common2) = True
     End Sub
     Private Sub txtPassword_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs)
         'パスワードコントロールの反応

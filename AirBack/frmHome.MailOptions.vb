@@ -196,7 +196,7 @@ Partial Public Class frmHome
 
             ' Reached only after a completed save or a cancel. Validation failures and answering
             ' No return earlier and keep the tab marked changed.
-            _isOptionChanged(2) = False
+            _isOptionChanged(eIsOption.Common3) = False
         Catch ex As Exception
             _AccessLog.WriteLog(AccessLog.AccessLog.enmLogKind.OPERATION, Now(), AccessLog.AccessLog.enmMessageLevel.ERR, System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, Nothing, Nothing, Nothing, "", ex.Message, "", "")
 
@@ -365,7 +365,7 @@ Partial Public Class frmHome
                     rdbReport3.CheckedChanged
 
         ' Shared handler for every mail-tab control, so any change marks the tab as changed.
-        _isOptionChanged(2) = True
+        _isOptionChanged(eIsOption.Common3) = True
 
         ' Only the server fields, the recipients and the auth mode reset a passed test. Other
         ' edits keep the green state.

@@ -49,11 +49,11 @@ Partial Public Class frmHome
             Case enmScrMode.OptionMode1 '---復元オプション
                 ' Slots 0, 1 and 2 of _isOptionChanged hold the restore, common and backup option
                 ' flags, so the array needs at least three elements.
-                isChanged = _isOptionChanged(0)
+                isChanged = _isOptionChanged(eIsOption.Common1)
             Case enmScrMode.OptionMode3 '---共通オプション
-                isChanged = _isOptionChanged(1)
+                isChanged = _isOptionChanged(eIsOption.Common2)
             Case enmScrMode.OptionMode4 '---バックアップオプション
-                isChanged = _isOptionChanged(2)
+                isChanged = _isOptionChanged(eIsOption.Common3)
             Case Else
                 Return True
         End Select
