@@ -507,7 +507,7 @@ Partial Public Class frmHome
                                                                     CommonVB.CommonFunc.ChangeShareToBackupPath(t(2)))
                                     If CommonVB.CommonFunc.directoryExistsWithTimeout(tTargetNewest, _TimeOut) Then
 
-                                        listCheck.Add(tSourceType.ToString & "|" & 0 & "|" & tTargetNewest)
+                                        listCheck.Add(tSourceType.ToString & "|" & CommonVB.CommonFunc.enmRestoreType.Folder & "|" & tTargetNewest)
 
                                     End If
 

@@ -735,7 +735,7 @@ NextTarget:
             End If
             RestoreTo = System.IO.Path.Combine(ToRestore, strRestoreRel)
             'フォルダ
-            lstRestore.Add(eRX77SourceType.ToString & "|" & 0 & "|" & StartPath & "|" & RestoreTo & "|0")
+            lstRestore.Add(eRX77SourceType.ToString & "|" & enmRestoreType.Folder & "|" & StartPath & "|" & RestoreTo & "|0")
             cntD += 1
             pd.CountUp()
             pd.Message = "リストアリスト作成中... " & pd.Total.ToString
@@ -792,7 +792,7 @@ NextTarget:
                     End If
                 End If
 
-                lstRestore.Add(eRX77SourceType.ToString & "|" & 1 & "|" & item.FullName & "|" & RestoreTo & "|" & IIf(IsOriginalFile, "1", "0").ToString)
+                lstRestore.Add(eRX77SourceType.ToString & "|" & enmRestoreType.Files & "|" & item.FullName & "|" & RestoreTo & "|" & IIf(IsOriginalFile, "1", "0").ToString)
                 cntF += 1
                 pd.CountUp()
                 pd.Message = "リストアリスト作成中... " & pd.Total.ToString
@@ -976,7 +976,7 @@ NextTarget:
                 ' The start folder goes last because it can only be removed after everything
                 ' inside it. The leading empty field keeps type and path in the same positions as
                 ' in the restore list.
-                lstDelete.Add("|" & 0 & "|" & pathDel)
+                lstDelete.Add("|" & enmRestoreType.Folder & "|" & pathDel)
                 cntD += 1
                 pd.CountUp()
             End If
@@ -1008,7 +1008,7 @@ NextTarget:
                     ' lstDelete.
                     Return enmRetMakeList.CANCEL
                 End If
-                lstDelete.Add("|" & 1 & "|" & itemFiles.FullName)
+                lstDelete.Add("|" & enmRestoreType.Files & "|" & itemFiles.FullName)
                 cntF += 1
                 pd.CountUp()
                 pd.Message = "削除リスト作成中... " & pd.Total.ToString
@@ -1023,7 +1023,7 @@ NextTarget:
                 '再帰呼び出し
                 retDeleteBackup = MakeDeleteItem(item.FullName, pd, lstDelete, cntF, cntD)
                 If retDeleteBackup <> enmRetMakeList.OK Then Return retDeleteBackup
-                lstDelete.Add("|" & 0 & "|" & item.FullName)
+                lstDelete.Add("|" & enmRestoreType.Folder & "|" & item.FullName)
                 cntD += 1
                 pd.CountUp()
                 pd.Message = "削除リスト作成中... " & pd.Total.ToString

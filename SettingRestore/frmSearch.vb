@@ -715,14 +715,14 @@ Public Class frmSearch
                 ' folders, so a blank value marks a folder.
                 If sizeText = "" Then
                     'アイテムはフォルダ: PATH ADD
-                    lstTmp.Add(indexMain & "|" & keyLog & "|" & eRX77SourceType.ToString & "|" & 0 & "|" & Path.Combine(foundInFolder, objName) & "|" & Path.Combine(tmpToRestore, objName))
+                    lstTmp.Add(indexMain & "|" & keyLog & "|" & eRX77SourceType.ToString & "|" & enmFolderOrFile.Folder & "|" & Path.Combine(foundInFolder, objName) & "|" & Path.Combine(tmpToRestore, objName))
                     cntD += 1
                     ' The folder's own record is added before its contents, so every parent comes
                     ' before its children in restore order.
                     ReSerachFolderAndFile(indexMain, keyLog, eRX77SourceType, foundInFolder, tmpToRestore, Path.Combine(foundInFolder, objName), lstTmp, cntF, cntD)
                 Else
                     'アイテムはファイル
-                    lstTmp.Add(indexMain & "|" & keyLog & "|" & eRX77SourceType.ToString & "|" & 1 & "|" & Path.Combine(foundInFolder, objName) & "|" & Path.Combine(tmpToRestore, objName))
+                    lstTmp.Add(indexMain & "|" & keyLog & "|" & eRX77SourceType.ToString & "|" & enmFolderOrFile.File & "|" & Path.Combine(foundInFolder, objName) & "|" & Path.Combine(tmpToRestore, objName))
                     cntF += 1
                 End If
             Next
@@ -751,11 +751,11 @@ Public Class frmSearch
                     ReSerachFolderAndFileForDelete(eRX77SourceType, Path.Combine(foundInFolder, objName), lstTmp, cntF, cntD)
                     ' Record layout is "sourceType|kind|path", where kind 0 is a folder and 1 is a
                     ' file.
-                    lstTmp.Add(eRX77SourceType.ToString & "|" & 0 & "|" & Path.Combine(foundInFolder, objName))
+                    lstTmp.Add(eRX77SourceType.ToString & "|" & enmFolderOrFile.Folder & "|" & Path.Combine(foundInFolder, objName))
                     cntD += 1
                 Else
                     '検索ルートの中に存在するファイル
-                    lstTmp.Add(eRX77SourceType.ToString & "|" & 1 & "|" & IO.Path.Combine(foundInFolder, objName))
+                    lstTmp.Add(eRX77SourceType.ToString & "|" & enmFolderOrFile.File & "|" & IO.Path.Combine(foundInFolder, objName))
                     cntF += 1
                 End If
             Next
@@ -776,13 +776,13 @@ Public Class frmSearch
 
             ' Any I/O exception here is rethrown and aborts the whole list, not just this folder.
             For Each myFindedFile In myDir.GetFiles
-                lstTmp.Add(eRX77SourceType.ToString & "|" & 1 & "|" & myFindedFile.FullName)
+                lstTmp.Add(eRX77SourceType.ToString & "|" & enmFolderOrFile.File & "|" & myFindedFile.FullName)
                 cntF += 1
             Next
             For Each myFindedFolder In myDir.GetDirectories
                 '孫ルートの追加
                 ReSerachFolderAndFileForDelete(eRX77SourceType, myFindedFolder.FullName, lstTmp, cntF, cntD)
-                lstTmp.Add(eRX77SourceType.ToString & "|" & 0 & "|" & myFindedFolder.FullName)
+                lstTmp.Add(eRX77SourceType.ToString & "|" & enmFolderOrFile.Folder & "|" & myFindedFolder.FullName)
                 cntD += 1
             Next
 
@@ -804,11 +804,11 @@ Public Class frmSearch
                 ' The destination keeps the path relative to the folder that held the selected
                 ' item. With BackupFolder "E:\x\data", the file "E:\x\data\docs\b.txt" goes to
                 ' "docs\b.txt" under ToRestore.
-                lstTmp.Add(indexMain.ToString & "|" & keyLog & "|" & eRX77SourceType.ToString & "|" & 1 & "|" & myFindedFile.FullName & "|" & Path.Combine(ToRestore, ToYenPath(myFindedFile.FullName).Replace(ToYenPath(BackupFolder) & "\", "")))
+                lstTmp.Add(indexMain.ToString & "|" & keyLog & "|" & eRX77SourceType.ToString & "|" & enmFolderOrFile.File & "|" & myFindedFile.FullName & "|" & Path.Combine(ToRestore, ToYenPath(myFindedFile.FullName).Replace(ToYenPath(BackupFolder) & "\", "")))
                 cntF += 1
             Next
             For Each myFindedFolder In myDir.GetDirectories
-                lstTmp.Add(indexMain.ToString & "|" & keyLog & "|" & eRX77SourceType.ToString & "|" & 0 & "|" & myFindedFolder.FullName & "|" & Path.Combine(ToRestore, ToYenPath(myFindedFolder.FullName).Replace(ToYenPath(BackupFolder) & "\", "")))
+                lstTmp.Add(indexMain.ToString & "|" & keyLog & "|" & eRX77SourceType.ToString & "|" & enmFolderOrFile.Folder & "|" & myFindedFolder.FullName & "|" & Path.Combine(ToRestore, ToYenPath(myFindedFolder.FullName).Replace(ToYenPath(BackupFolder) & "\", "")))
                 cntD += 1
                 '孫ルートの追加
                 ReSerachFolderAndFile(indexMain, keyLog, eRX77SourceType, BackupFolder, ToRestore, myFindedFolder.FullName, lstTmp, cntF, cntD)
