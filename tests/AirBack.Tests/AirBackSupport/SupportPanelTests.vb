@@ -20,6 +20,7 @@ Public Class SupportPanelTests
     Private ReadOnly _lkey() As String = LKEY_LINE.Split("-"c)
 
     Private ReadOnly _boxes As New List(Of String)
+    Private ReadOnly _closedBoxes As New HashSet(Of Form)
     Private ReadOnly _handled As New Dictionary(Of Form, Integer)
     Private _onDialog As Action(Of Form, Integer)
     Private ReadOnly _stub As Process
@@ -118,6 +119,8 @@ Public Class SupportPanelTests
     Private Sub Robot()
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If f.GetType().Name.Contains("MessageBox") Then
+                ' A box closed on an earlier tick can still be listed on a busy machine; it is recorded once
+                If Not _closedBoxes.Add(f) Then Continue For
                 Dim fld = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 _boxes.Add(f.Text & ":" & If(fld Is Nothing, "", CStr(fld.GetValue(f))))
                 f.Close()
