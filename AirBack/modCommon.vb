@@ -647,39 +647,39 @@ NextTarget:
         ' FIX_DIR, gives NotFound.
         Select Case StrSrc
             Case FIX_DIR(0)
-                Return enmRX77SourceType.C_LocalData
+                Return enmRX77SourceType.LD
             Case FIX_DIR(1)
-                Return enmRX77SourceType.C_NavAddrData
+                Return enmRX77SourceType.NP
             Case FIX_DIR(2)
-                Return enmRX77SourceType.C_NavMapData
+                Return enmRX77SourceType.MD
             Case FIX_DIR(3)
-                Return enmRX77SourceType.C_NavMapDataM
+                Return enmRX77SourceType.MM
             Case FIX_DIR(4)
-                Return enmRX77SourceType.C_NavMapDataP
+                Return enmRX77SourceType.MP
             Case FIX_DIR(5)
-                Return enmRX77SourceType.C_NavMapDataV
+                Return enmRX77SourceType.MV
             Case FIX_DIR(6)
-                Return enmRX77SourceType.C_DtaData
+                Return enmRX77SourceType.DT
             Case FIX_DIR(7)
-                Return enmRX77SourceType.C_ObjEpg
+                Return enmRX77SourceType.OE
             Case FIX_DIR(8)
-                Return enmRX77SourceType.C_ObjEpgLog
+                Return enmRX77SourceType.OL
             Case FIX_DIR(9)
-                Return enmRX77SourceType.C_TvBookMark
+                Return enmRX77SourceType.TB
             Case FIX_DIR(10)
-                Return enmRX77SourceType.C_WatchedMovieM
+                Return enmRX77SourceType.WM
             Case FIX_DIR(11)
-                Return enmRX77SourceType.C_WatchedMovieL
+                Return enmRX77SourceType.WL
             Case FIX_DIR(12)
-                Return enmRX77SourceType.C_BookMark
+                Return enmRX77SourceType.BK
             Case FIX_DIR(13)
-                Return enmRX77SourceType.C_EpgGenre
+                Return enmRX77SourceType.EG
             Case FIX_DIR(14)
-                Return enmRX77SourceType.C_IeBookmark
+                Return enmRX77SourceType.IE
             Case FIX_DIR(15)
-                Return enmRX77SourceType.C_GrapeCityData
+                Return enmRX77SourceType.GC
             Case FIX_DIR(16)
-                Return enmRX77SourceType.C_FFData
+                Return enmRX77SourceType.FF
             Case Else
                 Return enmRX77SourceType.NotFound
         End Select

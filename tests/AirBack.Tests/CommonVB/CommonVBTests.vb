@@ -91,7 +91,7 @@ Public Class CommonVBTests
         Dim sb As New StringBuilder("", 512)
         Assert.True(RX77GetTargetBase(CommonFunc.enmRX77SourceType.Normal, "E:\Bk", sb))
         Assert.Equal("E:\Bk\RI\$AFS\LD\", sb.ToString)
-        Assert.True(RX77GetTargetBase(CommonFunc.enmRX77SourceType.C_FFData, "E:\Bk\", sb))
+        Assert.True(RX77GetTargetBase(CommonFunc.enmRX77SourceType.FF, "E:\Bk\", sb))
         Assert.Equal("E:\Bk\RI\$AFS\FF\", sb.ToString)
         Assert.False(RX77GetTargetBase(CommonFunc.enmRX77SourceType.NotFound, "E:\Bk", sb))
     End Sub
