@@ -17,7 +17,7 @@ Public Class UserStatusMonitor
 
         ' InitializeComponent() 呼び出しの後で初期化を追加します。
         _eLogMode = eLogMode
-        If _eLogMode = CommonFunc.enmLogMode.RUNLOG Then
+        If _eLogMode = CommonFunc.enmLogMode.Restore Then
             ' The next-run column is only hidden here. SetData still fills it.
             dgvStatusBackup.Columns(1).Visible = False
         End If
@@ -37,8 +37,8 @@ Public Class UserStatusMonitor
                 Exit Sub
             End If
 
-            ' The hidden column 5 holds the log key. In OPERATELOG mode it is the setting's
-            ' logPrefix; in RUNLOG mode it is empty.
+            ' The hidden column 5 holds the log key. In Backup mode it is the setting's
+            ' logPrefix; in Restore mode it is empty.
             Dim strTitle As String = dgvStatusBackup(5, e.RowIndex).Value.ToString
 
             dgvStatusBackup.ClearSelection()
@@ -50,10 +50,10 @@ Public Class UserStatusMonitor
             Dim eLogKind As AccessLog.AccessLog.enmLogKind = AccessLog.AccessLog.enmLogKind.BACKUP
             Dim LogName As String = ""
 
-            ' OPERATELOG opens the bk_ log; RUNLOG rows have no key. The date comes from _dtDisp,
+            ' Backup opens the bk_ log; Restore rows have no key. The date comes from _dtDisp,
             ' which only SetData sets.
             Select Case _eLogMode
-                Case CommonFunc.enmLogMode.OPERATELOG
+                Case CommonFunc.enmLogMode.Backup
                     eLogKind = AccessLog.AccessLog.enmLogKind.BACKUP
                     LogName = MakeFileName(eLogKind, Format(_dtDisp, "yyyyMMdd"), strTitle)
             End Select
@@ -153,12 +153,12 @@ Public Class UserStatusMonitor
             strToday = Now.ToString("yyyyMMdd")
             strStatus = ""
             Select Case eLogMode
-                Case CommonFunc.enmLogMode.OPERATELOG
+                Case CommonFunc.enmLogMode.Backup
                     ' One status file per day. It is an ini file whose section is BackUpToFolder
                     ' and whose keys are the item keys. Each value is comma separated: field 0 is
                     ' successes, field 1 is failures, field 3 is the next run.
                     strStatus = Path.Combine(_LogPath, "bk_" & strSelectDay & ".status")
-                Case CommonFunc.enmLogMode.RUNLOG
+                Case CommonFunc.enmLogMode.Restore
                     strStatus = Path.Combine(_LogPath, "rt_" & strSelectDay & ".status")
             End Select
 
@@ -171,7 +171,7 @@ Public Class UserStatusMonitor
             End If
 
             Select Case eLogMode
-                Case CommonFunc.enmLogMode.OPERATELOG, CommonFunc.enmLogMode.RUNLOG
+                Case CommonFunc.enmLogMode.Backup, CommonFunc.enmLogMode.Restore
                     Dim ret As String = ""
                     Dim dataCount As Integer = 0
                     Dim setTitle As String = ""
@@ -182,7 +182,7 @@ Public Class UserStatusMonitor
                         Else
 
                             'ini読込キーの生成
-                            setTitle = If(eLogMode = CommonFunc.enmLogMode.RUNLOG, GetRestoreKey(_tSettings(i)), GetLogKey(_tSettings(i)))
+                            setTitle = If(eLogMode = CommonFunc.enmLogMode.Restore, GetRestoreKey(_tSettings(i)), GetLogKey(_tSettings(i)))
                             ret = modCommon.ReadStringFromIni(strStatus, BackUpToFolder, setTitle, "")
                             If ret.Trim = "" Then
                                 Continue For
@@ -203,7 +203,7 @@ Public Class UserStatusMonitor
                                 .Item(3, dataCount).Value = data(1)
                                 ' The restore tool writes no detail log per item, so a restore row
                                 ' has no key and its Details click does nothing.
-                                .Item(5, dataCount).Value = If(eLogMode = CommonFunc.enmLogMode.RUNLOG, "", _tSettings(i).logPrefix)
+                                .Item(5, dataCount).Value = If(eLogMode = CommonFunc.enmLogMode.Restore, "", _tSettings(i).logPrefix)
 
                                 If data.Length > 3 Then
                                     ' The next run is shown only when the selected day is today by

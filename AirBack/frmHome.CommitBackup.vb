@@ -195,12 +195,12 @@ Partial Public Class frmHome
                     lblHead.Text = "バックアップログ"
                     ManagePanels.SelectedPanel = ManagedPanel09
                     btnLogKind1.BackgroundImage = My.Resources.子_バックアップon
-                    PrepareLogBackupOrRestore(enmLogMode.バックアップ)
+                    PrepareLogBackupOrRestore(enmLogMode.Backup)
                 Case sender Is btnLogKind2
                     lblHead.Text = "リストアログ"
                     ManagePanels.SelectedPanel = ManagedPanel10
                     btnLogKind2.BackgroundImage = My.Resources.子_リストアon
-                    PrepareLogBackupOrRestore(enmLogMode.リストア)
+                    PrepareLogBackupOrRestore(enmLogMode.Restore)
                 Case sender Is btnLogKind3
                     lblHead.Text = "オペレーションログ"
                     ManagePanels.SelectedPanel = ManagedPanel11

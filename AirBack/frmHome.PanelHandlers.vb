@@ -373,7 +373,7 @@ Partial Public Class frmHome
     Private Sub cmbPanel7SelectDay_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cmbPanel7SelectDay.SelectedIndexChanged
         ' This handler has no Try. An item that CDate cannot convert, or an index of -1, throws
         ' out of the handler.
-        DispLogBackupOrRestore(CommonFunc.enmLogMode.BackupLog, CDate(cmbPanel7SelectDay.Items(cmbPanel7SelectDay.SelectedIndex)))
+        DispLogBackupOrRestore(CommonFunc.enmLogMode.Backup, CDate(cmbPanel7SelectDay.Items(cmbPanel7SelectDay.SelectedIndex)))
     End Sub
 
     Private Sub btnPanel8PrevNext_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnPanel8Prev.Click, btnPanel8Next.Click
