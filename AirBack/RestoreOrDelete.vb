@@ -288,7 +288,7 @@ Public Class RestoreOrDelete
         ' passed to every native copy. It must stay referenced while native code can call it.
         Dim cbStatus As New Rx77ProgressRoutine(AddressOf ProgressRoutine)
         Try
-            Dim IsReadOnly As Boolean = False                           '上書き確認でALLが選択されればTrue
+            Dim isOverwriteAll As Boolean = False                           '上書き確認でALLが選択されればTrue
             Dim isTargetReadOnly As Boolean = False                     'リストア先がリードオンリーならTrue
             Dim Key As Byte() = DoDecryptPassphrase2(PassPhrase)
             Dim cntRestore As Integer
@@ -313,7 +313,7 @@ Public Class RestoreOrDelete
                         System.Reflection.MethodBase.GetCurrentMethod().Name, 0, 0, 0, FolderBackupTo, EditSuccessString(cntOkF, cntNgF, cntOkD, cntNgD), " ", previousKind)
                     Exit While
                 End If
-                Dim RX77SourceType As Integer = -1
+                Dim mailerType As Integer = -1
 
                 ' Each entry is "kind|type|source|destination|flag". Field 0 is the kind name
                 ' compared against the enmRX77SourceType names, field 1 the numeric
@@ -329,26 +329,26 @@ Public Class RestoreOrDelete
                     ' as mail.
                     Case enmRX77SourceType.OutlookExpress.ToString
                         '---------------バックアップではOutlook ExpressがDATAパスへ保存されるのでsourceにはDATAパスが入る
-                        RX77SourceType = 1
+                        mailerType = 1
                     Case enmRX77SourceType.Becky.ToString
                         '---------------バックアップでは写しパスへ保存されるのでsourceには写しパスが入る
-                        RX77SourceType = 2
+                        mailerType = 2
                     Case enmRX77SourceType.Outlook.ToString
                         '---------------バックアップではOutlookが写しパスへ保存されるのでsourceには写しパスが入る
-                        RX77SourceType = 3
+                        mailerType = 3
                     Case enmRX77SourceType.WindowsMail.ToString
                         '---------------バックアップでは写しパスへ保存されるのでsourceには写しパスが入る
-                        RX77SourceType = 4
+                        mailerType = 4
                     Case enmRX77SourceType.Fx_FavoritName.ToString
-                        RX77SourceType = 5
+                        mailerType = 5
                     Case enmRX77SourceType.Thunderbird.ToString
-                        RX77SourceType = 6
+                        mailerType = 6
                     Case enmRX77SourceType.WindowsLive.ToString
                         '---------------バックアップではWindows Liveが写しパスへ保存されるのでsourceには写しパスが入る
-                        RX77SourceType = 7
+                        mailerType = 7
                 End Select
                 '-----------メールの場合はキャンセル不可
-                If RX77SourceType > 0 AndAlso IsNotFreePath Then
+                If mailerType > 0 AndAlso IsNotFreePath Then
                     _pd.DisablCancel = True
                 End If
                 '-----------種類が変わったら前の種類の結果をログに出力
@@ -440,11 +440,11 @@ Public Class RestoreOrDelete
                             ' _pd is passed ByRef because ConfirmOverWrite closes the progress
                             ' dialog and replaces it with a new one. ProgressRoutine and the rest
                             ' of this loop read the field, so they must see the replacement.
-                            ' IsReadOnly becomes True only when the user picks overwrite-all, and
+                            ' isOverwriteAll becomes True only when the user picks overwrite-all, and
                             ' after that no further prompt is shown.
-                            If Not IsReadOnly AndAlso File.Exists(strReadResult(3)) Then
+                            If Not isOverwriteAll AndAlso File.Exists(strReadResult(3)) Then
                                 '------------------ファイルの上書き確認　操作はGUIスレッド　コピーは操作が終わったら別スレッドでコピーを実行する
-                                dlgRet = ConfirmOverWrite(IsReadOnly, isTargetReadOnly, strReadResult(3), ParentForm, _pd)
+                                dlgRet = ConfirmOverWrite(isOverwriteAll, isTargetReadOnly, strReadResult(3), ParentForm, _pd)
                             End If
                             Select Case dlgRet
                                 Case enmDlgRet.YES, enmDlgRet.ALL                                                                '-------------実際のコピー処理
@@ -489,9 +489,9 @@ Public Class RestoreOrDelete
                         If Not IsNotFreePath Then                                                                   '---------------------メール以外
                             isTargetReadOnly = File.Exists(strReadResult(3)) AndAlso (File.GetAttributes(strReadResult(3)) And FileAttributes.ReadOnly) = FileAttributes.ReadOnly
                             '---------------------上書き確認
-                            If Not IsReadOnly AndAlso File.Exists(strReadResult(3)) Then
+                            If Not isOverwriteAll AndAlso File.Exists(strReadResult(3)) Then
                                 '------------------ファイルの上書き確認　操作はGUIスレッド　コピーは操作が終わったら別スレッドでコピーを実行する
-                                dlgRet = ConfirmOverWrite(IsReadOnly, isTargetReadOnly, strReadResult(3), ParentForm, _pd)
+                                dlgRet = ConfirmOverWrite(isOverwriteAll, isTargetReadOnly, strReadResult(3), ParentForm, _pd)
                             End If
                             Select Case dlgRet
                                 Case enmDlgRet.YES, enmDlgRet.ALL                                                               '--------------実行
@@ -540,9 +540,9 @@ Public Class RestoreOrDelete
                             ' path as lpLstRestore, and its lines are copied into the access log
                             ' before the file is deleted.
                             Dim tmpFileMailer As String = Path.GetTempFileName()                       ' TEMPファイル
-                            ' RX77SourceType comes from the kind switch above. For kinds not
+                            ' mailerType comes from the kind switch above. For kinds not
                             ' listed there it is still -1.
-                            lnSuccess = RX77mailerRestore(RX77SourceType, strReadResult(2), lpFlags, Key, lpCA, 0, True, option1, tmpFileMailer)
+                            lnSuccess = RX77mailerRestore(mailerType, strReadResult(2), lpFlags, Key, lpCA, 0, True, option1, tmpFileMailer)
                             If lnSuccess = 0 Then
                                 _AccessLog.WriteLog(enmLogKind.RESTORE, Now, enmMessageLevel.INFORMATION, "RestoreOrDelete", _
                                             System.Reflection.MethodBase.GetCurrentMethod().Name, 1, 0, 0, FolderBackupTo, strReadResult(2), strReadResult(3), strReadResult(0))
@@ -897,7 +897,7 @@ Public Class RestoreOrDelete
                     Return True
                 End If
                 strDelete = Split(lstDelete(i), "|")
-                Dim IsReadOnly As Boolean = False
+                Dim isReadOnlyCleared As Boolean = False
                 Select Case CInt(strDelete(1))
                     Case 1                                                                  'File
                         Try
@@ -912,18 +912,17 @@ Public Class RestoreOrDelete
                             ' isDelReadOnly is set.
                             If (orgattr And FileAttributes.ReadOnly) = FileAttributes.ReadOnly Then
                                 If isDelReadOnly Then
-                                    IsReadOnly = False
+                                    isReadOnlyCleared = False
                                     ' Up to 10 attempts are made to clear read-only. Only an
                                     ' attempt that throws waits 100 ms, so the worst case waits 9
-                                    ' × 100 ms = 0.9 s, and only the tenth failure is logged. Here
-                                    ' IsReadOnly True means the attribute was cleared.
+                                    ' × 100 ms = 0.9 s, and only the tenth failure is logged.
                                     For i2 As Integer = 1 To 10
                                         '------------属性解除の試行
                                         Try
                                             File.SetAttributes(strDelete(2), FileAttributes.Normal)
                                             orgattr = File.GetAttributes(strDelete(2))
                                             If (orgattr And FileAttributes.ReadOnly) <> FileAttributes.ReadOnly Then
-                                                IsReadOnly = True
+                                                isReadOnlyCleared = True
                                                 Exit For
                                             End If
                                         Catch ex As Exception
@@ -935,7 +934,7 @@ Public Class RestoreOrDelete
                                             End If
                                         End Try
                                     Next
-                                    If Not IsReadOnly Then
+                                    If Not isReadOnlyCleared Then
                                         cntNgF += 1
                                         Continue For
                                     End If
@@ -981,14 +980,14 @@ Public Class RestoreOrDelete
                             orgattr = File.GetAttributes(AddFolderSlash(strDelete(2)))
                             If (orgattr And FileAttributes.ReadOnly) = FileAttributes.ReadOnly Then
                                 If isDelReadOnly Then
-                                    IsReadOnly = False
+                                    isReadOnlyCleared = False
                                     '------------属性解除の試行
                                     For i2 As Integer = 1 To 10
                                         Try
                                             File.SetAttributes(AddFolderSlash(strDelete(2)), FileAttributes.Normal)
                                             orgattr = File.GetAttributes(AddFolderSlash(strDelete(2)))
                                             If (orgattr And FileAttributes.ReadOnly) <> FileAttributes.ReadOnly Then
-                                                IsReadOnly = True
+                                                isReadOnlyCleared = True
                                                 Exit For
                                             End If
                                         Catch ex As Exception
@@ -1000,7 +999,7 @@ Public Class RestoreOrDelete
                                             End If
                                         End Try
                                     Next
-                                    If Not IsReadOnly Then
+                                    If Not isReadOnlyCleared Then
                                         cntNgD += 1
                                         Continue For
                                     End If
