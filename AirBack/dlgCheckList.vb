@@ -45,7 +45,7 @@ Public Class dlgCheckList
     '---------------------------------------------------------------------------------------
     Private Sub dlgCheckList_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
-            Dim iTrushStart As Integer
+            Dim rowIndex As Integer
             Dim j As Integer
 
             Me.SuspendLayout()
@@ -60,12 +60,12 @@ Public Class dlgCheckList
             DataGridViewList.RowCount = 0
 
             ' Row index for the next shown item. It counts only the items that are displayed.
-            iTrushStart = 0
+            rowIndex = 0
             ' The same index reads tSeparateFile, so both arrays must list their entries in the
             ' same order.
-            For iTrushLast = 0 To (_tSeparateSettings.Length - 1)
-                For j = 0 To _tSeparateSettings(iTrushLast).tSetting.Count - 1
-                    Dim setting = _tSeparateSettings(iTrushLast).tSetting(j)
+            For sepIndex = 0 To (_tSeparateSettings.Length - 1)
+                For j = 0 To _tSeparateSettings(sepIndex).tSetting.Count - 1
+                    Dim setting = _tSeparateSettings(sepIndex).tSetting(j)
 
                     'バックアップしない設定はスルー
                     If (setting.IsDoAct = False) Or (setting.BackupMode = enmBackupMode.NoBackup) Then
@@ -74,38 +74,38 @@ Public Class dlgCheckList
                     End If
 
                     With DataGridViewList
-                        ' The new row is the last one, at index iTrushStart.
+                        ' The new row is the last one, at index rowIndex.
                         .RowCount += 1
                         '1行データを追加
-                        .Item(0, iTrushStart).Value = ConvertBackupKindToName(setting.BackupKind, setting.BackupObject)
-                        .Item(1, iTrushStart).Value = _tSettingMain.tSeparateFile(iTrushLast).BackupToFolder
+                        .Item(0, rowIndex).Value = ConvertBackupKindToName(setting.BackupKind, setting.BackupObject)
+                        .Item(1, rowIndex).Value = _tSettingMain.tSeparateFile(sepIndex).BackupToFolder
                         ' And evaluates both sides, so RejectFile and RejectFolder must both be
                         ' non-null.
                         If (setting.RejectFile.Count = 0) And (setting.RejectFolder.Count = 0) Then
-                            .Item(2, iTrushStart).Value = ""
+                            .Item(2, rowIndex).Value = ""
                         Else
-                            .Item(2, iTrushStart).Value = "有"
+                            .Item(2, rowIndex).Value = "有"
                         End If
-                        .Item(3, iTrushStart).Value = MethodBackupMode(setting.BackupMode)
+                        .Item(3, rowIndex).Value = MethodBackupMode(setting.BackupMode)
                         Dim iSaveGeneration As Integer = setting.SaveGeneration
                         ' Any non-zero generation count is shown as kept.
                         If iSaveGeneration = 0 Then
-                            .Item(4, iTrushStart).Value = "保存しない"
+                            .Item(4, rowIndex).Value = "保存しない"
                         Else
-                            .Item(4, iTrushStart).Value = "保存する"
+                            .Item(4, rowIndex).Value = "保存する"
                         End If
                         ' Values other than 0 to 2 leave the cell empty.
                         Select Case setting.DeleteMode
                             Case 0
-                                .Item(5, iTrushStart).Value = "削除しない"
+                                .Item(5, rowIndex).Value = "削除しない"
                             Case 1
-                                .Item(5, iTrushStart).Value = "削除する"
+                                .Item(5, rowIndex).Value = "削除する"
                             Case 2
-                                .Item(5, iTrushStart).Value = "時間をあけて削除する"
+                                .Item(5, rowIndex).Value = "時間をあけて削除する"
                         End Select
                     End With
 
-                    iTrushStart += 1
+                    rowIndex += 1
 
                 Next
             Next
@@ -115,7 +115,7 @@ Public Class dlgCheckList
                 ' Room for at most ten rows plus one row's height for the header, plus 2 for the
                 ' border. For example, 3 items at a row height of 21 give 21 * 4 + 2 = 86, and 12
                 ' items are capped to 21 * 11 + 2 = 233.
-                .Height = (.RowTemplate.Height * (Math.Min(iTrushStart, 10) + 1)) + 2
+                .Height = (.RowTemplate.Height * (Math.Min(rowIndex, 10) + 1)) + 2
 
                 Dim bAjust = True
 

@@ -122,11 +122,11 @@ Public Class dlgMonitor
     ''' </summary>
     ''' <remarks></remarks>
     Private Function InitInfoSharedMemory() As Boolean
-        Dim stMonitorLog As String = ""
+        Dim errMsg As String = ""
 
         Try
             '-- バックアップタスク総数やシーケンスNo一覧等の情報が格納されている親共有メモリへの接続と情報の読み込み
-            stMonitorLog = ""
+            errMsg = ""
             Me._smParent = New clsSharedMemoryForMonitor
             If _smParent Is Nothing Then
                 Me.lblMsg1.Text = "親共有メモリクラス生成に失敗"
@@ -134,12 +134,12 @@ Public Class dlgMonitor
             End If
             '- バックアップモニタの場合、ABHeadMonitor.memoryで固定
             If Me._smParent.MakeFileMap(MONITORMAP_NAME_PARENT & MONITORMAP_NAME_EXT, Me._hFileMap, _
-                                        Me._lpFileMap, stMonitorLog) = False Then
+                                        Me._lpFileMap, errMsg) = False Then
                 Me.lblMsg1.Text = "共有メモリの取得に失敗"
                 Return False
             End If
             ' A result of zero or less is treated as a failed read.
-            If Me._smParent.GetFileMapDataParent(Me._tABTaskMemmapInfo, Me._lpFileMap, stMonitorLog) <= 0 Then
+            If Me._smParent.GetFileMapDataParent(Me._tABTaskMemmapInfo, Me._lpFileMap, errMsg) <= 0 Then
                 Me.lblMsg1.Text = "共有メモリの読み込みに失敗"
                 Return False
             End If
@@ -165,7 +165,7 @@ Public Class dlgMonitor
                     Return False
                 End If
                 If smChild.MakeFileMap(MONITORMAP_NAME_BASE & (i + 1).ToString("0") & _
-                                       MONITORMAP_NAME_EXT, hFileMap, lpFileMap, stMonitorLog) = False Then
+                                       MONITORMAP_NAME_EXT, hFileMap, lpFileMap, errMsg) = False Then
                     'セットされていない可能性あり
                 Else
                     ' The handles in hFileMap and lpFileMap are reused on each pass and are copied

@@ -12,8 +12,8 @@ Partial Public Class frmFirstTime
             Static tag As String
             Dim tmp As Integer
 
-            Dim logAdd As List(Of String)
-            Dim logDelete As List(Of String)
+            Dim addedDrives As List(Of String)
+            Dim removedDrives As List(Of String)
 
             Dim Accessor As CommonVB.SingletonDrives
 
@@ -35,8 +35,8 @@ Partial Public Class frmFirstTime
                 ' Drives are watched only while the drive selection page is shown.
                 If Not _ePage = enmPage.ManagePanel4 Then Exit Sub
 
-                logAdd = New List(Of String)
-                logDelete = New List(Of String)
+                addedDrives = New List(Of String)
+                removedDrives = New List(Of String)
 
                 ' Both arrays are built once, with 24 slots for C to Z. The index is the letter
                 ' minus "C", so "E" is slot 2.
@@ -91,14 +91,14 @@ Partial Public Class frmFirstTime
                     End If
                 Next
 
-                logAdd.Clear()
-                logDelete.Clear()
-                CheckDeffLst(_lstDrivesSave, _lstDrivesNow, logAdd, logDelete)
+                addedDrives.Clear()
+                removedDrives.Clear()
+                CheckDeffLst(_lstDrivesSave, _lstDrivesNow, addedDrives, removedDrives)
 
                 ' Save gets its own array before the early exit. The baseline advances every tick,
                 ' and clearing Now next tick does not touch it.
                 _lstDrivesSave = _lstDrivesNow.Clone
-                If (logAdd.Count = 0) And (logDelete.Count = 0) Then
+                If (addedDrives.Count = 0) And (removedDrives.Count = 0) Then
                     Exit Sub
                 End If
                 ' The shared drive list is refreshed and the panel rebuilt only when something

@@ -483,7 +483,7 @@ Partial Public Class frmHome
                                          ByRef SettingsSeparate As ReadWriteXML.ReadWriteConfigXML.clsSeparateSettings()) As Boolean
         Try
             Dim dlgNotInstallMedia As dlgNotInstallMedia
-            Dim arMBFT As New List(Of String)
+            Dim unreachableFolders As New List(Of String)
             ' The first destination whose passphrase check fails selects the tab with the same
             ' index and stops the check.
             For index As Integer = 0 To SettingMain.tSeparateFile.Count - 1
@@ -509,21 +509,21 @@ Partial Public Class frmHome
                     arHost = Split(SettingMain.tSeparateFile(index).BackupToFolder, "\")
                     If arHost IsNot Nothing AndAlso arHost.Length > 2 Then
                         If directoryExistsWithTimeout(AddFolderSlash(SettingMain.tSeparateFile(index).BackupToFolder), _TimeOut) = False Then
-                            arMBFT.Add(SettingMain.tSeparateFile(index).BackupToFolder)
+                            unreachableFolders.Add(SettingMain.tSeparateFile(index).BackupToFolder)
                         End If
                     End If
                 Else
                     If directoryExistsWithTimeout(AddFolderSlash(SettingMain.tSeparateFile(index).BackupToFolder), _TimeOut) = False Then
-                        arMBFT.Add(SettingMain.tSeparateFile(index).BackupToFolder)
+                        unreachableFolders.Add(SettingMain.tSeparateFile(index).BackupToFolder)
                     End If
                 End If
             Next
             ' When every destination is reachable, no dialog is shown.
-            If arMBFT.Count = 0 Then
+            If unreachableFolders.Count = 0 Then
                 Return True
             End If
             dlgNotInstallMedia = New dlgNotInstallMedia()
-            dlgNotInstallMedia.SetNotInstall = arMBFT
+            dlgNotInstallMedia.SetNotInstall = unreachableFolders
             ' OK in the dialog lets the save go on with the unreachable folders listed; any other
             ' result cancels it.
             Dim dlgNimRet As DialogResult = dlgNotInstallMedia.ShowDialog(Me)

@@ -323,7 +323,7 @@ Partial Public Class frmHome
     ''' </summary>
     Private Sub txtPort_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles txtPBSServerPort.KeyPress, txtServerPort.KeyPress
 
-        If (e.KeyChar < "0"c Or e.KeyChar > "9"c) And CStr(e.KeyChar) <> Chr(&H8) Then
+        If (e.KeyChar < "0"c Or e.KeyChar > "9"c) And CStr(e.KeyChar) <> ControlChars.Back Then
             e.Handled = True
         End If
 

@@ -310,16 +310,16 @@ Partial Public Class frmHome
             Me.SuspendLayout()
 
             Dim iNG As Integer = 0
-            Dim bNG As Boolean = False
+            Dim isReachable As Boolean = False
 
             For Each records In SeparateFile
 
-                bNG = True
+                isReachable = True
 
                 ' An unreachable drive root still gets a tab, but its record is not loaded into
                 ' the control, and a single warning is shown after the loop however many failed.
                 If directoryExistsWithTimeout(System.IO.Path.GetPathRoot(records.BackupToFolder), _TimeOut) = False Then
-                    bNG = False
+                    isReachable = False
                     iNG = 1
 
                 End If
@@ -334,7 +334,7 @@ Partial Public Class frmHome
                 ' at the end of each pass.
                 DispAddBackupTo.Visible = False
 
-                If bNG Then
+                If isReachable Then
                     DispAddBackupTo.PutAddData = records
                 End If
 
