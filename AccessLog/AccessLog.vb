@@ -516,7 +516,7 @@ Public Class AccessLog
             ' Lines are read into a fresh zeroed buffer, and the trailing NULs are stripped by
             ' TrimEnd with StrC. Lines are collected newest first.
             Dim lineBytes(4095) As Byte
-            Dim CrLfCount As Int64 = 0
+            Dim CrLfPos1 As Int64 = 0
             Dim CrLfPos0 As Int64 = 0
             Dim CrLfFound As Boolean = False
             Dim WkStr As String = ""
@@ -545,17 +545,17 @@ Public Class AccessLog
                                 ' bytes from offset 12 (13 text bytes plus CR LF). The trailing CR
                                 ' LF ends up in the last field and is removed by Trim. A line plus
                                 ' CR LF longer than the 4096-byte buffer makes Read throw.
-                                FS.Read(lineBytes, 0, CInt(CrLfCount - CrLfPos0))
+                                FS.Read(lineBytes, 0, CInt(CrLfPos1 - CrLfPos0))
                                 Lenx.Add((System.Text.Encoding.UTF8.GetString(lineBytes).TrimEnd(StrC)))
                                 ' This seeks back to the start of the line just read. That offset
                                 ' becomes ReadLast, so the next call with ReadStart = ReadLast
                                 ' continues with the older lines.
-                                SeekResult = FS.Seek(-CInt((CrLfCount - CrLfPos0)), SeekOrigin.Current)
+                                SeekResult = FS.Seek(-CInt((CrLfPos1 - CrLfPos0)), SeekOrigin.Current)
                                 ReadLast = SeekResult
                                 Prev = 0
                                 CrLfFound = False
                             Else
-                                CrLfCount = SeekResult
+                                CrLfPos1 = SeekResult
                                 CrLfFound = True
                             End If
                         End If
@@ -564,11 +564,11 @@ Public Class AccessLog
                     Case Else
                         ' Offset 0 holds a byte that is neither CR nor LF, so this is the first
                         ' line of the file. It has no CR LF before it and is read from 0 for
-                        ' CrLfCount bytes. ReadLast = -1 is the only signal that the file start
+                        ' CrLfPos1 bytes. ReadLast = -1 is the only signal that the file start
                         ' was reached.
                         If SeekResult <= 0 Then
                             lineBytes = New Byte(4095) {}
-                            FS.Read(lineBytes, 0, CInt(CrLfCount))
+                            FS.Read(lineBytes, 0, CInt(CrLfPos1))
                             Lenx.Add((System.Text.Encoding.UTF8.GetString(lineBytes).TrimEnd(StrC)))
                             ReadLast = -1
                             Exit While

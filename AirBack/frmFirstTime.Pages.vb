@@ -220,8 +220,8 @@ Partial Public Class frmFirstTime
                     If .ShowDialog(Me) = DialogResult.OK Then
 
 
-                        ' The path is accepted only when CheckDriveCanNotUse returns True.
-                        If CheckDriveCanNotUse(.SelectedPath) = True Then
+                        ' The path is accepted only when CheckDriveCanUse returns True.
+                        If CheckDriveCanUse(.SelectedPath) = True Then
 
                             txtFolder.Text = .SelectedPath
                             strDriveRoot = System.IO.Path.GetPathRoot(.SelectedPath)

@@ -215,7 +215,7 @@ Partial Public Module CommonFunc
     End Function
 
     ''' <summary>使用できるバックアップ先か (True = 使用可)。使用できなければメッセージを出す</summary>
-    Public Function CheckDriveCanNotUse(ByVal path As String) As Boolean
+    Public Function CheckDriveCanUse(ByVal path As String) As Boolean
         Try
             Dim root As String = System.IO.Path.GetPathRoot(path)
             If String.IsNullOrEmpty(root) Then

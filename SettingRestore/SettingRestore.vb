@@ -2052,7 +2052,7 @@ OK:
                 Return False
             End If
             '--- フォルダ選択に従って消す
-            Dim cntDelete As New List(Of Integer)
+            Dim indexesToRemove As New List(Of Integer)
             For ii As Integer = 0 To objSettingMain.tSeparateFile.Count - 1
                 ' Matched case-insensitively. If several entries match, the last one wins, because
                 ' SettingsSeparate is re-dimensioned each time.
@@ -2060,12 +2060,12 @@ OK:
                     ReDim SettingsSeparate(0)
                     SettingsSeparate(0) = objSettingSeparate(ii).CloneCopy
                 Else
-                    cntDelete.Add(ii)
+                    indexesToRemove.Add(ii)
                 End If
             Next
             '---
-            For ii As Integer = cntDelete.Count - 1 To 0 Step -1
-                objSettingMain.tSeparateFile.RemoveAt(cntDelete(ii))
+            For ii As Integer = indexesToRemove.Count - 1 To 0 Step -1
+                objSettingMain.tSeparateFile.RemoveAt(indexesToRemove(ii))
             Next
             '---
             SettingMain = objSettingMain.CloneCopy

@@ -299,11 +299,11 @@ Public Class frmSearch
             End If
 
             ' Access rights are offered only on a domain. The question defaults to No.
-            Dim isNeedSetAccurate As Boolean = _isDomain
+            Dim restoreAcl As Boolean = _isDomain
 
             If _isDomain = True Then
                 If MessageBox.Show(Me, "アクセス権をリストアしますか？", "AirBack 確認", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.No Then
-                    isNeedSetAccurate = False
+                    restoreAcl = False
                 End If
             End If
 
@@ -325,7 +325,7 @@ Public Class frmSearch
             '実行する
             '進捗表示するダイアログを生成してリストア（引数十分あるので割愛：全項目チェックｏｎ）
             _RestoreOrDelete = New RestoreOrDelete(_emode, _tSeparateSettings, Nothing)
-            _RestoreOrDelete.DoAction(_logPath, isNeedSetAccurate, False, RestoreOrDelete.enmActModeUI.Restore, ts.list, Me _
+            _RestoreOrDelete.DoAction(_logPath, restoreAcl, False, RestoreOrDelete.enmActModeUI.Restore, ts.list, Me _
                                       , _tSettingMain.tSeparateFile(_tSeparateIndex).BackupToFolder, _tSeparateSettings.tSetting(_tSettingIndex) _
                                       , cntF, cntD, Me.rdbRestoreSelect1.Checked, False, False, False, False)
 
