@@ -99,15 +99,14 @@ Partial Public Class SetBackupFrom2
                 .ShowDialog(Me)
                 ' FileName stays empty when the dialog is cancelled, so nothing is changed.
                 If Not .FileName = "" Then
-                    Dim btnBefore As Boolean = True
-                    If btnBefore = (sender Is btnReferBefore) Then
+                    If sender Is btnReferBefore Then
                         tSetting.scriptPrePath = .FileName
                         ' A browsed file carries no parameters, so any earlier parameters are
                         ' cleared.
                         tSetting.scriptPreParam = ""
                         Me.txtShellBefore.Text = .FileName
                         Me.txtShellBefore.Focus()
-                    ElseIf btnBefore = (sender Is btnReferAfter) Then
+                    ElseIf sender Is btnReferAfter Then
                         tSetting.scriptPostPath = .FileName
                         tSetting.scriptPostParam = ""
                         Me.txtShellAfter.Text = .FileName
@@ -240,8 +239,7 @@ Partial Public Class SetBackupFrom2
         Dim path As String = ""
         Dim parm As String = ""
 
-        Dim leave As Boolean = True
-        If leave = (sender Is Me.txtShellBefore) Then
+        If sender Is Me.txtShellBefore Then
             ' An empty box clears both the path and its parameters.
             If Me.txtShellBefore.Text.Trim = "" Then
                 tSetting.scriptPrePath = ""
@@ -260,7 +258,7 @@ Partial Public Class SetBackupFrom2
                 tSetting.scriptPrePath = path
                 tSetting.scriptPreParam = parm
             End If
-        ElseIf leave = (sender Is Me.txtShellAfter) Then
+        ElseIf sender Is Me.txtShellAfter Then
             If Me.txtShellAfter.Text.Trim = "" Then
                 tSetting.scriptPostPath = ""
                 tSetting.scriptPostParam = ""
@@ -276,19 +274,19 @@ Partial Public Class SetBackupFrom2
                 tSetting.scriptPostPath = path
                 tSetting.scriptPostParam = parm
             End If
-        ElseIf leave = (sender Is Me.txtDomain) Then
+        ElseIf sender Is Me.txtDomain Then
             If Me.txtDomain.Text.Trim = "" Then
                 tSetting.scriptDomain = ""
             Else
                 tSetting.scriptDomain = Me.txtDomain.Text.Trim
             End If
-        ElseIf leave = (sender Is Me.txtAccount) Then
+        ElseIf sender Is Me.txtAccount Then
             If Me.txtAccount.Text.Trim = "" Then
                 tSetting.scriptUser = ""
             Else
                 tSetting.scriptUser = Me.txtAccount.Text.Trim
             End If
-        ElseIf leave = (sender Is Me.txtPasswd) Then
+        ElseIf sender Is Me.txtPasswd Then
             If Me.txtPasswd.Text = "" Then
                 tSetting.scriptPassword = ""
             Else

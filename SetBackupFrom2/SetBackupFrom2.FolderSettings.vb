@@ -19,13 +19,9 @@ Partial Public Class SetBackupFrom2
     Private Sub ChangeSettingForFolder(ByVal sender As System.Object, ByVal e As System.EventArgs)
         '実施時間は別関数のため含めない
         Try
-            Const isChangeSettingInfo As Boolean = True
-            Const isChangeTreeNodeInfo As Boolean = True
-
-            ' isChangeSettingInfo is the constant True, so this is the same as testing sender Is
-            ' cmbBackupMethod. Only the method and generation combos change the layout here; the
-            ' value for each sender is written further down.
-            If isChangeSettingInfo = (sender Is cmbBackupMethod) Then
+            ' Only the method and generation combos change the layout here; the value for each
+            ' sender is written further down.
+            If sender Is cmbBackupMethod Then
                 'バックアップ方法変更の場合
                 '--- 実行設定項目の外観を整える
                 grpBoxShell.Enabled = False
@@ -123,7 +119,7 @@ Partial Public Class SetBackupFrom2
                         TreeViewFolder.SelectedNode.Checked = True       'こうやらないとチェックが入らない
                 End Select
 
-            ElseIf isChangeSettingInfo = (sender Is cmbGeneration) Then
+            ElseIf sender Is cmbGeneration Then
                 '世代数指定方法が変更された場合
                 If cmbGeneration.SelectedIndex = 0 Then     '無期限の場合
                     numUpDwGeneration.Enabled = False
@@ -167,7 +163,7 @@ Partial Public Class SetBackupFrom2
                 End If
             End If
 
-            If isChangeTreeNodeInfo = (sender Is cmbBackupMethod) Then
+            If sender Is cmbBackupMethod Then
                 'バックアップ方法変更の場合
                 Select Case cmbBackupMethod.Text
                     Case "バックアップしない"
@@ -187,18 +183,18 @@ Partial Public Class SetBackupFrom2
                         cSetChild.IsDoAct = True
 
                 End Select
-            ElseIf isChangeTreeNodeInfo = (sender Is chbCompress) Then
+            ElseIf sender Is chbCompress Then
                 cSetChild.IsCompress = chbCompress.Checked
-            ElseIf isChangeTreeNodeInfo = (sender Is chbEncryption) Then
+            ElseIf sender Is chbEncryption Then
                 cSetChild.IsEncryption = chbEncryption.Checked
                 ' Turning encryption off replaces the stored passphrase with the encrypted form of
                 ' an empty string, so the old passphrase is not kept.
                 If chbEncryption.Checked = False Then
                     cSetChild.PassPhrase = CommonFunc.DoEncryptPassphrase("")
                 End If
-            ElseIf isChangeTreeNodeInfo = (sender Is chbVSS) Then
+            ElseIf sender Is chbVSS Then
                 cSetChild.IsVSS = chbVSS.Checked
-            ElseIf isChangeTreeNodeInfo = (sender Is cmbGeneration) Then            '世代数比較方法の変更　変更時は世代数は書き終わっている
+            ElseIf sender Is cmbGeneration Then            '世代数比較方法の変更　変更時は世代数は書き終わっている
                 ' SaveGeneration 0 means no limit, and index 1 takes the count from
                 ' numUpDwGeneration. Any other index leaves the value unchanged.
                 Select Case cmbGeneration.SelectedIndex
@@ -207,17 +203,17 @@ Partial Public Class SetBackupFrom2
                     Case 1
                         cSetChild.SaveGeneration = Convert.ToInt32(numUpDwGeneration.Value)
                 End Select
-            ElseIf isChangeTreeNodeInfo = (sender Is cmbDelMethod) Then             '削除方法の変更
+            ElseIf sender Is cmbDelMethod Then             '削除方法の変更
                 ' SelectedIndex is -1 when nothing is selected. The index itself is stored as
                 ' DeleteMode, so the item order must match the delete mode values.
                 If cmbDelMethod.SelectedIndex >= 0 Then
                     cSetChild.DeleteMode = cmbDelMethod.SelectedIndex
                 End If
-            ElseIf isChangeTreeNodeInfo = (sender Is numUpDwGeneration) Then
+            ElseIf sender Is numUpDwGeneration Then
                 cSetChild.SaveGeneration = Convert.ToInt32(numUpDwGeneration.Value)
-            ElseIf isChangeTreeNodeInfo = (sender Is numUpDownInterval) Then
+            ElseIf sender Is numUpDownInterval Then
                 cSetChild.BackupInterval = Convert.ToInt32(numUpDownInterval.Value)
-            ElseIf isChangeTreeNodeInfo = (sender Is chbLeaveGen) Then              '世代数書き換え
+            ElseIf sender Is chbLeaveGen Then              '世代数書き換え
                 ' The flag is inverted: checked stores 0, unchecked stores 1.
                 If chbLeaveGen.Checked = True Then
                     cSetChild.IgnoreSyncGenDelete = 0
