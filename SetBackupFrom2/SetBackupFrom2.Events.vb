@@ -307,18 +307,18 @@ Partial Public Class SetBackupFrom2
     ''' </summary>
     Public Function GetDiffListCompressAndEncrypt() As List(Of String)
         Try
-            Dim listNewes As New List(Of String)
-            listNewes.Clear()
+            Dim diffList As New List(Of String)
+            diffList.Clear()
 
-            If _tSeparateSettingS.tSetting.Count = 0 Then Return listNewes
+            If _tSeparateSettingS.tSetting.Count = 0 Then Return diffList
 
-            Dim isSame As Boolean = False
+            Dim hasMatch As Boolean = False
             Dim backObject As String = ""
             Dim backObjectAll As String = ""
             Dim passBase As String = ""
             Dim passAll As String = ""
             For i = 0 To _tSeparateSettingS.tSetting.Count - 1
-                isSame = False
+                hasMatch = False
                 ' An empty passphrase is compared as DoEncryptPassphrase(""), so it matches a
                 ' stored encrypted empty passphrase.
                 If _tSeparateSettingS.tSetting.Item(i).PassPhrase = "" Then
@@ -332,7 +332,7 @@ Partial Public Class SetBackupFrom2
                     ' Items are matched on BackupObject, ignoring case. An index can be added once
                     ' for each matching item that differs.
                     If _tSeparateSettingS.tSetting.Item(i).BackupObject.ToLower = _tSeparateSettingR.tSetting.Item(j).BackupObject.ToLower Then
-                        isSame = True
+                        hasMatch = True
 
                         If _tSeparateSettingR.tSetting.Item(j).PassPhrase = "" Then
                             'パスなしの場合は暗号化のパスワードをaddしておく
@@ -347,9 +347,9 @@ Partial Public Class SetBackupFrom2
                              Not passBase = passAll Then
 
                             If _tSeparateSettingR.tSetting.Item(j).myShare = True Then
-                                listNewes.Add(i.ToString() & "|" & _tSeparateFile.BackupToFolder & "|" & _tSeparateSettingR.tSetting.Item(j).BackupObject & "|" & "1")
+                                diffList.Add(i.ToString() & "|" & _tSeparateFile.BackupToFolder & "|" & _tSeparateSettingR.tSetting.Item(j).BackupObject & "|" & "1")
                             Else
-                                listNewes.Add(i.ToString() & "|" & _tSeparateFile.BackupToFolder & "|" & _tSeparateSettingR.tSetting.Item(j).BackupObject & "|" & "0")
+                                diffList.Add(i.ToString() & "|" & _tSeparateFile.BackupToFolder & "|" & _tSeparateSettingR.tSetting.Item(j).BackupObject & "|" & "0")
                             End If
                         End If
                     End If
@@ -357,7 +357,7 @@ Partial Public Class SetBackupFrom2
                 ' When an item has no match in R, it is checked against the other S items whose
                 ' path it contains. In this check passphrases are compared as stored, without the
                 ' empty-passphrase conversion.
-                If isSame = False Then
+                If hasMatch = False Then
                     '新規には存在しなかった場合
 
                     For j = 0 To _tSeparateSettingS.tSetting.Count - 1
@@ -373,9 +373,9 @@ Partial Public Class SetBackupFrom2
                                     Not _tSeparateSettingS.tSetting.Item(j).PassPhrase = _tSeparateSettingS.tSetting.Item(i).PassPhrase Then
 
                                     If _tSeparateSettingS.tSetting.Item(i).myShare = True Then
-                                        listNewes.Add(i.ToString() & "|" & _tSeparateFileS.BackupToFolder & "|" & _tSeparateSettingS.tSetting.Item(i).BackupObject & "|" & "1")
+                                        diffList.Add(i.ToString() & "|" & _tSeparateFileS.BackupToFolder & "|" & _tSeparateSettingS.tSetting.Item(i).BackupObject & "|" & "1")
                                     Else
-                                        listNewes.Add(i.ToString() & "|" & _tSeparateFileS.BackupToFolder & "|" & _tSeparateSettingS.tSetting.Item(i).BackupObject & "|" & "0")
+                                        diffList.Add(i.ToString() & "|" & _tSeparateFileS.BackupToFolder & "|" & _tSeparateSettingS.tSetting.Item(i).BackupObject & "|" & "0")
                                     End If
                                 End If
                             End If
@@ -383,7 +383,7 @@ Partial Public Class SetBackupFrom2
                     Next
                 End If
             Next
-            Return listNewes
+            Return diffList
         Catch ex As Exception
             Return Nothing
         End Try

@@ -225,9 +225,9 @@ Partial Public Class SetBackupFrom2
     Private Sub btnSchedule_Click(sender As System.Object, e As System.EventArgs) Handles btnSchedule.Click
         Try
             Dim tSetting As clsSetting = Nothing
-            Dim keyNode As String = TabControlBackupFrom.SelectedTab.Text
+            Dim selectedTabText As String = TabControlBackupFrom.SelectedTab.Text
             Dim idxSetting As Integer
-            Select Case keyNode
+            Select Case selectedTabText
                 Case KeywordCategory
                     Dim backupKind As enmBackupKind
                     Dim keywordMailer As String = ""
@@ -385,8 +385,8 @@ Partial Public Class SetBackupFrom2
     Private Sub btnRejectFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRejectFile.Click
         Try
             Dim tSetting As clsSetting = Nothing
-            Dim keyNode As String = TabControlBackupFrom.SelectedTab.Text
-            Select Case keyNode
+            Dim selectedTabText As String = TabControlBackupFrom.SelectedTab.Text
+            Select Case selectedTabText
                 Case KeywordCategory
                     If TreeViewCategory.SelectedNode Is Nothing Then
                         Exit Sub
@@ -443,8 +443,8 @@ Partial Public Class SetBackupFrom2
             Dim idxSetting As Integer = -1
 
             Dim tSetting As clsSetting = Nothing
-            Dim keyNode As String = TabControlBackupFrom.SelectedTab.Text
-            Select Case keyNode
+            Dim selectedTabText As String = TabControlBackupFrom.SelectedTab.Text
+            Select Case selectedTabText
                 Case KeywordCategory
                     GetBackupKind(TreeViewCategory.SelectedNode, backupKind, keywordMailer)
                     ' Unlike the folder branch of the schedule handler, the mailer keyword is not
@@ -540,9 +540,9 @@ Handles cmbBackupMethod.SelectedIndexChanged,
         numUpDwGeneration.ValueChanged
         Try
             '　設定画面において設定があるかどうかを判断する
-            Dim keyNode As String = TabControlBackupFrom.SelectedTab.Text
+            Dim selectedTabText As String = TabControlBackupFrom.SelectedTab.Text
 
-            Select Case keyNode
+            Select Case selectedTabText
                 Case KeywordCategory
                     If TreeViewCategory.SelectedNode Is Nothing Then
                         Exit Sub

@@ -360,7 +360,7 @@ Partial Public Class SetBackupFrom2
 
                 ElseIf tTag.isParent Then
                     Dim flag As Boolean = False
-                    Dim flagg As Boolean = False
+                    Dim foundInSaved As Boolean = False
                     Dim index As Integer = 0
                     Dim logPrefix As String = ""
                     Dim BackupObj As String = ""
@@ -380,7 +380,7 @@ Partial Public Class SetBackupFrom2
                     ' unchecked and then checked again gets its earlier logPrefix back.
                     For i As Integer = 0 To _tSeparateSettingS.tSetting.Count - 1
                         If _tSeparateSettingS.tSetting(i).BackupObject.ToLower = BackupObj Then
-                            flagg = True
+                            foundInSaved = True
                             logPrefix = _tSeparateSettingS.tSetting(i).logPrefix
                             Exit For
                         End If
@@ -395,7 +395,7 @@ Partial Public Class SetBackupFrom2
                         tSeparateSetting.tSetting(index) = tTag.CloneCopy
                     Else
                         If tTag.IsDoAct Then
-                            If flagg Then
+                            If foundInSaved Then
                                 tTag.logPrefix = logPrefix
                             End If
                             tSeparateSetting.AddSetting(tTag)

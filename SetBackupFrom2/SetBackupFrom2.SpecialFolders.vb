@@ -382,7 +382,7 @@ Partial Public Class SetBackupFrom2
         Dim pathWork As String
         Dim nodeName As String = ""
         Dim strNodeNames As String()
-        Dim tmeFindedNodes() As TreeNode
+        Dim foundNodes() As TreeNode
         Dim i As Integer
 
 
@@ -393,17 +393,17 @@ Partial Public Class SetBackupFrom2
 
             For i = 0 To strNodeNames.Length - 1
                 pathWork = IO.Path.Combine(nodeName, strNodeNames(i))
-                tmeFindedNodes = startNode.Nodes.Find(pathWork, False)
+                foundNodes = startNode.Nodes.Find(pathWork, False)
 
-                If tmeFindedNodes.Length = 0 Then
+                If foundNodes.Length = 0 Then
 
                     ' 見つからない
                     Return Nothing
 
-                ElseIf tmeFindedNodes(0).Name.ToLower = fullPath.ToLower Then
-                    Return tmeFindedNodes(0)
+                ElseIf foundNodes(0).Name.ToLower = fullPath.ToLower Then
+                    Return foundNodes(0)
                 Else
-                    startNode = tmeFindedNodes(0)
+                    startNode = foundNodes(0)
 
                     ' EnsureVisible also scrolls the tree to the node it reaches.
                     If startNode.IsExpanded = False Then
@@ -444,8 +444,8 @@ Partial Public Class SetBackupFrom2
         Dim index As Integer
         Dim key As String
         Dim tSetting As clsSetting
-        Dim blnIsExistR As Boolean
-        Dim blnIsExistH As Boolean
+        Dim hasRejectFile As Boolean
+        Dim hasRejectFolder As Boolean
 
         Try
 
@@ -670,20 +670,20 @@ Partial Public Class SetBackupFrom2
             End If
 
             If tSetting.RejectFile Is Nothing OrElse tSetting.RejectFile.Count = 0 Then
-                blnIsExistR = False
+                hasRejectFile = False
             Else
-                blnIsExistR = True
+                hasRejectFile = True
             End If
 
             If tSetting.RejectFolder Is Nothing OrElse tSetting.RejectFolder.Count = 0 Then
-                blnIsExistH = False
+                hasRejectFolder = False
             Else
-                blnIsExistH = True
+                hasRejectFolder = True
             End If
 
             ' The label shows exclusions as present if either the file list or the folder list is
             ' non-empty. A Nothing list counts as empty.
-            If Not blnIsExistR And Not blnIsExistH Then
+            If Not hasRejectFile And Not hasRejectFolder Then
                 lblRejectFile.Text = "除外無"
             Else
                 lblRejectFile.Text = "除外有"

@@ -369,17 +369,17 @@ Partial Public Class SetBackupFrom2
 			End If
 			Dim parentNodeName = GetParentNode(startNode).Text
 			If startNode.Nodes.Count <> 0 Then
-				For Each No As TreeNode In startNode.Nodes
+				For Each childNode As TreeNode In startNode.Nodes
 					' This descends only into children whose FullPath is a prefix of the target,
 					' which keeps the search to one branch. The candidate string is the
 					' GetParentNode text, a backslash, then the path with "\\machine\" removed.
 					' Under Mono the drive node is "/" and paths use "/": FullPath reads "<コンピュータ>\/\tmp" for
 					' "/tmp", so there both sides are compared with "/" only ("<コンピュータ>//tmp").
 					Dim target As String = (parentNodeName & "\" & path).ToLower.Replace("\\" & My.Computer.Name.ToLower & "\", "")
-					Dim noPath As String = No.FullPath.ToLower
+					Dim noPath As String = childNode.FullPath.ToLower
 					If IO.Path.DirectorySeparatorChar <> "\"c Then target = target.Replace("\", "/") : noPath = noPath.Replace("/\", "/").Replace("\", "/")
 					If target.StartsWith(noPath) Then
-						If SearchAndExpandTree(No, path, tSetTarget) Then
+						If SearchAndExpandTree(childNode, path, tSetTarget) Then
 							Return True
 						End If
 					End If
