@@ -390,23 +390,23 @@ Public Class clsWebAPI
             End If
 
             search = search.Trim
-            Dim checkIndex1 As Integer = 0
-            Dim checkIndex2 As Integer = 0
-            Dim checkIndex3 As Integer = 0
+            Dim colonPos As Integer = 0
+            Dim closeQuotePos As Integer = 0
+            Dim openQuotePos As Integer = 0
 
-            checkIndex1 = InStr(search, ":", CompareMethod.Binary)
-            If checkIndex1 = 0 Then
+            colonPos = InStr(search, ":", CompareMethod.Binary)
+            If colonPos = 0 Then
                 Return ""
             End If
-            checkIndex3 = InStr(checkIndex1 + 1, search, """", CompareMethod.Binary)
-            If checkIndex3 = 0 Then
+            openQuotePos = InStr(colonPos + 1, search, """", CompareMethod.Binary)
+            If openQuotePos = 0 Then
                 Return ""
             End If
-            checkIndex2 = InStr(checkIndex3 + 1, search, """", CompareMethod.Binary)
-            If checkIndex2 = 0 Then
+            closeQuotePos = InStr(openQuotePos + 1, search, """", CompareMethod.Binary)
+            If closeQuotePos = 0 Then
                 Return ""
             End If
-            Return search.Substring(checkIndex3, (checkIndex2 - checkIndex3 - 1))
+            Return search.Substring(openQuotePos, (closeQuotePos - openQuotePos - 1))
         Catch ex As Exception
             modActivation.WriteLogForSupport(System.Reflection.MethodInfo.GetCurrentMethod.Name & ":" & ex.Message)
             Return ""

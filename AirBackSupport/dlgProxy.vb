@@ -129,7 +129,7 @@ Public Class dlgProxy
         End Select
     End Sub
 
-    Private Sub txtkey_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtIP1.KeyPress, txtIP2.KeyPress, txtIP3.KeyPress, txtIP4.KeyPress, txtPort.KeyPress
+    Private Sub txtIPPort_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtIP1.KeyPress, txtIP2.KeyPress, txtIP3.KeyPress, txtIP4.KeyPress, txtPort.KeyPress
         ' Only digits and backspace get through; any other character is dropped by setting
         ' Handled.
         If e.KeyChar < "0"c Or e.KeyChar > "9"c Then        'KeyChar がキーボードから入力された文字

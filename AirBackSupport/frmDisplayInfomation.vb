@@ -16,7 +16,7 @@ Public Class frmDisplayInfomation
         ''' Full paths of the notice files, kept sorted ascending; index points into this list and
         ''' is -1 once every file has been deleted.
         ''' </summary>
-        Dim lstFileInfo As List(Of String)
+        Dim filePaths As List(Of String)
     End Structure
 #End Region
 
@@ -91,7 +91,7 @@ Public Class frmDisplayInfomation
     Private Sub btnUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUp.Click
         Try
             'ファイル情報なしの場合処理を求める 
-            If _tFileInfo.lstFileInfo Is Nothing OrElse _tFileInfo.lstFileInfo.Count = 0 Then
+            If _tFileInfo.filePaths Is Nothing OrElse _tFileInfo.filePaths.Count = 0 Then
                 Return
             End If
 
@@ -100,10 +100,10 @@ Public Class frmDisplayInfomation
             '１つ進める
             _tFileInfo.index += 1
             'チェックとフォーム構成
-            If _tFileInfo.index >= (_tFileInfo.lstFileInfo.Count - 1) Then
+            If _tFileInfo.index >= (_tFileInfo.filePaths.Count - 1) Then
                 ' Clamp at the last index. For example, with 3 files the index stops at 2 and only
                 ' btnDw stays usable.
-                _tFileInfo.index = (_tFileInfo.lstFileInfo.Count - 1)
+                _tFileInfo.index = (_tFileInfo.filePaths.Count - 1)
                 btnUp.Enabled = False
                 btnDw.Enabled = True
             Else
@@ -132,7 +132,7 @@ Public Class frmDisplayInfomation
     Private Sub btnDw_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDw.Click
         Try
             'ファイル情報なしの場合処理を求める 
-            If _tFileInfo.lstFileInfo Is Nothing OrElse _tFileInfo.lstFileInfo.Count = 0 Then
+            If _tFileInfo.filePaths Is Nothing OrElse _tFileInfo.filePaths.Count = 0 Then
                 Return
             End If
 
@@ -181,20 +181,20 @@ Public Class frmDisplayInfomation
             webBrowser.DocumentText = ""
 
             'ファイル情報なしの場合処理を求める 
-            If _tFileInfo.lstFileInfo Is Nothing OrElse _tFileInfo.lstFileInfo.Count = 0 Then
+            If _tFileInfo.filePaths Is Nothing OrElse _tFileInfo.filePaths.Count = 0 Then
                 Return
             End If
 
             'ファイルを削除
-            If System.IO.File.Exists(_tFileInfo.lstFileInfo.Item(_tFileInfo.index)) Then
+            If System.IO.File.Exists(_tFileInfo.filePaths.Item(_tFileInfo.index)) Then
                 ' The path is removed from the list even when the file is already gone, so the
                 ' list never keeps a path that is not shown.
-                System.IO.File.Delete(_tFileInfo.lstFileInfo.Item(_tFileInfo.index))
+                System.IO.File.Delete(_tFileInfo.filePaths.Item(_tFileInfo.index))
             End If
-            _tFileInfo.lstFileInfo.RemoveAt(_tFileInfo.index)
+            _tFileInfo.filePaths.RemoveAt(_tFileInfo.index)
 
             'リストの数で制御
-            Select Case _tFileInfo.lstFileInfo.Count
+            Select Case _tFileInfo.filePaths.Count
                 Case 0
                     ' -1 marks an empty list; the Count = 0 guards in the handlers keep it from
                     ' being used as an index.
@@ -213,7 +213,7 @@ Public Class frmDisplayInfomation
                     btnDw.Enabled = True
             End Select
             ' Removing an item keeps the list in the order set by the first sort.
-            _tFileInfo.lstFileInfo.Sort()
+            _tFileInfo.filePaths.Sort()
 
             'インデックスを１つ戻す
             _tFileInfo.index -= 1
@@ -339,18 +339,18 @@ Public Class frmDisplayInfomation
             End If
 
             'ファイルのリストアップ
-            _tFileInfo.lstFileInfo = New List(Of String)
+            _tFileInfo.filePaths = New List(Of String)
             For Each strFile As String In arrFiles
-                _tFileInfo.lstFileInfo.Add(strFile)
+                _tFileInfo.filePaths.Add(strFile)
             Next
-            _tFileInfo.lstFileInfo.Sort()
+            _tFileInfo.filePaths.Sort()
 
             '最後のファイル読み込み
-            _tFileInfo.index = _tFileInfo.lstFileInfo.Count - 1
+            _tFileInfo.index = _tFileInfo.filePaths.Count - 1
             ' Starts on the last path in sort order.
             ReadFileInfoFromRI(_tFileInfo)
 
-            Return _tFileInfo.lstFileInfo.Count
+            Return _tFileInfo.filePaths.Count
 
         Catch ex As Exception
             WriteLogForSupport(System.Reflection.MethodBase.GetCurrentMethod().Name + ":" + ex.Message)
@@ -367,7 +367,7 @@ Public Class frmDisplayInfomation
         ' sender, the title and the HTML body. A missing line gives Nothing.
         Try
             'ファイルの存在を確認
-            If Not System.IO.File.Exists(tFileInfo.lstFileInfo.Item(tFileInfo.index)) Then
+            If Not System.IO.File.Exists(tFileInfo.filePaths.Item(tFileInfo.index)) Then
                 'ラベル・ウェブブラウザの空化
                 lblVar1.Text = ""
                 lblVar2.Text = ""
@@ -377,7 +377,7 @@ Public Class frmDisplayInfomation
             End If
             'ファイルをオープン(Unicode)
             Dim sr As New System.IO.StreamReader( _
-                                       tFileInfo.lstFileInfo.Item(tFileInfo.index), _
+                                       tFileInfo.filePaths.Item(tFileInfo.index), _
                                        System.Text.Encoding.Unicode _
                                             )
             'ファイルの内容を読み込んでフォームへ表示

@@ -103,7 +103,7 @@ Public Class SupportPanelTests
         Dim qty As Ucs.enmQtyLicence
         Dim userInfo As Ucs.enmRegistedUserInfo
         Dim proxyUser As String = "", proxyPass As String = "", proxyHost As String = ""
-        Dim changeProxy As Boolean = False
+        Dim isUseIESetting As Boolean = False
         ucs.ModeDebug = False
         ucs.VersionMain = "2.0.0.0"
         ucs.logDirectory = ""
@@ -111,7 +111,7 @@ Public Class SupportPanelTests
         ucs.SetLimitSupport = ""
         ucs.proxyUser = proxyUser
         ucs.proxyPass = proxyPass
-        ucs.Init(False, _ini, False, False, False, False, lic, timeLimit, qty, userInfo, proxyUser, proxyPass, proxyHost, changeProxy, connected, False)
+        ucs.Init(False, _ini, False, False, False, False, lic, timeLimit, qty, userInfo, proxyUser, proxyPass, proxyHost, isUseIESetting, connected, False)
         Return frm
     End Function
 
