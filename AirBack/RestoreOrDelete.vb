@@ -394,6 +394,9 @@ Public Class RestoreOrDelete
                 ' dlgRet starts at YES for every entry, so an entry is copied without asking when
                 ' the target does not exist or overwrite-all was already chosen.
                 Dim dlgRet As enmDlgRet = enmDlgRet.YES                 'ファイル上書き確認のダイヤログの結果
+                ' A read-only target sets isTargetReadOnly, which is passed to the prompt and makes
+                ' the copy step reset the target's attributes to Normal before overwriting.
+                isTargetReadOnly = File.Exists(strReadResult(3)) AndAlso (File.GetAttributes(strReadResult(3)) And FileAttributes.ReadOnly) = FileAttributes.ReadOnly
 
                 '------------------------------------------------------------実際のコピー処理
                 'パスの性質でスイッチ
@@ -433,10 +436,6 @@ Public Class RestoreOrDelete
                                 Directory.CreateDirectory(AddFolderSlash(Path.GetDirectoryName(strReadResult(3))))          '---------ファイルのディレクトリがあるか？　ただしなければ作成する
                             End If
 
-                            ' A read-only target sets isTargetReadOnly, which is passed to the
-                            ' prompt and makes the copy step reset the target's attributes to
-                            ' Normal before overwriting.
-                            isTargetReadOnly = File.Exists(strReadResult(3)) AndAlso (File.GetAttributes(strReadResult(3)) And FileAttributes.ReadOnly) = FileAttributes.ReadOnly
                             ' _pd is passed ByRef because ConfirmOverWrite closes the progress
                             ' dialog and replaces it with a new one. ProgressRoutine and the rest
                             ' of this loop read the field, so they must see the replacement.
@@ -487,7 +486,6 @@ Public Class RestoreOrDelete
                         ' Files case, but without the path-length check and without creating the
                         ' target folder.
                         If Not IsNotFreePath Then                                                                   '---------------------メール以外
-                            isTargetReadOnly = File.Exists(strReadResult(3)) AndAlso (File.GetAttributes(strReadResult(3)) And FileAttributes.ReadOnly) = FileAttributes.ReadOnly
                             '---------------------上書き確認
                             If Not isOverwriteAll AndAlso File.Exists(strReadResult(3)) Then
                                 '------------------ファイルの上書き確認　操作はGUIスレッド　コピーは操作が終わったら別スレッドでコピーを実行する
