@@ -82,7 +82,7 @@ Public Class UserStatusMonitor
                 ' found.
                 If File.Exists(LogFileOpen) = True Then
                     '関連付けソフトが実行
-                    Process.Start(LogFileOpen, LogName)
+                    Process.Start(LogFileOpen, """" & LogName & """")
                 Else
                     'メモ帳で開く
                     Process.Start("Notepad", LogName)

@@ -384,9 +384,9 @@ Public Class clsSharedMemoryForCommunication
                 hFileMap = IntPtr.Zero
             End If
             If UnmapViewOfFile(lpFileMap) = False Then
-                lpFileMap = IntPtr.Zero
                 Return False
             End If
+            lpFileMap = IntPtr.Zero
             Return True
         Catch ex As Exception
             errMsg = ex.Message

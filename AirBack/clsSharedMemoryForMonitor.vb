@@ -261,12 +261,12 @@ Public Class clsSharedMemoryForMonitor
             ' CloseHandle succeeds.
             fHandle = If((hFileMap <> IntPtr.Zero) AndAlso CloseHandle(hFileMap), 1, 0)
             If (fHandle) Then hFileMap = IntPtr.Zero
-            ' lpFileMap is cleared only when unmapping fails. After a successful call it still
-            ' holds the old address and must not be used again.
+            ' lpFileMap is cleared only when unmapping succeeds. After a failed call it still
+            ' holds the address, so the view can be released later.
             If (Not UnmapViewOfFile(lpFileMap)) Then
-                lpFileMap = IntPtr.Zero
                 Return False
             End If
+            lpFileMap = IntPtr.Zero
             Return True
         Catch ex As Exception
             errMsg = ex.Message

@@ -27,6 +27,8 @@ Public Class AgentChannelTests
     Private ReadOnly _today As String = DateTime.Now.ToString("yyyyMMdd")
 
     Public Sub New()
+        ' 空白を含む設定フォルダ（ログの「詳細」は関連付けたプログラムにパスを一つの引数として渡す）
+        MyBase.New("agent set")
         File.WriteAllText(Path.Combine(_src(0), "a.txt"), "a")
         File.WriteAllText(Path.Combine(_src(0), "b.txt"), "b")
         File.WriteAllText(Path.Combine(_src(1), "c.txt"), "c")
@@ -210,6 +212,17 @@ Public Class AgentChannelTests
         Assert.Contains(cmdLine, CommandLineOf(viewer))
         viewer.Kill()
         Assert.Empty(_boxes)
+    End Sub
+
+    ''' <summary>モニター用の共有メモリを閉じると、ビューのアドレスも消える（閉じたビューを二度使わない）</summary>
+    <Fact>
+    Public Sub MonitorMapClose_ClearsTheViewAddress()
+        Dim sm As New AirBack.clsSharedMemoryForMonitor
+        Dim hFileMap, lpFileMap As IntPtr
+        Assert.True(sm.MakeFileMap("ABCommunication.memory", hFileMap, lpFileMap))
+        Assert.True(sm.CloseFileMap(hFileMap, lpFileMap))
+        Assert.Equal(IntPtr.Zero, hFileMap)
+        Assert.Equal(IntPtr.Zero, lpFileMap)
     End Sub
 
     ''' <summary>Linux の /proc から読むプロセスのコマンドライン（NUL 区切り）。終わったプロセスは ""</summary>

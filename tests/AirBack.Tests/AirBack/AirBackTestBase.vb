@@ -17,11 +17,12 @@ Public MustInherit Class AirBackTestBase
     Protected ReadOnly _watch As Timer
     Private ReadOnly _webApiOld As String = Environment.GetEnvironmentVariable("AIRBACK_WEBAPI_HOST")
 
-    Protected Sub New()
+    ''' <param name="setDirName">設定フォルダ（その下にログフォルダ）の名前</param>
+    Protected Sub New(Optional setDirName As String = "startup")
         TestEnv.Init()
         ' サポート画面の Web API は 127.0.0.1 の開いていないポートへ（すぐに接続失敗になる）
         Environment.SetEnvironmentVariable("AIRBACK_WEBAPI_HOST", "http://127.0.0.1:9")
-        _setDir = TestEnv.NewDir("startup")
+        _setDir = TestEnv.NewDir(setDirName)
         Dim exe = Path.GetFileNameWithoutExtension(Application.ExecutablePath)
         Dim iniDir = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "RI", exe, Environment.UserName)
         Directory.CreateDirectory(iniDir)
