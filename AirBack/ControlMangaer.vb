@@ -223,8 +223,8 @@ Public Class TabPageManager
     '存在するタブページの表示を非表示にする
     Public Sub RemoveTabPage(ByVal index As Integer)
         Try
+            _tabControl.TabPages.Remove(_tabPageInfos(index).TabPage)
             _tabPageInfos.RemoveAt(index)
-            _tabControl.TabPages.RemoveAt(0)
         Catch ex As Exception
             Throw New ApplicationException(ex.Message & vbCrLf & System.Reflection.MethodBase.GetCurrentMethod().Name)
         End Try

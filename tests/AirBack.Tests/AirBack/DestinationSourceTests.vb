@@ -342,7 +342,7 @@ Public Class DestinationSourceTests
         End Try
     End Sub
 
-    ''' <summary>TabMangerForGC.RemoveTabPage はその番号のページを取り除く（タブに見えている先頭のページではない）</summary>
+    ''' <summary>TabMangerForGC と TabPageManager の RemoveTabPage はその番号のページを取り除く（タブに見えている先頭のページではない）</summary>
     <Fact>
     Public Sub TabManager_RemoveTabPageRemovesThatPage()
         Using tabs As New GrapeCity.Win.Containers.GcTabControl
@@ -357,6 +357,15 @@ Public Class DestinationSourceTests
             Assert.Equal({"A"}, tabs.TabPages.Cast(Of TabPage).Select(Function(p) p.Text))
             manager.ChangeAllVisible()
             Assert.Equal({"A"}, tabs.TabPages.Cast(Of TabPage).Select(Function(p) p.Text))
+        End Using
+        ' 標準の TabControl 用の TabPageManager も同じ
+        Using tabs As New TabControl
+            Dim manager As New AirBack.TabPageManager(tabs)
+            For Each caption In {"A", "B", "C"}
+                manager.AddTabPage(New TabPage(caption))
+            Next
+            manager.RemoveTabPage(2)
+            Assert.Equal({"A", "B"}, tabs.TabPages.Cast(Of TabPage).Select(Function(p) p.Text))
         End Using
     End Sub
 
