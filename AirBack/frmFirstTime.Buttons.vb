@@ -157,7 +157,7 @@ Partial Public Class frmFirstTime
                             Case enmPage.ManagePanel5
                             Case enmPage.ManagePanel7
                                 '送信設定パネル
-                                If (Me.rdbReport3.Checked) OrElse (Me.btnSendTest.BackColor <> Color.White) Then
+                                If (Me.rdbReport3.Checked) OrElse (Me.btnSendTest.BackColor <> Me.defColor) Then
                                     '自動設定不要OR済み
                                 Else
                                     MessageBox.Show(Me, "メール送信設定がされていますが、テスト送信がされていません。" & vbCrLf & _

@@ -174,7 +174,7 @@ Public Class WizardTests
         End Try
     End Sub
 
-    ''' <summary>バックアップ先が空、パスフレーズが二度で違う：そのページに留まり、注意が出る</summary>
+    ''' <summary>バックアップ先が空、パスフレーズが二度で違う、レポートメールのテスト送信がまだ：そのページに留まり、注意が出る</summary>
     <Fact>
     Public Sub EmptyDestinationAndMismatchedPassphraseAreRefused()
         Dim startup = AirBack.My.MyProject.Forms.frmStartup
@@ -199,12 +199,20 @@ Public Class WizardTests
             Click(wizard.btnNext)
             Assert.Same(wizard.ManagedPanel5, wizard.PanelManager.SelectedPanel)
             Assert.Equal("AirBack 注意:確認用の入力が一致しません。", _boxes.Last())
+
+            ' レポートメールを送る設定でテスト送信をしていない
+            wizard.txtReEnter.Text = "pass-1"
+            Click(wizard.btnNext)
+            wizard.rdbReport1.Checked = True
+            Click(wizard.btnNext)
+            Assert.Same(wizard.ManagedPanel6, wizard.PanelManager.SelectedPanel)
+            Assert.StartsWith("AirBack 注意:メール送信設定がされていますが、テスト送信がされていません。", _boxes.Last())
         Finally
             CloseWizard(startup)
         End Try
     End Sub
 
-    ''' <summary>バックアップ先ページの「完了」：残りのページを飛ばして確認ページへ行き、「保存」になる</summary>
+    ''' <summary>バックアップ元・バックアップ先ページの「完了」：残りのページを飛ばして確認ページへ行き、「保存」になる</summary>
     <Fact>
     Public Sub FinishOnDestinationPageJumpsToSummary()
         Dim startup = AirBack.My.MyProject.Forms.frmStartup
@@ -212,7 +220,11 @@ Public Class WizardTests
             Dim wizard = StartWizard(startup)
             Click(wizard.btnNext)
             AddSource(wizard, TestEnv.NewDir("wiz-src"))
-            Click(wizard.btnNext)
+            ' バックアップ元ページの「完了」も確認ページへ行き、「前へ」で飛ばしたバックアップ先のページに戻る
+            Click(wizard.btnFinish)
+            Assert.Same(wizard.ManagedPanel7, wizard.PanelManager.SelectedPanel)
+            Click(wizard.btnPrev)
+            Assert.Same(wizard.ManagedPanel4, wizard.PanelManager.SelectedPanel)
             Dim dest = TestEnv.NewDir("wiz-dest")
             wizard.txtFolder.Text = dest
 
