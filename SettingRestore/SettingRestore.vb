@@ -435,14 +435,14 @@ Partial Public Class SettingRestore
                 chbMyShare.Checked = False
                 chbNetworkDrive.Checked = False
                 '---
-                For ii As Integer = 0 To _SeparateSettingsPC(0).tSetting.Count - 1
-                    ' Matched case-insensitively against the first separate setting only; the
+                For ii As Integer = 0 To _SeparateSettingsPC(cmbSelBackupSet.SelectedIndex).tSetting.Count - 1
+                    ' Matched case-insensitively against the selected backup set; the
                     ' first match wins.
-                    If lblKindFolder.Text.ToLower = _SeparateSettingsPC(0).tSetting(ii).BackupObject.ToLower Then
-                        If _SeparateSettingsPC(0).tSetting(ii).myShare = True Then
+                    If lblKindFolder.Text.ToLower = _SeparateSettingsPC(cmbSelBackupSet.SelectedIndex).tSetting(ii).BackupObject.ToLower Then
+                        If _SeparateSettingsPC(cmbSelBackupSet.SelectedIndex).tSetting(ii).myShare = True Then
                             chbMyShare.Checked = True
                         End If
-                        If _SeparateSettingsPC(0).tSetting(ii).isNetworkDrive = True Then
+                        If _SeparateSettingsPC(cmbSelBackupSet.SelectedIndex).tSetting(ii).isNetworkDrive = True Then
                             chbNetworkDrive.Checked = True
                         End If
                         Exit For
@@ -473,10 +473,10 @@ Partial Public Class SettingRestore
                     If maxGenLD > maxGenNP And maxGenLD > maxGenSP Then
                         lblMax.Text = maxGenLD.ToString
                     End If
-                    If maxGenNP > maxGenLD And maxGenNP > maxGenSP Then
+                    If maxGenNP >= maxGenLD And maxGenNP >= maxGenSP Then
                         lblMax.Text = maxGenNP.ToString
                     End If
-                    If maxGenSP > maxGenLD And maxGenSP > maxGenNP Then
+                    If maxGenSP >= maxGenLD And maxGenSP >= maxGenNP Then
                         lblMax.Text = maxGenSP.ToString
                     End If
                     ' -1 means no type has a generation folder; it is shown as 0 so the generation
@@ -1035,7 +1035,7 @@ Partial Public Class SettingRestore
                     '--- 
                     _RestoreOrDelete = New RestoreOrDelete(_mode, _SeparateSettings(0), Nothing)
                     _RestoreOrDelete.DoAction(_LogPath, _
-                                              _isDomain, _
+                                              grantAcl, _
                                               False, _
                                               RestoreOrDelete.enmActModeUI.Restore, _
                                               clsList.list, _
@@ -1092,7 +1092,7 @@ Partial Public Class SettingRestore
                     _accessLog.WriteLog(enmLogKind.OPERATION, Now, _
                                         enmMessageLevel.INFORMATION, Me.Name, MethodBase.GetCurrentMethod.Name, 0, 0, 0, "", "ノーマル削除実行")
                     '--- 
-                    _RestoreOrDelete = New RestoreOrDelete(_mode, _SeparateSettings(cmbSelBackupSet.SelectedIndex), Nothing)
+                    _RestoreOrDelete = New RestoreOrDelete(_mode, _SeparateSettings(0), Nothing)
                     Dim iExpanderIndex As Integer = 0
                     _RestoreOrDelete.DoAction(_LogPath, _
                                               False, _
@@ -1460,8 +1460,9 @@ OK:
                         Else
                             Select Case eRX77SourceType
                                 Case enmRX77SourceType.LD
-                                    ' Example: FolderFrom "C\Users" stays "C\Users", then ":" is
-                                    ' inserted after the drive letter to give "C:\Users".
+                                    ' Example: FolderFrom "C\Users" stays "C\Users", then "\" is
+                                    ' added and ":" inserted after the drive letter to give
+                                    ' "C:\Users\"; a drive root "C" gives "C:\".
                                     PathTo = IO.Path.Combine(trgBaseNotGen, FolderFrom.Replace(TargetBaseGen, ""))
                                     If PathTo.Substring(0, 1) = "\" Then
                                         PathTo = PathTo.Remove(0, 1)
@@ -1469,8 +1470,8 @@ OK:
                                     If IO.Path.DirectorySeparatorChar <> "\"c Then
                                         '--- Mono: ルートの「/」を除いたパス（ChangeShareToBackupPath）なので戻す
                                         PathTo = "\" & PathTo
-                                    ElseIf PathTo.Substring(1, 1) = "\" Then
-                                        PathTo = PathTo.Insert(1, ":")
+                                    ElseIf (PathTo & "\").Substring(1, 1) = "\" Then
+                                        PathTo = (PathTo & "\").Insert(1, ":")
                                     End If
                                 Case enmRX77SourceType.SP
                                     ' "\\srv\share" loses its "\\" and is split, so listSP(0) is
@@ -1986,9 +1987,9 @@ OK:
                     lblKindFolder.Text = GetRealPath(TreeViewRestore.Nodes(0).Text)
                     chbMyShare.Checked = False
                     '---
-                    For ii As Integer = 0 To _SeparateSettingsPC(0).tSetting.Count - 1
-                        If lblKindFolder.Text.ToLower = _SeparateSettingsPC(0).tSetting(ii).BackupObject.ToLower Then
-                            If _SeparateSettingsPC(0).tSetting(ii).myShare = True Then
+                    For ii As Integer = 0 To _SeparateSettingsPC(cmbSelBackupSet.SelectedIndex).tSetting.Count - 1
+                        If lblKindFolder.Text.ToLower = _SeparateSettingsPC(cmbSelBackupSet.SelectedIndex).tSetting(ii).BackupObject.ToLower Then
+                            If _SeparateSettingsPC(cmbSelBackupSet.SelectedIndex).tSetting(ii).myShare = True Then
                                 chbMyShare.Checked = True
                             End If
                             Exit For

@@ -307,7 +307,7 @@ Public Class frmSearch
                 End If
             End If
 
-            ' The form is re-enabled on the early exit below and after the action finishes.
+            ' The form is re-enabled on the early exit below, after the action finishes and on an error.
             Me.Enabled = False
 
             Dim ts As New clsListForRestoreOrDelete()
@@ -336,6 +336,7 @@ Public Class frmSearch
             Me.Enabled = True
 
         Catch ex As Exception
+            Me.Enabled = True
             MessageBox.Show(Me, Reflection.MethodBase.GetCurrentMethod().ReflectedType.Name & ":" & Reflection.MethodBase.GetCurrentMethod().Name & vbNewLine & ex.Message, "AirBack エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -500,6 +501,8 @@ Public Class frmSearch
         Dim strTmp As String = CType(sender, System.Windows.Forms.TextBox).Text
         ' An empty box is left empty, because an empty bound means no limit on that side.
         If strTmp.Trim = "" Then Exit Sub
+        ' Pasted text that is not a whole number is left as typed; the search checks the date.
+        If Not Integer.TryParse(strTmp, Nothing) Then Exit Sub
 
         Select Case True
             Case sender Is txtYearS Or sender Is txtYearE
@@ -820,12 +823,10 @@ Public Class frmSearch
         End Try
     End Function
 
-    Private Sub SearchFile(ByVal SearchPath As String, findStart As String, findEnd As String, StrDiv As String)
+    Private Sub SearchFile(ByVal SearchPath As String, findStart As String, findEnd As String, StrDiv As String, Optional BasePath As String = "")
         Try
-            ' Static keeps this value across every later call on this form, including the
-            ' recursive calls, the other generations and later searches, so it holds the first
-            ' SearchPath ever passed in.
-            Static BasePath As String = SearchPath
+            ' The recursive calls pass on the SearchPath of the first call for this generation.
+            If BasePath = "" Then BasePath = Path.GetFullPath(SearchPath)
             Dim removeString As String = ""
             Dim generation As String = ""
 
@@ -950,7 +951,7 @@ Public Class frmSearch
                 End If
                 ' Recursion runs whether or not the folder itself matched, so hits deep inside a
                 ' non-matching folder are still found.
-                SearchFile(dirTmp.FullName, findStart, findEnd, StrDiv)
+                SearchFile(dirTmp.FullName, findStart, findEnd, StrDiv, BasePath)
 JumpLabel:
             Next
         Catch ex As Exception

@@ -81,10 +81,13 @@ Public Class SettingRestoreTests
                 Case f.GetType().Name.Contains("MessageBox")
                     Dim fld = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                     _boxes.Add(If(fld Is Nothing, "", CStr(fld.GetValue(f))))
-                    f.DialogResult = DialogResult.OK
+                    f.DialogResult = If(_boxes.Last() = "アクセス権をリストアしますか？", DialogResult.No, DialogResult.OK)
                 Case TypeOf f Is SettingRestore.dlgResult
                     _boxes.Add("result F:" & Count(f, "F") & " D:" & Count(f, "D"))
                     f.Close()
+                Case f.Name = "dlgOverWrite"
+                    _boxes.Add(f.Name)
+                    f.DialogResult = DialogResult.Cancel
                 Case TypeOf f Is SettingRestore.dlgDeleteReadonly
                     Find(Of Button)(f, "btnAll").PerformClick()
                 Case TypeOf f Is SettingRestore.dlgInputPassPhrase
@@ -93,7 +96,13 @@ Public Class SettingRestoreTests
                 Case TypeOf f Is SettingRestore.frmSearch
                     ' 検索中の MessageBox に次の Tick で答えるため、この Tick の外で動かす (Mono のタイマーは再入しない)
                     f.BeginInvoke(New Action(Sub()
-                                                 _onSearch(f)
+                                                 Try
+                                                     _onSearch(f)
+                                                 Catch ex As Exception
+                                                     _boxes.Add(ex.ToString)
+                                                 End Try
+                                                 ' 無効のまま残った画面は閉じられない（それは _onSearch が記録する）
+                                                 f.Enabled = True
                                                  f.Close()
                                              End Sub))
             End Select
@@ -132,6 +141,85 @@ Public Class SettingRestoreTests
             Assert.Equal({"old.txt", "report.txt"}, Items(frm))
             Assert.False(Find(Of Button)(frm, "btnNext").Enabled)
             Assert.Empty(_boxes)
+        End Using
+    End Sub
+
+    ''' <summary>最も古い世代は LD・NP・SP のうち一番多いもの（NP と SP が同じ数でも）</summary>
+    <Fact>
+    Public Sub OldestGenerationIsTheHighestOfAllSourceTypes()
+        MakeBackup()
+        For Each kind In {"NP", "SP"}
+            For Each gen In {"00", "01", "02"}
+                Directory.CreateDirectory(Path.Combine(_dst, "RI", "$AFS", kind, gen))
+            Next
+        Next
+        Using frm = Open()
+            Assert.Equal("2", Find(Of Label)(frm, "lblMax").Text)
+        End Using
+    End Sub
+
+    ''' <summary>ドメインでアクセス権のリストアに「いいえ」と答えると、フォルダはバックアップのアクセス権を写さない</summary>
+    <Fact>
+    Public Sub AccessRightsAreNotRestoredWhenTheUserSaysNo()
+        MakeBackup()
+        Dim gen0Sub = Path.Combine(_dst, "RI", "$AFS", "LD", "00", ChangeShareToBackupPath(_src), "sub")
+        Process.Start("chmod", "700 """ & gen0Sub & """").WaitForExit()
+        Using frm = Open()
+            Dim ctl = frm.Controls.OfType(Of SettingRestore.SettingRestore)().Single()
+            ctl.GetType().GetField("_isDomain", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(ctl, True)
+            Dim other = TestEnv.NewDir("sr-acl")
+            Check(frm, "sub")
+            Find(Of TextBox)(frm, "txtRestoreFolderPath").Text = other
+            Find(Of Button)(frm, "btnDoRestore").PerformClick()
+            Assert.Equal("memo", File.ReadAllText(Path.Combine(other, "sub", "memo.txt")))
+            Assert.Equal({"リストアを実行しますか？", "アクセス権をリストアしますか？", "result F:1/1/0 D:1/1/0"}, _boxes)
+            Dim stat = Process.Start(New ProcessStartInfo("stat", "-c %a """ & Path.Combine(other, "sub") & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Assert.NotEqual("700", stat.StandardOutput.ReadToEnd().Trim())
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' 2 つ目のバックアップ先を選ぶと、その組の設定（1 つ目では同じフォルダがネットワークドライブ）で
+    ''' 元の場所へのリストアと削除をする
+    ''' </summary>
+    <Fact>
+    Public Sub SecondBackupSetRestoresAndDeletesWithItsOwnSettings()
+        MakeBackup()
+        Dim main As New clsSettingMain
+        main.Initialize()
+        Dim seps As New List(Of clsSeparateSettings)
+        For Each dst In {TestEnv.NewDir("sr-dst0"), _dst}
+            Dim sf As New clsSeparateFile
+            sf.Initialize()
+            sf.BackupToFolder = dst
+            main.AddSeparateFile(sf)
+            Dim sep As New clsSeparateSettings
+            sep.Initialize()
+            Dim task As New clsSetting
+            task.Initialize(enmBackupKind.LD)
+            task.IsDoAct = True
+            task.BackupObject = _src
+            task.isNetworkDrive = (dst <> _dst)
+            sep.AddSetting(task)
+            seps.Add(sep)
+        Next
+        Dim rw As New ReadWriteXML.ReadWriteConfigXML(_set, _log, ReadWriteXML.ReadWriteConfigXML.enmMode.ForPC)
+        Dim msg As String = ""
+        Assert.True(rw.Write(_set, main, seps.ToArray, msg), msg)
+        Assert.True(rw.Write(_set, main, seps.ToArray, msg, True, 0), msg)
+        Assert.True(rw.Write(_set, main, seps.ToArray, msg, True, 1), msg)
+        Using frm = Open()
+            Find(Of ComboBox)(frm, "cmbSelBackupSet").SelectedIndex = 1
+            Dim tree = Find(Of TreeView)(frm, "TreeViewRestore")
+            tree.SelectedNode = tree.Nodes(_src)
+            Check(frm, "report.txt")
+            Find(Of RadioButton)(frm, "rdbRestoreSelect1").Checked = True
+            Find(Of Button)(frm, "btnDoRestore").PerformClick()
+            Assert.Equal("v2", File.ReadAllText(Path.Combine(_src, "report.txt")))
+
+            Find(Of Button)(frm, "btnDoDelete").PerformClick()
+            Assert.False(File.Exists(Path.Combine(_dst, "RI", "$AFS", "LD", "00", ChangeShareToBackupPath(_src), "report.txt")))
+            Assert.Equal({"リストアを実行しますか？", "result F:1/1/0 D:0/0/0", "result F:1/1/0 D:0/0/0"}, _boxes)
         End Using
     End Sub
 
@@ -205,6 +293,44 @@ Public Class SettingRestoreTests
             hits.Sort()
             Assert.Equal({"report.txt 00", "report.txt 01"}, hits)
             Assert.Equal({"検索が終了しました。"}, _boxes)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' フォルダ名の検索語は各世代のフォルダからの相対パスに当てる（バックアップ先のパスには当てない）。
+    ''' 日付の欄に数字でない文字を貼っても、欄を離れた時に落ちない。結果のリストアが失敗しても画面は使えるまま
+    ''' </summary>
+    <Fact>
+    Public Sub SearchMatchesFolderNamesBelowEachGenerationAndSurvivesErrors()
+        MakeBackup()
+        Directory.CreateDirectory(Path.Combine(_dst, "RI", "$AFS", "LD", "01", ChangeShareToBackupPath(_src), "sub1"))
+        Dim hits As New List(Of String)
+        _onSearch = Sub(f)
+                        Dim year = Find(Of TextBox)(f, "txtYearS")
+                        year.Text = "abc"
+                        GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(year, {EventArgs.Empty})
+                        Assert.Equal("abc", year.Text)
+                        For Each word In {"afs", "sub"}
+                            Find(Of TextBox)(f, "txtFreeWord").Text = word
+                            Find(Of Button)(f, "btnDoSearch").PerformClick()
+                            For Each it As ListViewItem In Find(Of ListView)(f, "ListViewResult").Items
+                                If Not it.Text.Contains(".") Then hits.Add(it.Text & " " & it.SubItems(4).Text)
+                            Next
+                        Next
+                        ' 見つかったフォルダがリストアの前にバックアップから消えた: エラーを出し、画面は使えるまま
+                        Find(Of ListView)(f, "ListViewResult").Items.Cast(Of ListViewItem).First(Function(i) i.Text = "sub1").Selected = True
+                        Directory.Delete(Path.Combine(_dst, "RI", "$AFS", "LD", "01", ChangeShareToBackupPath(_src), "sub1"))
+                        Find(Of RadioButton)(f, "rdbRestoreSelect2").Checked = True
+                        Find(Of TextBox)(f, "txtRestoreFolderPath").Text = TestEnv.NewDir("sr-gone")
+                        Find(Of Button)(f, "btnDoRestore").PerformClick()
+                        hits.Add("enabled " & f.Enabled)
+                    End Sub
+        Using frm = Open()
+            Find(Of Button)(frm, "btnSearch").PerformClick()
+            hits.Sort()
+            Assert.Equal({"検索が終了しました。", "検索が終了しました。", "リストアを実行しますか？"}, _boxes.Take(3))
+            Assert.StartsWith("frmSearch:btnDoRestore_Click", _boxes.Last())
+            Assert.Equal({"enabled True", "sub 00", "sub1 01"}, hits)
         End Using
     End Sub
 
