@@ -22,8 +22,11 @@ Public Class SettingRestoreTests
 
     Private _src, _dst, _set, _log As String
 
-    ''' <summary>元のフォルダ src (sub\ を含む) の 2 世代分のバックアップと設定を作る</summary>
-    Private Sub MakeBackup(Optional passPhrase As String = "")
+    ''' <summary>
+    ''' 元のフォルダ src (sub\ を含む) の 2 世代分のバックアップと設定を作る。networkSetFirst では、その前に
+    ''' もう一つのバックアップ先の組があり、そこでは同じフォルダがネットワークドライブ
+    ''' </summary>
+    Private Sub MakeBackup(Optional passPhrase As String = "", Optional networkSetFirst As Boolean = False)
         TestEnv.Init()
         _src = TestEnv.NewDir("sr-src")
         _dst = TestEnv.NewDir("sr-dst")
@@ -40,25 +43,32 @@ Public Class SettingRestoreTests
 
         Dim main As New clsSettingMain
         main.Initialize()
-        Dim sf As New clsSeparateFile
-        sf.Initialize()
-        sf.BackupToFolder = _dst
-        If passPhrase <> "" Then
-            sf.IsEncryption = True
-            sf.PassPhrase = DoEncryptPassphrase(passPhrase)
-        End If
-        main.AddSeparateFile(sf)
-        Dim sep As New clsSeparateSettings
-        sep.Initialize()
-        Dim task As New clsSetting
-        task.Initialize(enmBackupKind.LD)
-        task.IsDoAct = True
-        task.BackupObject = _src
-        sep.AddSetting(task)
+        Dim seps As New List(Of clsSeparateSettings)
+        For Each dst In If(networkSetFirst, {TestEnv.NewDir("sr-dst0"), _dst}, {_dst})
+            Dim sf As New clsSeparateFile
+            sf.Initialize()
+            sf.BackupToFolder = dst
+            If passPhrase <> "" Then
+                sf.IsEncryption = True
+                sf.PassPhrase = DoEncryptPassphrase(passPhrase)
+            End If
+            main.AddSeparateFile(sf)
+            Dim sep As New clsSeparateSettings
+            sep.Initialize()
+            Dim task As New clsSetting
+            task.Initialize(enmBackupKind.LD)
+            task.IsDoAct = True
+            task.BackupObject = _src
+            task.isNetworkDrive = (dst <> _dst)
+            sep.AddSetting(task)
+            seps.Add(sep)
+        Next
         Dim rw As New ReadWriteXML.ReadWriteConfigXML(_set, _log, ReadWriteXML.ReadWriteConfigXML.enmMode.ForPC)
         Dim msg As String = ""
-        Assert.True(rw.Write(_set, main, {sep}, msg), msg)
-        Assert.True(rw.Write(_set, main, {sep}, msg, True, 0), msg)
+        Assert.True(rw.Write(_set, main, seps.ToArray, msg), msg)
+        For i As Integer = 0 To seps.Count - 1
+            Assert.True(rw.Write(_set, main, seps.ToArray, msg, True, i), msg)
+        Next
     End Sub
 
     ''' <summary>AirBackRestore の画面を開き、元のフォルダのノードを選ぶ</summary>
@@ -184,30 +194,7 @@ Public Class SettingRestoreTests
     ''' </summary>
     <Fact>
     Public Sub SecondBackupSetRestoresAndDeletesWithItsOwnSettings()
-        MakeBackup()
-        Dim main As New clsSettingMain
-        main.Initialize()
-        Dim seps As New List(Of clsSeparateSettings)
-        For Each dst In {TestEnv.NewDir("sr-dst0"), _dst}
-            Dim sf As New clsSeparateFile
-            sf.Initialize()
-            sf.BackupToFolder = dst
-            main.AddSeparateFile(sf)
-            Dim sep As New clsSeparateSettings
-            sep.Initialize()
-            Dim task As New clsSetting
-            task.Initialize(enmBackupKind.LD)
-            task.IsDoAct = True
-            task.BackupObject = _src
-            task.isNetworkDrive = (dst <> _dst)
-            sep.AddSetting(task)
-            seps.Add(sep)
-        Next
-        Dim rw As New ReadWriteXML.ReadWriteConfigXML(_set, _log, ReadWriteXML.ReadWriteConfigXML.enmMode.ForPC)
-        Dim msg As String = ""
-        Assert.True(rw.Write(_set, main, seps.ToArray, msg), msg)
-        Assert.True(rw.Write(_set, main, seps.ToArray, msg, True, 0), msg)
-        Assert.True(rw.Write(_set, main, seps.ToArray, msg, True, 1), msg)
+        MakeBackup(networkSetFirst:=True)
         Using frm = Open()
             Find(Of ComboBox)(frm, "cmbSelBackupSet").SelectedIndex = 1
             Dim tree = Find(Of TreeView)(frm, "TreeViewRestore")
